@@ -1,0 +1,143 @@
+Option Strict On
+Option Explicit On 
+
+Imports ContactManager
+Imports System.ComponentModel
+
+Namespace Global.Controls
+Public Class TextBoxColumn
+    Inherits System.Windows.Forms.DataGridTextBoxColumn
+    ''' <summary>
+    ''' Empty override, so cells in this column never open an editor when clicked or typed into.
+    ''' </summary>
+    Protected Overrides Sub Edit(ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal bounds As System.Drawing.Rectangle, ByVal [readOnly] As Boolean, ByVal instantText As String, ByVal cellIsVisible As Boolean)
+    End Sub
+End Class
+
+' Modified DataGrid to allow selecting of rows
+Public NotInheritable Class SelectionGrid
+    Inherits System.Windows.Forms.DataGrid
+
+    ''' <summary>
+    ''' Set only by clicks over a cell, so these stay Nothing until the first such press and
+    ''' release.
+    ''' </summary>
+    Private mouseDN_rowInfo As System.Windows.Forms.DataGrid.HitTestInfo
+    Private mouseUP_rowInfo As System.Windows.Forms.DataGrid.HitTestInfo
+    Dim al As New ArrayList
+
+    ' Select a row
+    Public Sub ScrollToRow(ByVal theRow As Integer)
+        ' Provide a reasonable error handler
+        On Error Resume Next
+
+        ' Make sure we have something to do
+        If Me.DataSource Is Nothing Then Exit Sub
+
+        ' Simulate a mouse click to select a row
+        ' infact, simulate a scroll event because that not only selects a row,
+        ' should the row be not currently visible the datagrid will also scroll
+        ' to theRow
+        Me.GridVScrolled(Me, New System.Windows.Forms.ScrollEventArgs(System.Windows.Forms.ScrollEventType.LargeIncrement, theRow))
+    End Sub
+
+    Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' Retrieve the area of the grid that was clicked
+        Dim point As System.Drawing.Point = New System.Drawing.Point(e.X, e.Y), rowInfo As HitTestInfo
+        MyBase.OnMouseDown(e)
+
+        rowInfo = Me.HitTest(point)
+
+        ' find out the region on which the user clicked
+        Try
+            ' if he clicked inside a cell 
+            ' then do nothing (for example: start editing)
+
+            If rowInfo.Type = HitTestType.Cell Then
+                ' Recorded even when selection is off, so a later mouse-up can still unselect the
+                ' pressed row.
+                Me.mouseDN_rowInfo = rowInfo
+                If SelectionEnabled Then
+                    CurrentCell = New DataGridCell(rowInfo.Row, rowInfo.Column)
+                    Me.Select(rowInfo.Row)
+                End If
+            End If
+        Catch
+        End Try
+    End Sub
+
+    Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
+        MyBase.OnKeyDown(e)
+        ' After arrow or other keys move the current cell, the highlight follows it.
+        Me.Select(Me.CurrentCell.RowNumber)
+    End Sub
+
+    Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
+        Dim point As New System.Drawing.Point(e.X, e.Y)
+        Dim rowInfo As HitTestInfo
+        MyBase.OnMouseUp(e)
+
+        ' Save the cell on which the user did the mouse up.
+        rowInfo = MyBase.HitTest(point)
+
+        ' find out the region on which the user clicked
+        Try
+            ' if he clicked inside a cell 
+            ' then do nothing (for example: start editing)
+            If rowInfo.Type = HitTestType.Cell Then
+                Me.mouseUP_rowInfo = rowInfo
+                ' The current cell follows every cell click, whether or not SelectionEnabled is
+                ' set.
+                Me.CurrentCell = New DataGridCell(rowInfo.Row, rowInfo.Column)
+                If SelectionEnabled Then
+                    ' Clears the highlight on the row where the press started, so a drag from one
+                    ' row to another leaves only the release row highlighted.
+                    UnSelect(Me.mouseDN_rowInfo.Row)
+                    Me.Select(rowInfo.Row)
+                End If
+            End If
+        Catch
+        End Try
+    End Sub
+
+    Private mSelectionEnabled As Boolean
+
+    ''' <summary>
+    ''' Hidden from the designer property grid.
+    ''' </summary>
+    <System.ComponentModel.Browsable(False)> _
+    Public Property SelectionEnabled() As Boolean
+        Get
+            SelectionEnabled = mSelectionEnabled
+        End Get
+        Set(ByVal Value As Boolean)
+            mSelectionEnabled = Value
+            ' Enabling highlights the row of the last mouse-up over a cell, or row 0 if there has
+            ' been none yet.
+            If mSelectionEnabled Then
+                If Not mouseUP_rowInfo Is Nothing Then
+                    Me.Select(mouseUP_rowInfo.Row)
+                Else
+                    ' Row 0 may not exist, as with an empty grid, so the error is swallowed.
+                    Try
+                        Me.Select(0)
+                    Catch
+
+                    End Try
+                End If
+            Else
+                If Not mouseUP_rowInfo Is Nothing Then
+                    UnSelect(mouseUP_rowInfo.Row)
+                Else
+                    Try
+                        UnSelect(0)
+                    Catch
+
+                    End Try
+                End If
+            End If
+        End Set
+    End Property
+
+End Class
+End Namespace

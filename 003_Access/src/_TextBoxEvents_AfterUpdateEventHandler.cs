@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace Access
+{
+   /// <summary>
+   /// Handler for a text box AfterUpdate event; it takes no arguments and returns nothing.
+   /// </summary>
+   [ComVisible(false)]
+   [TypeLibType((short)16)]
+   public delegate void _TextBoxEvents_AfterUpdateEventHandler();
+}

@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace Access
+{
+   /// <summary>
+   /// Handler for a text box click; it has no arguments.
+   /// </summary>
+   [ComVisible(false)]
+   [TypeLibType(16)]
+   public delegate void _TextBoxEvents_ClickEventHandler();
+}

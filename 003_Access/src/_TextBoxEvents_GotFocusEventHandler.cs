@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace Access
+{
+   /// <summary>
+   /// Handler raised when a text box gets focus; it has no arguments.
+   /// </summary>
+   [ComVisible(false)]
+   [TypeLibType((short)16)]
+   public delegate void _TextBoxEvents_GotFocusEventHandler();
+}

@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace Access
+{
+   /// <summary>
+   /// Handler for a text box key press; KeyAscii is marshalled back, so the handler may change it.
+   /// </summary>
+   [ComVisible(false)]
+   [TypeLibType((short)16)]
+   public delegate void _TextBoxEvents_KeyPressEventHandler([In][Out] ref short KeyAscii);
+}

@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace Access
+{
+   /// <summary>
+   /// Handler for a toggle button click; it has no arguments.
+   /// </summary>
+   [TypeLibType(16)]
+   [ComVisible(false)]
+   public delegate void _ToggleButtonEvents_ClickEventHandler();
+}

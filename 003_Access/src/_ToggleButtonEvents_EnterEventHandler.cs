@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace Access
+{
+   /// <summary>
+   /// Handler for a toggle button Enter event; it has no arguments.
+   /// </summary>
+   [ComVisible(false)]
+   [TypeLibType(16)]
+   public delegate void _ToggleButtonEvents_EnterEventHandler();
+}

@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace Access
+{
+   /// <summary>
+   /// Handler for a toggle button Exit event; Cancel is out.
+   /// </summary>
+   [ComVisible(false)]
+   [TypeLibType(16)]
+   public delegate void _ToggleButtonEvents_ExitEventHandler(out short Cancel);
+}

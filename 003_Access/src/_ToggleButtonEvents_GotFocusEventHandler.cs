@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace Access
+{
+   /// <summary>
+   /// Handler raised when a toggle button gets focus; it has no arguments.
+   /// </summary>
+   [ComVisible(false)]
+   [TypeLibType(16)]
+   public delegate void _ToggleButtonEvents_GotFocusEventHandler();
+}

@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+
+namespace Access
+{
+   /// <summary>
+   /// Handler for an option-group toggle button key press; KeyAscii is in/out.
+   /// </summary>
+   [ComVisible(false)]
+   [TypeLibType(16)]
+   public delegate void _ToggleButtonInOptionEvents_KeyPressEventHandler([In][Out] ref short KeyAscii);
+}
