@@ -361,7 +361,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub ShowFeatureNotice(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FeatureButton.Click
+    Private Sub ShowFeatureNotice(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddressPickAddress.Click
         MsgBox("This feature still under development.")
     End Sub
 

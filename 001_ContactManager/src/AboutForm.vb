@@ -187,4 +187,40 @@ Public Class AboutForm
 
     End Sub
 
+    ''' <summary>
+    ''' Registers the product from an unlock key file: the key goes to the registry and its licensee
+    ''' to the Register table, where the check at the next start compares them. A file that does not
+    ''' hold a key for this version changes nothing.
+    ''' </summary>
+    Private Sub btnHelpAboutRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim strKeyData As String
+        Dim astrKeyFields() As String
+        Dim drRegister As DataRow
+
+        If UnlockFileDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
+
+        strKeyData = Trim(System.IO.File.ReadAllText(UnlockFileDialog.FileName))
+        Try
+            astrKeyFields = StringCipher.Decrypt(strKeyData, SharedState.ProductGuid & Strings.Left(AppSettings.SettingText02, AppSettings.SettingText02.IndexOf(".")) & "12252003").Split("|"c)
+        Catch ex As Exception
+            astrKeyFields = New String() {}
+        End Try
+        If astrKeyFields.Length < 6 Then
+            MsgBox("The file " & UnlockFileDialog.FileName & " holds no Unlock Key for this version of " & AppSettings.SettingText01 & ".")
+            Exit Sub
+        End If
+
+        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\321-Contact.Net").SetValue("KeyData", strKeyData)
+        drRegister = SharedState.SessionDataSet.Tables("Register").NewRow
+        drRegister("FirstName") = astrKeyFields(0)
+        drRegister("LastName") = astrKeyFields(1)
+        drRegister("CompanyName") = astrKeyFields(2)
+        drRegister("EmailAddress") = astrKeyFields(3)
+        drRegister("UserType") = "Registered"
+        drRegister("RegisterDate") = Now
+        SharedState.SessionDataSet.Tables("Register").Rows.Add(drRegister)
+        SharedState.SessionAdapter.Update(SharedState.SessionDataSet, "Register")
+        MsgBox("Thank you for registering " & AppSettings.SettingText01 & "." & vbCrLf & "The registration takes effect when you re-start " & AppSettings.SettingText01 & ".")
+    End Sub
+
 End Class

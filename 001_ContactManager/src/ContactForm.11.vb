@@ -48,17 +48,17 @@ Partial Public Class ContactForm
 
 		For index = 1 To SharedState.FormDataSet.Tables("CityTown").Rows.Count
 			SecondaryComboBox.Items.Add(SharedState.FormDataSet.Tables("CityTown").Rows(index - 1)("CityTown"))
-			ComboBox13.Items.Add(SharedState.FormDataSet.Tables("CityTown").Rows(index - 1)("CityTown"))
+			cboOptionsPreferencesCityTown.Items.Add(SharedState.FormDataSet.Tables("CityTown").Rows(index - 1)("CityTown"))
 		Next
 
 		For index = 1 To SharedState.ViewDataSet.Tables("ProvinceState").Rows.Count
 			MainComboBox.Items.Add(SharedState.ViewDataSet.Tables("ProvinceState").Rows(index - 1)("ProvinceState"))
-			ComboBox12.Items.Add(SharedState.ViewDataSet.Tables("ProvinceState").Rows(index - 1)("ProvinceState"))
+			cboOptionsPreferencesProvinceState.Items.Add(SharedState.ViewDataSet.Tables("ProvinceState").Rows(index - 1)("ProvinceState"))
 		Next
 
 		For index = 1 To SharedState.FilterDataSet.Tables("Country").Rows.Count
 			TimeoutBox.Items.Add(SharedState.FilterDataSet.Tables("Country").Rows(index - 1)("Country"))
-			ComboBox11.Items.Add(SharedState.FilterDataSet.Tables("Country").Rows(index - 1)("Country"))
+			cboOptionsPreferencesCountry.Items.Add(SharedState.FilterDataSet.Tables("Country").Rows(index - 1)("Country"))
 		Next
 
 		For index = 1 To SharedState.CategoryDataSet.Tables("AnniversaryTypes").Rows.Count
@@ -66,27 +66,27 @@ Partial Public Class ContactForm
 		Next
 
 		For index = 1 To SharedState.CalendarDataSet.Tables("EyeColors").Rows.Count
-			RecipientComboBox.Items.Add(SharedState.CalendarDataSet.Tables("EyeColors").Rows(index - 1)("EyeColor"))
+			cboProfileEyeColor.Items.Add(SharedState.CalendarDataSet.Tables("EyeColors").Rows(index - 1)("EyeColor"))
 		Next
 
 		For index = 1 To SharedState.AccountDataSet.Tables("HairColors").Rows.Count
-			SubjectComboBox.Items.Add(SharedState.AccountDataSet.Tables("HairColors").Rows(index - 1)("HairColor"))
+			cboProfileHairColor.Items.Add(SharedState.AccountDataSet.Tables("HairColors").Rows(index - 1)("HairColor"))
 		Next
 
 		For index = 1 To SharedState.BillingDataSet.Tables("MajorInterests").Rows.Count
-			EncodingComboBox.Items.Add(SharedState.BillingDataSet.Tables("MajorInterests").Rows(index - 1)("MajorInterest"))
+			cboProfileMajorInterest.Items.Add(SharedState.BillingDataSet.Tables("MajorInterests").Rows(index - 1)("MajorInterest"))
 		Next
 
 		For index = 1 To SharedState.ReminderDataSet.Tables("FavoriteFoods").Rows.Count
-			CharsetComboBox.Items.Add(SharedState.ReminderDataSet.Tables("FavoriteFoods").Rows(index - 1)("FavoriteFood"))
+			cboProfileFavoriteFood.Items.Add(SharedState.ReminderDataSet.Tables("FavoriteFoods").Rows(index - 1)("FavoriteFood"))
 		Next
 
 		For index = 1 To SharedState.ScheduleDataSet.Tables("Education").Rows.Count
-			BodyComboBox.Items.Add(SharedState.ScheduleDataSet.Tables("Education").Rows(index - 1)("Education"))
+			cboProfileEducation.Items.Add(SharedState.ScheduleDataSet.Tables("Education").Rows(index - 1)("Education"))
 		Next
 
 		For index = 1 To SharedState.InvoiceDataSet.Tables("Professions").Rows.Count
-			StatusComboBox.Items.Add(SharedState.InvoiceDataSet.Tables("Professions").Rows(index - 1)("Profession"))
+			cboProfileProfession.Items.Add(SharedState.InvoiceDataSet.Tables("Professions").Rows(index - 1)("Profession"))
 		Next
 
 		For index = 1 To SharedState.ProfileDataSet.Tables("RelationTypes").Rows.Count
@@ -153,7 +153,7 @@ Partial Public Class ContactForm
 		tableStyle.AlternatingBackColor = Color.LightCyan
 		FindRecipientsGrid.TableStyles.Add(tableStyle)
 		FindRecipientsGrid.ReadOnly = True
-		FindRecipientsGrid.FullRowSelect = True
+		FindRecipientsGrid.SelectionEnabled = True
 	End Sub
 
 	Private Sub BuildEmailCcGrid()
@@ -181,7 +181,7 @@ Partial Public Class ContactForm
 		tableStyle.AlternatingBackColor = Color.Ivory
 		CcRecipientsGrid.TableStyles.Add(tableStyle)
 		CcRecipientsGrid.ReadOnly = True
-		CcRecipientsGrid.FullRowSelect = True
+		CcRecipientsGrid.SelectionEnabled = True
 	End Sub
 
 	Private Sub BuildEmailBccGrid()
@@ -209,7 +209,7 @@ Partial Public Class ContactForm
 		tableStyle.AlternatingBackColor = Color.Ivory
 		BccRecipientsGrid.TableStyles.Add(tableStyle)
 		BccRecipientsGrid.ReadOnly = True
-		BccRecipientsGrid.FullRowSelect = True
+		BccRecipientsGrid.SelectionEnabled = True
 	End Sub
 
 	Private Sub BuildContactNotesGrid()
@@ -252,9 +252,9 @@ Partial Public Class ContactForm
 
 		tableStyle.RowHeadersVisible = False
 		tableStyle.AlternatingBackColor = Color.Ivory
-		NotesGrid.TableStyles.Add(tableStyle)
-		NotesGrid.ReadOnly = True
-		NotesGrid.FullRowSelect = True
+		DbGrdContactNotes.TableStyles.Add(tableStyle)
+		DbGrdContactNotes.ReadOnly = True
+		DbGrdContactNotes.SelectionEnabled = True
 	End Sub
 
 	Public Function FilterRecipients(ByVal strFilterFor As String, ByVal strFilterBy As String) As Long
@@ -312,10 +312,10 @@ Partial Public Class ContactForm
 	Private Sub OnMainFormActivated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
 		' A visible detail window is restored and brought to the front whenever this form is
 		' activated.
-		If (SharedWindowRegistry.DetailWindow Is Nothing) = False Then
-			If SharedWindowRegistry.DetailWindow.Visible Then
-				SharedWindowRegistry.DetailWindow.WindowState = System.Windows.Forms.FormWindowState.Normal
-				SharedWindowRegistry.DetailWindow.BringToFront()
+		If (SharedWindowRegistry.ImageZoomWindow Is Nothing) = False Then
+			If SharedWindowRegistry.ImageZoomWindow.Visible Then
+				SharedWindowRegistry.ImageZoomWindow.WindowState = System.Windows.Forms.FormWindowState.Normal
+				SharedWindowRegistry.ImageZoomWindow.BringToFront()
 			End If
 		End If
 		Dim answer As DialogResult
@@ -346,7 +346,7 @@ Partial Public Class ContactForm
 				answer = MessageBox.Show("It is advisable to set your Preferences, would you like to do this now?", AppSettings.SettingText01, MessageBoxButtons.YesNo)
 				If answer = DialogResult.Yes Then
 					MainTabs.SelectedTab = LogTabPage
-					MainTabs2.SelectedTab = TabPage2
+					MainTabs2.SelectedTab = TabPgOptionsPreferences
 					' Returning here leaves the Preferences tabs showing and skips the add-contact
 					' prompt and the browser window.
 					Return
@@ -437,7 +437,7 @@ Partial Public Class ContactForm
 		End If
 	End Sub
 
-	Private Sub OnClockTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClockTimer.Tick
+	Private Sub OnClockTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshTimer2.Tick
 		Me.LabelNinth.Text = Date.Today.ToLongDateString & " - " & Now.ToShortTimeString
 		' While the Register table has no rows, the evaluation check runs on every clock tick.
 		If SharedState.SessionDataSet.Tables("Register").Rows.Count = 0 Then
@@ -484,7 +484,7 @@ Partial Public Class ContactForm
 	End Sub
 
 	'ADD BUTTON CLICK
-	Private Sub OnNewContactClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewContactMenuItem.Click
+	Private Sub OnNewContactClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportMenuItem.Click
 		MainTabs.SelectedTab = GeneralPage
 		ListTabs.SelectedTab = SitesPage
 		NotesTabControl.SelectedTab = HistoryPage
@@ -495,7 +495,7 @@ Partial Public Class ContactForm
 	End Sub
 
 	'ADD MAILING ADDRESS
-	Private Sub OnAddAddressClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddAddressMenuItem.Click
+	Private Sub OnAddAddressClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportMenuItem.Click
 		' A StopTicks value of zero is treated here as no current contact, so no address can be
 		' added.
 		If SharedState.StopTicks = 0 Then
@@ -513,7 +513,7 @@ Partial Public Class ContactForm
 	End Sub
 
 	'PHONE ADD
-	Private Sub OnAddPhoneClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddPhoneMenuItem.Click
+	Private Sub OnAddPhoneClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportMenuItem.Click
 		If SharedState.StopTicks = 0 Then
 			MsgBox("You must Add or select a Contact to add a Phone Number.")
 		Else
@@ -529,7 +529,7 @@ Partial Public Class ContactForm
 	End Sub
 
 	'MENU ITEM > EMAIL ADDRESS ADD CLICK
-	Private Sub OnAddEmailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddEmailMenuItem.Click
+	Private Sub OnAddEmailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintMenuItem2.Click
 		If SharedState.StopTicks = 0 Then
 			MsgBox("You must Add or select a Contact to add an Email Address.")
 		Else

@@ -3,7 +3,7 @@ Partial Public Class ContactForm
 
 #Region "   Menu Options and Header Button Click events"
 
-    Private Sub AddNoteClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddNoteMenuItem.Click
+    Private Sub AddNoteClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPreviewMenuItem.Click
         ' A StopTicks value of 0 is taken to mean no contact is added or selected, so no note page
         ' is opened.
         If SharedState.StopTicks = 0 Then
@@ -19,10 +19,10 @@ Partial Public Class ContactForm
         NotesTabControl.SelectedTab = DetailsTabPage2
         Call StartNewNote(sender, e)
         'Show the First Name textbox
-        ActiveControl = NameTextBox
+        ActiveControl = txtContactNote
     End Sub
 
-    Private Sub OpenNewContactDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles ShowAboutMenuItem.Click
+    Private Sub OpenNewContactDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMainMenuHelpAbout.Click
         Dim oForm As New AboutForm
 
         ' The About form is kept in FifthWindow while it is open. ShowDialog blocks until the user
@@ -31,11 +31,11 @@ Partial Public Class ContactForm
         SharedWindowRegistry.FifthWindow.ShowDialog()
     End Sub
 
-    Private Sub DisableEditing(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckUpdatesMenuItem.Click
+    Private Sub DisableEditing(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMainHelpAboutUpdateProduct.Click
         UpdateChecker.CheckForUpdates(False)
     End Sub
 
-    Private Sub OpenUserManual(ByVal sender As Object, ByVal e As System.EventArgs) Handles UserManualMenuItem.Click
+    Private Sub OpenUserManual(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMainHelpUserManual.Click
         'Show the user manual
 
         Dim strAcrobatStatus As String = Helpers.CheckAcrobatEulaStatus()
@@ -135,7 +135,7 @@ Partial Public Class ContactForm
 
         Helpers.CheckMenuItem(3, 8, RecentMenuItem, SettingsMenuItem)
         MainTabs.SelectedTab = GeneralPage
-        NotesTabControl.SelectedTab = DetailsTab
+        NotesTabControl.SelectedTab = TabPgPicture
     End Sub
 
     Private Sub ShowContactNotesTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolsMenuItem.Click
@@ -154,15 +154,15 @@ Partial Public Class ContactForm
         ActiveControl = CheckOptionFourth
     End Sub
 
-    Private Sub HandleTabChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintMenuItem.Click
+    Private Sub HandleTabChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FindMenuItem.Click
         OnPrintClick(sender, e)
     End Sub
 
-    Private Sub HandleSubTabChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles QuickPrintMenuItem.Click
+    Private Sub HandleSubTabChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReplaceMenuItem.Click
         PrintButtonClick(sender, e)
     End Sub
 
-    Private Sub CheckPrintersAndShowPrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReportsMenuItem.Click
+    Private Sub CheckPrintersAndShowPrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteMenuItem.Click
         ' This is checked before switching pages, so the report page is never opened with no
         ' printer installed.
         If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
@@ -262,7 +262,7 @@ Partial Public Class ContactForm
                 Helpers.CheckMenuItem(3, 8, RecentMenuItem, ExitMenuItem2)
                 Call Helpers.SetHelpContext(3)
                 StatusLine.Text = "Miscellaneous and Personal information about the contact"
-            Case DetailsTab.Name
+            Case TabPgPicture.Name
                 'Image
                 Helpers.CheckMenuItem(3, 8, RecentMenuItem, SettingsMenuItem)
                 Call Helpers.SetHelpContext(5)
@@ -272,7 +272,7 @@ Partial Public Class ContactForm
                 Helpers.CheckMenuItem(3, 8, RecentMenuItem, ToolsMenuItem)
                 StatusLine.Text = "Contact Notes"
                 Call Helpers.SetHelpContext(6)
-                ActiveControl = EmailTextBox
+                ActiveControl = txtContactNotesSearchFor
             Case SecondTabPage.Name
                 'Summary
                 Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewMenuItem)
@@ -286,11 +286,11 @@ Partial Public Class ContactForm
         'The Option tab was selected - show the correct sub-tab
 
         Select Case MainTabs2.SelectedTab.Name
-            Case TabPage2.Name
+            Case TabPgOptionsPreferences.Name
                 StatusLine.Text = "Set / Change Application preferences"
-            Case TabPage1.Name
+            Case TabPgOptionsUserIdentity.Name
                 StatusLine.Text = "Enter information about yourself for Registration and Support purposes"
-            Case TabPage3.Name
+            Case TabPgOptionsUsers.Name
                 Call Helpers.SetHelpContext(10)
                 StatusLine.Text = "Password-Protect " & AppSettings.SettingText01
         End Select

@@ -6,7 +6,7 @@ Partial Public Class ContactForm
     Private Sub LoadSelectedContact( _
         ByVal sender As System.Object, _
         ByVal e As System.EventArgs) _
-    Handles OpenNoteButton.Click
+    Handles ClearButton3.Click
 
         SharedState.StopTicks = NotesGrid2.Item(NotesGrid2.CurrentRowIndex, 1)
         If SharedState.StopTicks > 0 Then SharedState.PauseTicks = SharedState.StopTicks
@@ -27,23 +27,23 @@ Partial Public Class ContactForm
         LoadContactNote(SharedState.ReportLineCount)
 
         If Len(SearchTextBox4.Text) > 0 And ZoomCombo.Text = "Text in Note" Then
-            EmailTextBox.Text = SearchTextBox4.Text
-            NameTextBox.HideSelection = False
-            If Me.FindNextMatch(NameTextBox, Me._searchPosition, EmailTextBox.Text) Then
-                CancelButton.Visible = True
+            txtContactNotesSearchFor.Text = SearchTextBox4.Text
+            txtContactNote.HideSelection = False
+            If Me.FindNextMatch(txtContactNote, Me._searchPosition, txtContactNotesSearchFor.Text) Then
+                BtnContactNotesFindNextInText.Visible = True
             Else
-                CancelButton.Visible = False
+                BtnContactNotesFindNextInText.Visible = False
             End If
         Else
-            CancelButton.Visible = False
-            NameTextBox.HideSelection = True
+            BtnContactNotesFindNextInText.Visible = False
+            txtContactNote.HideSelection = True
         End If
 
         StatusLine.Text = "Contact Loaded"
         MainTabs.SelectedTab = GeneralPage
         ListTabs.SelectedTab = SitesPage
         NotesTabControl.SelectedTab = DetailsTabPage2
-        Me.ActiveControl = EmailTextBox
+        Me.ActiveControl = txtContactNotesSearchFor
 
         StatusLine.Text = "Contact Loaded"
 
@@ -52,7 +52,7 @@ Partial Public Class ContactForm
     Private Sub SearchNoteWithWrap( _
         ByVal sender As System.Object, _
         ByVal e As System.EventArgs) _
-    Handles FindNextButton.Click
+    Handles SearchButton2.Click
 
         ' Find the specified text and select it.
         If Not Me.FindNextMatch(TitleTextBox2, Me._searchPosition, SearchTextBox4.Text) Then
@@ -353,7 +353,7 @@ Partial Public Class ContactForm
     Private Sub OpenNewContact( _
         ByVal sender As System.Object, _
         ByVal e As System.EventArgs) _
-    Handles NewContactButton.Click
+    Handles SearchContactsButton.Click
 
         MainTabs.SelectedTab = GeneralPage
 

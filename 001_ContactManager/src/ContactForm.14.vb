@@ -127,7 +127,7 @@ Partial Public Class ContactForm
         End If
     End Sub
 
-    Private Sub OpenBusinessTab(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenBusinessButton.Click
+    Private Sub OpenBusinessTab(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchBusinessesButton.Click
         Dim a As System.Windows.Forms.Form
         MainTabs.SelectedTab = GeneralPage
         BeginAddContact(sender, e)
@@ -506,7 +506,7 @@ SkipIt1:
         SearchWebPagesGrid.ReadOnly = True
 
 
-        SearchWebPagesGrid.FullRowSelect = True
+        SearchWebPagesGrid.SelectionEnabled = True
 
     End Sub
 End Class

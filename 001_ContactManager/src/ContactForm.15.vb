@@ -107,7 +107,7 @@ Partial Public Class ContactForm
         Catch
             ' RowFilter throws on an expression it cannot parse. The last typed character is
             ' reported as the likely cause, and the previous filter and sort stay in force.
-            StatusLine.Text = "Illegal character(s) in search: '" & Right(SearchTextBox3.Text, 1) & "'"
+            StatusLine.Text = "Illegal character(s) in search: '" & Strings.Right(SearchTextBox3.Text, 1) & "'"
             Exit Sub
         End Try
         ' Keeps the current row but moves the cursor to the column being sorted.
@@ -140,7 +140,7 @@ Partial Public Class ContactForm
                         CatalogDataSet.Tables("WebSites").DefaultView.RowFilter = "IEUrlInternetShortCut Like '*" & Helpers.EscapeSqlLiteral(SearchTextBox3.Text) & "*'"
                 End Select
             Catch
-                StatusLine.Text = "Illegal character(s) in search: '" & Right(SearchTextBox3.Text, 1) & "'"
+                StatusLine.Text = "Illegal character(s) in search: '" & Strings.Right(SearchTextBox3.Text, 1) & "'"
                 Exit Sub
             End Try
         Else
@@ -156,7 +156,7 @@ Partial Public Class ContactForm
     End Sub
 
     Private Sub RemoveSelectedLink(ByVal sender As Object, _
-                                   ByVal e As EventArgs) Handles SearchWebPagesRemoveLink.Click
+                                   ByVal e As EventArgs) Handles mnuContextWebSearchUrlRemove.Click
 
         Dim gleichbedeutend As DialogResult
 
@@ -215,7 +215,7 @@ Partial Public Class ContactForm
     ''' Copies column 3, which holds the web address.
     ''' </summary>
     Private Sub CopyUrlToClipboard(ByVal sender As Object, _
-                                   ByVal e As EventArgs) Handles SearchWebPagesCopyToClipboard.Click
+                                   ByVal e As EventArgs) Handles mnuContextWebSearchUrlCopy.Click
 
         'Put some Data in DataObject 
 

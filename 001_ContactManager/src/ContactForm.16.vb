@@ -66,8 +66,8 @@ Partial Public Class ContactForm
             If (NotesTabControl.TabPages.Contains(AdvancedPage) = False) Then
                 NotesTabControl.TabPages.Add(AdvancedPage)
             End If
-            If (NotesTabControl.TabPages.Contains(DetailsTab) = False) Then
-                NotesTabControl.TabPages.Add(DetailsTab)
+            If (NotesTabControl.TabPages.Contains(TabPgPicture) = False) Then
+                NotesTabControl.TabPages.Add(TabPgPicture)
             End If
             If (NotesTabControl.TabPages.Contains(DetailsTabPage2) = False) Then
                 NotesTabControl.TabPages.Add(DetailsTabPage2)
@@ -263,20 +263,20 @@ Partial Public Class ContactForm
                 Try
                     ' The first note in the grid is loaded. A failure here is ignored, so the rest
                     ' of the contact still loads.
-                    LoadContactNote(NotesGrid(0, 0))
-                    NameTextBox.Enabled = True
+                    LoadContactNote(DbGrdContactNotes(0, 0))
+                    txtContactNote.Enabled = True
                 Catch
                 End Try
             Else
                 ' ShowHeaders is False only while the note boxes are cleared and is True again
                 ' afterwards.
                 SharedState.ShowHeaders = False
-                NameTextBox.Text = ""
-                NoteLabel2.Text = ""
-                NameTextBox.Enabled = False
+                txtContactNote.Text = ""
+                lblContactNotesDateTimeModified.Text = ""
+                txtContactNote.Enabled = False
                 SharedState.ShowHeaders = True
                 CommandButton64.Visible = True
-                SaveButton.Visible = False
+                BtnNotesPrint.Visible = False
                 CommandButton63.Visible = False
             End If
             ShowContactSummary(SharedState.StopTicks)
@@ -291,7 +291,7 @@ Partial Public Class ContactForm
 
             ' The caption "Start Timer" means the call timer is stopped, so False is stored; any
             ' other caption stores True.
-            If (_btnCallTimerStartStop.Text = "Start Timer") Then
+            If (btnCallTimerStartStop.Text = "Start Timer") Then
                 DialogPreferences.SetCallTimerState(_connectionString, False)
             Else
 

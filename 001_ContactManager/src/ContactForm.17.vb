@@ -18,7 +18,7 @@ Partial Public Class ContactForm
       ModeBox.Items.Add(dtrGroup_Rows("ContactSubGroup"))
     Next i
   End Sub
-  Private Sub OnFieldChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DescriptionInput.TextChanged, FolderBox.TextChanged, FolderInput.TextChanged, ModeBox.TextChanged, LanguageBox.TextChanged, contactCityBox.TextChanged, businessNameBox.TextChanged
+  Private Sub OnFieldChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DescriptionInput.TextChanged, FolderBox.TextChanged, FolderInput.TextChanged, ModeBox.TextChanged, LanguageBox.TextChanged, SearchTextBox.TextChanged, FilterTextBox.TextChanged
     ' Programmatic fills are done while the control is disabled, so this early exit keeps them
     ' from marking the form as changed or switching it into edit mode.
     If sender.Enabled = False Then Exit Sub
@@ -32,7 +32,7 @@ Partial Public Class ContactForm
       CloseButton.Visible = True
       AddButton2.Visible = False
       BrowseButton4.Visible = False
-      _btnCallTimerStartStop.Visible = False
+      btnCallTimerStartStop.Visible = False
       ApplyFilterButton.Visible = False
       StatusLine.Text = "Editing Contact"
     ElseIf SharedState.RetryDelay = 1 Then
@@ -63,11 +63,11 @@ Partial Public Class ContactForm
       LoadSubGroupItems(dtrGroupRow("ContactGroup_ID"))
     End If
   End Sub
-  Private Sub ApplyFocusedStyle(ByVal sender As Object, ByVal e As System.EventArgs) Handles DescriptionInput.Enter, FolderBox.Enter, FolderInput.Enter, ModeBox.Enter, LanguageBox.Enter, contactCityBox.Enter, businessNameBox.Enter
+  Private Sub ApplyFocusedStyle(ByVal sender As Object, ByVal e As System.EventArgs) Handles DescriptionInput.Enter, FolderBox.Enter, FolderInput.Enter, ModeBox.Enter, LanguageBox.Enter, SearchTextBox.Enter, FilterTextBox.Enter
     sender.ForeColor = Color.DarkBlue
     sender.BackColor = Color.White
   End Sub
-  Private Sub ApplyDefaultStyle(ByVal sender As Object, ByVal e As System.EventArgs) Handles DescriptionInput.Leave, FolderBox.Leave, FolderInput.Leave, ModeBox.Leave, LanguageBox.Leave, contactCityBox.Leave, businessNameBox.Leave
+  Private Sub ApplyDefaultStyle(ByVal sender As Object, ByVal e As System.EventArgs) Handles DescriptionInput.Leave, FolderBox.Leave, FolderInput.Leave, ModeBox.Leave, LanguageBox.Leave, SearchTextBox.Leave, FilterTextBox.Leave
     sender.ForeColor = AppSettings.DefaultTextColor
     sender.BackColor = AppSettings.DefaultBackgroundColor
   End Sub
@@ -115,7 +115,7 @@ Partial Public Class ContactForm
       ListTabs.TabPages.Remove(LogPage)
       NotesTabControl.TabPages.Remove(ReportPage)
       NotesTabControl.TabPages.Remove(AdvancedPage)
-      NotesTabControl.TabPages.Remove(DetailsTab)
+      NotesTabControl.TabPages.Remove(TabPgPicture)
       NotesTabControl.TabPages.Remove(DetailsTabPage2)
       NotesTabControl.TabPages.Remove(SecondTabPage)
       SharedState.ProgressMax = 0
@@ -151,12 +151,12 @@ Partial Public Class ContactForm
       SharedState.ReportPageCount = 0
       SharedState.ReportLineCount = 0
       ' The box is cleared while disabled, so change handlers that check Enabled ignore it.
-      NameTextBox.Enabled = False
-      NameTextBox.Text = ""
-      NameTextBox.Enabled = True
-      NoteLabel2.Text = ""
-      LogoLabel.Text = ""
-      LogoPictureBox.Image = Nothing
+      txtContactNote.Enabled = False
+      txtContactNote.Text = ""
+      txtContactNote.Enabled = True
+      lblContactNotesDateTimeModified.Text = ""
+      LblContactImageDisplayTitle.Text = ""
+      PicContactImage.Image = Nothing
       ClearContactStatistics()
       LanguageBox.Text = _contactRecord.Reference
       ModeBox.Text = _contactRecord.Category
@@ -213,16 +213,16 @@ Partial Public Class ContactForm
       CommandButton59.Visible = False
       PreviewButton.Visible = False
       BrowseButton2.Visible = False
-      AddButton.Visible = False
+      btnInternetWebAddressSurfTo1.Visible = False
       OkButton.Visible = False
       ResetButton2.Visible = False
       CancelButton3.Visible = False
-      TestButton.Visible = False
-      ClearButton.Visible = False
+      btnContactImageRemove.Visible = False
+      btnContactImageInsert.Visible = False
       DetailButton.Visible = False
-      CancelButton.Visible = False
+      BtnContactNotesFindNextInText.Visible = False
       CommandButton64.Visible = False
-      SaveButton.Visible = False
+      BtnNotesPrint.Visible = False
       CommandButton63.Visible = False
       ExportMenuItem.Enabled = False
       ImportMenuItem.Enabled = False
@@ -318,7 +318,7 @@ Partial Public Class ContactForm
       ListTabs.TabPages.Add(LogPage)
       NotesTabControl.TabPages.Add(ReportPage)
       NotesTabControl.TabPages.Add(AdvancedPage)
-      NotesTabControl.TabPages.Add(DetailsTab)
+      NotesTabControl.TabPages.Add(TabPgPicture)
       NotesTabControl.TabPages.Add(DetailsTabPage2)
       NotesTabControl.TabPages.Add(SecondTabPage)
       ExportMenuItem.Enabled = True
@@ -333,7 +333,7 @@ Partial Public Class ContactForm
       SettingsMenuItem.Enabled = True
       ToolsMenuItem.Enabled = True
       ViewMenuItem.Enabled = True
-      ClearButton.Visible = True
+      btnContactImageInsert.Visible = True
       ' DetailButton is shown only on the Win32NT platform.
       If System.Environment.OSVersion.Platform.ToString = "Win32NT" Then DetailButton.Visible = True
       StatusLine.Text = "New Contact was Added"

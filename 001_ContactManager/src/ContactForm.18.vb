@@ -33,7 +33,7 @@ Partial Public Class ContactForm
         ListTabs.TabPages.Remove(LogPage)
         NotesTabControl.TabPages.Remove(ReportPage)
         NotesTabControl.TabPages.Remove(AdvancedPage)
-        NotesTabControl.TabPages.Remove(DetailsTab)
+        NotesTabControl.TabPages.Remove(TabPgPicture)
         NotesTabControl.TabPages.Remove(DetailsTabPage2)
         NotesTabControl.TabPages.Remove(SecondTabPage)
 
@@ -106,7 +106,7 @@ Partial Public Class ContactForm
 
         PreviewButton.Visible = False
         BrowseButton2.Visible = False
-        AddButton.Visible = False
+        btnInternetWebAddressSurfTo1.Visible = False
         OkButton.Visible = False
         ResetButton2.Visible = False
 
@@ -116,7 +116,7 @@ Partial Public Class ContactForm
         cmd = New OleDbCommand(strSql, SharedState.MainConnection)
         cmd.Parameters.Add("@Contact_ID", OleDbType.Integer).Value = SharedState.StopTicks
         cmd.ExecuteNonQuery()
-        SelectButton.Visible = False
+        CommandButton47.Visible = False
 
         ClearContactStatistics()
         ' This table is keyed by ContactStatistic_ID, taken from TotalCallLength rather than from
@@ -132,19 +132,19 @@ Partial Public Class ContactForm
         cmd = New OleDbCommand(strSql, SharedState.RepairConnection)
         cmd.Parameters.Add("@Contact_ID", OleDbType.Integer).Value = SharedState.StopTicks
         cmd.ExecuteNonQuery()
-        LogoPictureBox.Image = Nothing
+        PicContactImage.Image = Nothing
         NoteLabel3.Text = ""
-        LogoLabel.Text = ""
-        RetryLabel.Text = ""
+        LblContactImageDisplayTitle.Text = ""
+        LblContactImageTitle.Text = ""
 
-        ClearButton.Visible = False
+        btnContactImageInsert.Visible = False
         DetailButton.Visible = False
-        TestButton.Visible = False
+        btnContactImageRemove.Visible = False
 
-        NameTextBox.Enabled = False
-        NameTextBox.Text = ""
-        NameTextBox.Enabled = True
-        NoteLabel2.Text = ""
+        txtContactNote.Enabled = False
+        txtContactNote.Text = ""
+        txtContactNote.Enabled = True
+        lblContactNotesDateTimeModified.Text = ""
 
         strSql = "DELETE * FROM [ContactNotes] WHERE ([Contact_ID] = ?)"
         cmd = New OleDbCommand(strSql, SharedState.MainConnection)
@@ -154,7 +154,7 @@ Partial Public Class ContactForm
         SharedState.CompletedFiles = FillContactNotes(SharedState.StopTicks)
         CommandButton64.Visible = False
         CommandButton65.Visible = False
-        SaveButton.Visible = False
+        BtnNotesPrint.Visible = False
         CommandButton63.Visible = False
 
         TitleNoteTextBox.Text = ""
@@ -373,9 +373,9 @@ Partial Public Class ContactForm
         ' hour and the last two the minutes, so "0930" saves 9 and 30. An hour over 12 forces PM
         ' but is stored unchanged, so "1430" saves hour 14 with the AM flag False.
         If StartDateMaskBox.ClipText <> "" And StartDateMaskBox.Tag Then
-            row.Item("CallBetStartHr") = CDbl(Left(StartDateMaskBox.ClipText, 2))
-            row.Item("CallBetStartMin") = CDbl(Right(StartDateMaskBox.ClipText, 2))
-            If CByte(Left(StartDateMaskBox.ClipText, 2)) > 12 Or EncodingBox.Text = "PM" Then
+            row.Item("CallBetStartHr") = CDbl(Strings.Left(StartDateMaskBox.ClipText, 2))
+            row.Item("CallBetStartMin") = CDbl(Strings.Right(StartDateMaskBox.ClipText, 2))
+            If CByte(Strings.Left(StartDateMaskBox.ClipText, 2)) > 12 Or EncodingBox.Text = "PM" Then
                 EncodingBox.Text = "PM"
                 row.Item("CallBetStartAm") = False
             Else
@@ -385,9 +385,9 @@ Partial Public Class ContactForm
         End If
 
         If EndDateMaskBox.ClipText <> "" And EndDateMaskBox.Tag Then
-            row.Item("CallBetEndHr") = CDbl(Left(EndDateMaskBox.ClipText, 2))
-            row.Item("CallBetEndMin") = CDbl(Right(EndDateMaskBox.ClipText, 2))
-            If CByte(Left(EndDateMaskBox.ClipText, 2)) > 12 Or ProtocolBox.Text = "PM" Then
+            row.Item("CallBetEndHr") = CDbl(Strings.Left(EndDateMaskBox.ClipText, 2))
+            row.Item("CallBetEndMin") = CDbl(Strings.Right(EndDateMaskBox.ClipText, 2))
+            If CByte(Strings.Left(EndDateMaskBox.ClipText, 2)) > 12 Or ProtocolBox.Text = "PM" Then
                 ProtocolBox.Text = "PM"
                 row.Item("CallBetEndAm") = False
             Else

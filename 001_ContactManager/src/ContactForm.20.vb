@@ -252,12 +252,12 @@ Partial Public Class ContactForm
     End Sub
 
     'Expands the tree
-    Private Sub OnExpandAllClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExpandAllButton.Click
+    Private Sub OnExpandAllClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTreeViewContactGroupsExpandAll.Click
         Me.SettingsTree.ExpandAll()
     End Sub
 
     'Collapses the tree
-    Private Sub OnCollapseAllClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CollapseAllButton.Click
+    Private Sub OnCollapseAllClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTreeViewContactGroupsCollapseAll.Click
         Me.SettingsTree.CollapseAll()
     End Sub
 
@@ -545,7 +545,7 @@ Partial Public Class ContactForm
     End Sub
 
     'Copy Contact Summary
-    Private Sub OnCopySummaryClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopySummaryButton.Click
+    Private Sub OnCopySummaryClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnContactSummaryCopyToClipboard.Click
         ' The clipboard receives whatever the summary box shows at that moment, including any
         ' edits made by hand.
         System.Windows.Forms.Clipboard.SetDataObject(Me.TitleNoteTextBox.Text)
@@ -553,7 +553,7 @@ Partial Public Class ContactForm
     End Sub
 
     'Print Contact Summary
-    Private Sub OnPrintClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintSummaryButton.Click
+    Private Sub OnPrintClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnContactSummaryPrint.Click
         ' With no printers installed, this stops with a message before the print dialog is shown.
         If System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
             MsgBox("You need to install at least one printer before you can Print.")

@@ -23,19 +23,19 @@ Partial Public Class ContactForm
             ' "0" & value turns a null field into 0; for example, 42 becomes "042", which converts
             ' to 42.
             SharedState.ColumnCount = 0 & SharedState.SortRow.Item("ContactProfile_ID")
-            FilterTextBox3.Text = "" & SharedState.SortRow.Item("PseudonymNickName")
+            txtProfilePseudonym.Text = "" & SharedState.SortRow.Item("PseudonymNickName")
             PathTextBox.Text = "" & SharedState.SortRow.Item("ContactID")
             ' An unparseable date is ignored and the box is left empty.
-            Try : MaskedDateBox2.CtlText = "" & SharedState.SortRow.Item("DOBInception") : Catch ex As Exception : End Try
+            Try : mskProfileDOBInception.CtlText = "" & SharedState.SortRow.Item("DOBInception") : Catch ex As Exception : End Try
             ' & binds looser than -, so month 3 gives "0" & 2, which is index 2; a null or
             ' out-of-range month is ignored.
             Try : PaperSizeCombo.SelectedIndex = 0 & SharedState.SortRow.Item("AnniversaryMonth") - 1 : PaperSizeCombo.SelectedItem = PaperSizeCombo.SelectedIndex - 1 : Catch ex As Exception : End Try
             ' The day must lie within the control's Minimum and Maximum, or the assignment throws.
             CopiesNumeric.Value = 0 & SharedState.SortRow.Item("AnniversaryDay")
 
-            PriorityComboBox.Text = "" & SharedState.SortRow.Item("Gender")
-            SenderTextBox.Text = "" & SharedState.SortRow.Item("Height")
-            RecipientTextBox.Text = "" & SharedState.SortRow.Item("Weight")
+            cboProfileGender.Text = "" & SharedState.SortRow.Item("Gender")
+            txtProfileHeight.Text = "" & SharedState.SortRow.Item("Height")
+            txtProfileWeight.Text = "" & SharedState.SortRow.Item("Weight")
 
             ' This is lookup table information.
             Dim drAnniversaryTypes As DataRow, drEyeColors As DataRow
@@ -51,32 +51,32 @@ Partial Public Class ContactForm
 
             Try : drEyeColors = SharedState.CalendarDataSet.Tables("EyeColors").Rows.Find(SharedState.SortRow.Item("EyeColor_ID")) : Catch ex As Exception : End Try
             If Not drEyeColors Is Nothing Then
-                SharedState.TotalRecords = drEyeColors("EyeColor_ID") : RecipientComboBox.Text = drEyeColors("EyeColor")
+                SharedState.TotalRecords = drEyeColors("EyeColor_ID") : cboProfileEyeColor.Text = drEyeColors("EyeColor")
             End If
 
             Try : drHairColors = SharedState.AccountDataSet.Tables("HairColors").Rows.Find(SharedState.SortRow.Item("HairColor_ID")) : Catch ex As Exception : End Try
             If Not drHairColors Is Nothing Then
-                SharedState.SkippedRecords = drHairColors("HairColor_ID") : SubjectComboBox.Text = drHairColors("HairColor")
+                SharedState.SkippedRecords = drHairColors("HairColor_ID") : cboProfileHairColor.Text = drHairColors("HairColor")
             End If
 
             Try : drMajorInterests = SharedState.BillingDataSet.Tables("MajorInterests").Rows.Find(SharedState.SortRow.Item("MajorInterest_ID")) : Catch ex As Exception : End Try
             If Not drMajorInterests Is Nothing Then
-                SharedState.ErrorCount = drMajorInterests("MajorInterest_ID") : EncodingComboBox.Text = drMajorInterests("MajorInterest")
+                SharedState.ErrorCount = drMajorInterests("MajorInterest_ID") : cboProfileMajorInterest.Text = drMajorInterests("MajorInterest")
             End If
 
             Try : drFavoriteFoods = SharedState.ReminderDataSet.Tables("FavoriteFoods").Rows.Find(SharedState.SortRow.Item("FavoriteFood_ID")) : Catch ex As Exception : End Try
             If Not drFavoriteFoods Is Nothing Then
-                SharedState.WarningCount = drFavoriteFoods("FavoriteFood_ID") : CharsetComboBox.Text = drFavoriteFoods("FavoriteFood")
+                SharedState.WarningCount = drFavoriteFoods("FavoriteFood_ID") : cboProfileFavoriteFood.Text = drFavoriteFoods("FavoriteFood")
             End If
 
             Try : drEducation = SharedState.ScheduleDataSet.Tables("Education").Rows.Find(SharedState.SortRow.Item("Education_ID")) : Catch ex As Exception : End Try
             If Not drEducation Is Nothing Then
-                SharedState.CallCount = drEducation("Education_ID") : BodyComboBox.Text = drEducation("Education")
+                SharedState.CallCount = drEducation("Education_ID") : cboProfileEducation.Text = drEducation("Education")
             End If
 
             Try : drProfessions = SharedState.InvoiceDataSet.Tables("Professions").Rows.Find(SharedState.SortRow.Item("Profession_ID")) : Catch ex As Exception : End Try
             If Not drProfessions Is Nothing Then
-                SharedState.MaxCallLength = drProfessions("Profession_ID") : StatusComboBox.Text = drProfessions("Profession")
+                SharedState.MaxCallLength = drProfessions("Profession_ID") : cboProfileProfession.Text = drProfessions("Profession")
             End If
 
             Try : drRelationTypes = SharedState.ProfileDataSet.Tables("RelationTypes").Rows.Find(SharedState.SortRow.Item("RelationType_ID")) : Catch ex As Exception : End Try

@@ -6,12 +6,12 @@ Partial Public Class ContactForm
         ' Check the controls to see if we really need to do this
         ' Put this right here so people don't have to scroll as far
         '   Also, Only insert new records into AnniversaryTypes, EyeColors, etc. if there is an actual entry filled in
-        If Not (FilterTextBox3.Tag = False And PathTextBox.Tag = False And MaskedDateBox2.Tag = False And _
+        If Not (txtProfilePseudonym.Tag = False And PathTextBox.Tag = False And mskProfileDOBInception.Tag = False And _
                 PaperSizeCombo.Tag = False And CopiesNumeric.Tag = False And SelectionComboBox48.Tag = False And _
-                PriorityComboBox.Tag = False And _
-                RecipientComboBox.Tag = False And SubjectComboBox.Tag = False And SenderTextBox.Tag = False And _
-                RecipientTextBox.Tag = False And EncodingComboBox.Tag = False And CharsetComboBox.Tag = False And _
-                BodyComboBox.Tag = False And StatusComboBox.Tag = False And ScaleCombo.Tag = False) Then
+                cboProfileGender.Tag = False And _
+                cboProfileEyeColor.Tag = False And cboProfileHairColor.Tag = False And txtProfileHeight.Tag = False And _
+                txtProfileWeight.Tag = False And cboProfileMajorInterest.Tag = False And cboProfileFavoriteFood.Tag = False And _
+                cboProfileEducation.Tag = False And cboProfileProfession.Tag = False And ScaleCombo.Tag = False) Then
 
             Dim Results(0) As DataRow
             Dim DR_AnniversaryType As DataRow ' for AnniversaryTypes
@@ -100,9 +100,9 @@ Partial Public Class ContactForm
                 SharedState.MinCallLength = 0
             End If
             ' EyeColors lookup; the ID lands in TotalRecords and is written to EyeColor_ID.
-            If Len(RecipientComboBox.Text) > 0 And RecipientComboBox.Tag Then
+            If Len(cboProfileEyeColor.Text) > 0 And cboProfileEyeColor.Tag Then
                 ' See if the new EyeColor is already in the database.  If it is, get it's ID
-                Results = SharedState.CalendarDataSet.Tables("EyeColors").Select("EyeColor = '" & Replace(RecipientComboBox.Text, "'", "''") & "'")
+                Results = SharedState.CalendarDataSet.Tables("EyeColors").Select("EyeColor = '" & Replace(cboProfileEyeColor.Text, "'", "''") & "'")
                 If Results.Length > 0 Then
                     DR_EyeColor = Results(0)
                 End If
@@ -115,7 +115,7 @@ Partial Public Class ContactForm
                     DR_EyeColor("UserGroup_ID") = SharedState.BytesTotal
                     DR_EyeColor("DateTimeStamp") = Now()
                     DR_EyeColor("Published") = True
-                    DR_EyeColor("EyeColor") = RecipientComboBox.Text
+                    DR_EyeColor("EyeColor") = cboProfileEyeColor.Text
                     DR_EyeColor("EyeColor_ID") = SharedState.TotalRecords
                     SharedState.CalendarDataSet.Tables("EyeColors").Rows.Add(DR_EyeColor)
                     Try
@@ -123,7 +123,7 @@ Partial Public Class ContactForm
                         SharedState.CalendarAdapter.Update(SharedState.CalendarDataSet, "EyeColors")
                         SharedState.TotalRecords = DR_EyeColor("EyeColor_ID") ' This syntax gets the full value of the autonumber
                         RemoveHandler SharedState.CalendarAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
-                        RecipientComboBox.Items.Add(RecipientComboBox.Text)
+                        cboProfileEyeColor.Items.Add(cboProfileEyeColor.Text)
                     Catch ex As Exception
                         MsgBox(ex.Message)
                     End Try
@@ -133,9 +133,9 @@ Partial Public Class ContactForm
             End If
 
             ' HairColors lookup; the ID lands in SkippedRecords and is written to HairColor_ID.
-            If Len(SubjectComboBox.Text) > 0 And SubjectComboBox.Tag Then
+            If Len(cboProfileHairColor.Text) > 0 And cboProfileHairColor.Tag Then
                 ' See if the new Hair Color is already in the database.  If it is, get it's ID
-                Results = SharedState.AccountDataSet.Tables("HairColors").Select("HairColor = '" & Replace(SubjectComboBox.Text, "'", "''") & "'")
+                Results = SharedState.AccountDataSet.Tables("HairColors").Select("HairColor = '" & Replace(cboProfileHairColor.Text, "'", "''") & "'")
                 If Results.Length > 0 Then
                     DR_HairColor = Results(0)
                 End If
@@ -148,7 +148,7 @@ Partial Public Class ContactForm
                     DR_HairColor("UserGroup_ID") = SharedState.BytesTotal
                     DR_HairColor("DateTimeStamp") = Now()
                     DR_HairColor("Published") = True
-                    DR_HairColor("HairColor") = SubjectComboBox.Text
+                    DR_HairColor("HairColor") = cboProfileHairColor.Text
                     DR_HairColor("HairColor_ID") = SharedState.SkippedRecords
                     SharedState.AccountDataSet.Tables("HairColors").Rows.Add(DR_HairColor)
                     Try
@@ -156,7 +156,7 @@ Partial Public Class ContactForm
                         SharedState.AccountAdapter.Update(SharedState.AccountDataSet, "HairColors")
                         SharedState.SkippedRecords = DR_HairColor("HairColor_ID") ' This syntax gets the full value of the autonumber
                         RemoveHandler SharedState.AccountAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
-                        SubjectComboBox.Items.Add(SubjectComboBox.Text)
+                        cboProfileHairColor.Items.Add(cboProfileHairColor.Text)
                     Catch ex As Exception
                         MsgBox(ex.Message)
                     End Try
@@ -167,9 +167,9 @@ Partial Public Class ContactForm
 
             ' MajorInterests lookup; the ID lands in ErrorCount and is written to
             ' MajorInterest_ID.
-            If Len(EncodingComboBox.Text) > 0 And EncodingComboBox.Tag Then
+            If Len(cboProfileMajorInterest.Text) > 0 And cboProfileMajorInterest.Tag Then
                 ' See if the new MajorInterest is already in the database.  If it is, get it's ID
-                Results = SharedState.BillingDataSet.Tables("MajorInterests").Select("MajorInterest = '" & Replace(EncodingComboBox.Text, "'", "''") & "'")
+                Results = SharedState.BillingDataSet.Tables("MajorInterests").Select("MajorInterest = '" & Replace(cboProfileMajorInterest.Text, "'", "''") & "'")
                 If Results.Length > 0 Then
                     DR_MajorInterest = Results(0)
                 End If
@@ -182,7 +182,7 @@ Partial Public Class ContactForm
                     DR_MajorInterest("UserGroup_ID") = SharedState.BytesTotal
                     DR_MajorInterest("DateTimeStamp") = Now()
                     DR_MajorInterest("Published") = True
-                    DR_MajorInterest("MajorInterest") = EncodingComboBox.Text
+                    DR_MajorInterest("MajorInterest") = cboProfileMajorInterest.Text
                     DR_MajorInterest("MajorInterest_ID") = SharedState.ErrorCount
                     SharedState.BillingDataSet.Tables("MajorInterests").Rows.Add(DR_MajorInterest)
                     Try
@@ -190,7 +190,7 @@ Partial Public Class ContactForm
                         SharedState.BillingAdapter.Update(SharedState.BillingDataSet, "MajorInterests")
                         SharedState.ErrorCount = DR_MajorInterest("MajorInterest_ID") ' This syntax gets the full value of the autonumber
                         RemoveHandler SharedState.BillingAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
-                        EncodingComboBox.Items.Add(EncodingComboBox.Text)
+                        cboProfileMajorInterest.Items.Add(cboProfileMajorInterest.Text)
                     Catch ex As Exception
                         MsgBox(ex.Message)
                     End Try
@@ -201,9 +201,9 @@ Partial Public Class ContactForm
 
             ' FavoriteFoods lookup; the ID lands in WarningCount and is written to
             ' FavoriteFood_ID.
-            If Len(CharsetComboBox.Text) > 0 And CharsetComboBox.Tag Then
+            If Len(cboProfileFavoriteFood.Text) > 0 And cboProfileFavoriteFood.Tag Then
                 ' See if the new FavoriteFood is already in the database.  If it is, get it's ID
-                Results = SharedState.ReminderDataSet.Tables("FavoriteFoods").Select("FavoriteFood = '" & Replace(CharsetComboBox.Text, "'", "''") & "'")
+                Results = SharedState.ReminderDataSet.Tables("FavoriteFoods").Select("FavoriteFood = '" & Replace(cboProfileFavoriteFood.Text, "'", "''") & "'")
                 If Results.Length > 0 Then
                     DR_FavoriteFood = Results(0)
                 End If
@@ -216,7 +216,7 @@ Partial Public Class ContactForm
                     DR_FavoriteFood("UserGroup_ID") = SharedState.BytesTotal
                     DR_FavoriteFood("DateTimeStamp") = Now()
                     DR_FavoriteFood("Published") = True
-                    DR_FavoriteFood("FavoriteFood") = CharsetComboBox.Text
+                    DR_FavoriteFood("FavoriteFood") = cboProfileFavoriteFood.Text
                     DR_FavoriteFood("FavoriteFood_ID") = SharedState.WarningCount
                     SharedState.ReminderDataSet.Tables("FavoriteFoods").Rows.Add(DR_FavoriteFood)
                     Try
@@ -224,7 +224,7 @@ Partial Public Class ContactForm
                         SharedState.ReminderAdapter.Update(SharedState.ReminderDataSet, "FavoriteFoods")
                         SharedState.WarningCount = DR_FavoriteFood("FavoriteFood_ID") ' This syntax gets the full value of the autonumber
                         RemoveHandler SharedState.ReminderAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
-                        CharsetComboBox.Items.Add(CharsetComboBox.Text)
+                        cboProfileFavoriteFood.Items.Add(cboProfileFavoriteFood.Text)
                     Catch ex As Exception
                         MsgBox(ex.Message)
                     End Try
@@ -234,9 +234,9 @@ Partial Public Class ContactForm
             End If
 
             ' Education lookup; the ID lands in CallCount and is written to Education_ID.
-            If Len(BodyComboBox.Text) > 0 And BodyComboBox.Tag Then
+            If Len(cboProfileEducation.Text) > 0 And cboProfileEducation.Tag Then
                 ' See if the new Education is already in the database.  If it is, get it's ID
-                Results = SharedState.ScheduleDataSet.Tables("Education").Select("Education = '" & Replace(BodyComboBox.Text, "'", "''") & "'")
+                Results = SharedState.ScheduleDataSet.Tables("Education").Select("Education = '" & Replace(cboProfileEducation.Text, "'", "''") & "'")
                 If Results.Length > 0 Then
                     DR_Education = Results(0)
                 End If
@@ -249,14 +249,14 @@ Partial Public Class ContactForm
                     DR_Education("UserGroup_ID") = SharedState.BytesTotal
                     DR_Education("DateTimeStamp") = Now()
                     DR_Education("Published") = True
-                    DR_Education("Education") = BodyComboBox.Text
+                    DR_Education("Education") = cboProfileEducation.Text
                     SharedState.ScheduleDataSet.Tables("Education").Rows.Add(DR_Education)
                     Try
                         AddHandler SharedState.ScheduleAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         SharedState.ScheduleAdapter.Update(SharedState.ScheduleDataSet, "Education")
                         SharedState.CallCount = DR_Education("Education_ID") ' This syntax gets the full value of the autonumber
                         RemoveHandler SharedState.ScheduleAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
-                        BodyComboBox.Items.Add(BodyComboBox.Text)
+                        cboProfileEducation.Items.Add(cboProfileEducation.Text)
                     Catch ex As Exception
                         MsgBox(ex.Message)
                     End Try
@@ -266,9 +266,9 @@ Partial Public Class ContactForm
             End If
 
             ' Professions lookup; the ID lands in MaxCallLength and is written to Profession_ID.
-            If Len(StatusComboBox.Text) > 0 And StatusComboBox.Tag Then
+            If Len(cboProfileProfession.Text) > 0 And cboProfileProfession.Tag Then
                 ' See if the new Profession is already in the database.  If it is, get it's ID
-                Results = SharedState.InvoiceDataSet.Tables("Professions").Select("Profession = '" & Replace(StatusComboBox.Text, "'", "''") & "'")
+                Results = SharedState.InvoiceDataSet.Tables("Professions").Select("Profession = '" & Replace(cboProfileProfession.Text, "'", "''") & "'")
                 If Results.Length > 0 Then
                     DR_Profession = Results(0)
                 End If
@@ -281,14 +281,14 @@ Partial Public Class ContactForm
                     DR_Profession("UserGroup_ID") = SharedState.BytesTotal
                     DR_Profession("DateTimeStamp") = Now()
                     DR_Profession("Published") = True
-                    DR_Profession("Profession") = StatusComboBox.Text
+                    DR_Profession("Profession") = cboProfileProfession.Text
                     SharedState.InvoiceDataSet.Tables("Professions").Rows.Add(DR_Profession)
                     Try
                         AddHandler SharedState.InvoiceAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         SharedState.InvoiceAdapter.Update(SharedState.InvoiceDataSet, "Professions")
                         SharedState.MaxCallLength = DR_Profession("Profession_ID") ' This syntax gets the full value of the autonumber
                         RemoveHandler SharedState.InvoiceAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
-                        StatusComboBox.Items.Add(StatusComboBox.Text)
+                        cboProfileProfession.Items.Add(cboProfileProfession.Text)
                     Catch ex As Exception
                         MsgBox(ex.Message)
                     End Try
@@ -323,17 +323,17 @@ Partial Public Class ContactForm
             End If
             ' Each column is written only when its control's Tag is set, so untouched columns keep
             ' their stored values on update.
-            If FilterTextBox3.Tag = True Then
-                DR_Profile("PseudonymNickName") = FilterTextBox3.Text
+            If txtProfilePseudonym.Tag = True Then
+                DR_Profile("PseudonymNickName") = txtProfilePseudonym.Text
             End If
             If PathTextBox.Tag = True Then
                 DR_Profile("ContactID") = PathTextBox.Text
             End If
-            If MaskedDateBox2.Tag = True Then
+            If mskProfileDOBInception.Tag = True Then
                 Try
                     ' A text that cannot be stored as a date raises here. The message is shown and
                     ' the save goes on with DOBInception unchanged.
-                    DR_Profile("DOBInception") = MaskedDateBox2.CtlText
+                    DR_Profile("DOBInception") = mskProfileDOBInception.CtlText
                 Catch ex As Exception
                     MsgBox("The Date of Birth / Inception date is not a valid date")
                 End Try
@@ -383,32 +383,32 @@ Partial Public Class ContactForm
                 DR_Profile("AnniversaryType_ID") = SharedState.PageNumber
             End If
 
-            If PriorityComboBox.Tag = True Then
-                DR_Profile("Gender") = PriorityComboBox.Text
+            If cboProfileGender.Tag = True Then
+                DR_Profile("Gender") = cboProfileGender.Text
             End If
-            If RecipientComboBox.Tag = True Then
+            If cboProfileEyeColor.Tag = True Then
                 DR_Profile("EyeColor_ID") = SharedState.TotalRecords
             End If
-            If SubjectComboBox.Tag = True Then
+            If cboProfileHairColor.Tag = True Then
                 DR_Profile("HairColor_ID") = SharedState.SkippedRecords
             End If
-            If SenderTextBox.Tag = True Then
-                DR_Profile("Height") = SenderTextBox.Text
+            If txtProfileHeight.Tag = True Then
+                DR_Profile("Height") = txtProfileHeight.Text
             End If
 
-            If RecipientTextBox.Tag = True Then
-                DR_Profile("Weight") = RecipientTextBox.Text
+            If txtProfileWeight.Tag = True Then
+                DR_Profile("Weight") = txtProfileWeight.Text
             End If
-            If EncodingComboBox.Tag = True Then
+            If cboProfileMajorInterest.Tag = True Then
                 DR_Profile("MajorInterest_ID") = SharedState.ErrorCount
             End If
-            If CharsetComboBox.Tag = True Then
+            If cboProfileFavoriteFood.Tag = True Then
                 DR_Profile("FavoriteFood_ID") = SharedState.WarningCount
             End If
-            If BodyComboBox.Tag = True Then
+            If cboProfileEducation.Tag = True Then
                 DR_Profile("Education_ID") = SharedState.CallCount
             End If
-            If StatusComboBox.Tag = True Then
+            If cboProfileProfession.Tag = True Then
                 DR_Profile("Profession_ID") = SharedState.MaxCallLength
             End If
             If ScaleCombo.Tag = True Then
@@ -468,21 +468,21 @@ Partial Public Class ContactForm
 
             ' Clearing every Tag makes the next call skip the whole save unless a control is
             ' changed again.
-            FilterTextBox3.Tag = False
+            txtProfilePseudonym.Tag = False
             PathTextBox.Tag = False
-            MaskedDateBox2.Tag = False
+            mskProfileDOBInception.Tag = False
             PaperSizeCombo.Tag = False
             CopiesNumeric.Tag = False
             SelectionComboBox48.Tag = False
-            PriorityComboBox.Tag = False
-            RecipientComboBox.Tag = False
-            SubjectComboBox.Tag = False
-            SenderTextBox.Tag = False
-            RecipientTextBox.Tag = False
-            EncodingComboBox.Tag = False
-            CharsetComboBox.Tag = False
-            BodyComboBox.Tag = False
-            StatusComboBox.Tag = False
+            cboProfileGender.Tag = False
+            cboProfileEyeColor.Tag = False
+            cboProfileHairColor.Tag = False
+            txtProfileHeight.Tag = False
+            txtProfileWeight.Tag = False
+            cboProfileMajorInterest.Tag = False
+            cboProfileFavoriteFood.Tag = False
+            cboProfileEducation.Tag = False
+            cboProfileProfession.Tag = False
             ScaleCombo.Tag = False
 
         End If

@@ -28,7 +28,7 @@ Partial Public Class ContactForm
             MsgBox("Update Failed:" & vbNewLine & excpt.Message)
         End Try
     End Sub
-    Private Sub MarkControlChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.TextChanged, PathTextBox.TextChanged, SenderTextBox.TextChanged, RecipientTextBox.TextChanged, RecipientComboBox.TextChanged, SubjectComboBox.TextChanged, BodyComboBox.TextChanged, EncodingComboBox.TextChanged, CharsetComboBox.TextChanged, PriorityComboBox.TextChanged, FilterTextBox3.TextChanged, MaskedDateBox2.Change, StatusComboBox.TextChanged, CopiesNumeric.TextChanged, CopiesNumeric.ValueChanged, PaperSizeCombo.TextChanged, ScaleCombo.TextChanged
+    Private Sub MarkControlChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.TextChanged, PathTextBox.TextChanged, txtProfileHeight.TextChanged, txtProfileWeight.TextChanged, cboProfileEyeColor.TextChanged, cboProfileHairColor.TextChanged, cboProfileEducation.TextChanged, cboProfileMajorInterest.TextChanged, cboProfileFavoriteFood.TextChanged, cboProfileGender.TextChanged, txtProfilePseudonym.TextChanged, mskProfileDOBInception.Change, cboProfileProfession.TextChanged, CopiesNumeric.TextChanged, CopiesNumeric.ValueChanged, PaperSizeCombo.TextChanged, ScaleCombo.TextChanged
         ' Programmatic fills happen while controls are disabled; only user typing in an enabled
         ' control starts editing.
         If Not sender.Enabled Then Exit Sub
@@ -53,11 +53,11 @@ Partial Public Class ContactForm
         ' Tag True marks this control as changed since the last save.
         sender.Tag = True
     End Sub
-    Private Sub HighlightControlOnEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.Enter, PathTextBox.Enter, SenderTextBox.Enter, RecipientTextBox.Enter, RecipientComboBox.Enter, SubjectComboBox.Enter, BodyComboBox.Enter, EncodingComboBox.Enter, CharsetComboBox.Enter, PriorityComboBox.Enter, FilterTextBox3.Enter, MaskedDateBox2.Enter, StatusComboBox.Enter, CopiesNumeric.Enter, PaperSizeCombo.Enter, ScaleCombo.Enter
+    Private Sub HighlightControlOnEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.Enter, PathTextBox.Enter, txtProfileHeight.Enter, txtProfileWeight.Enter, cboProfileEyeColor.Enter, cboProfileHairColor.Enter, cboProfileEducation.Enter, cboProfileMajorInterest.Enter, cboProfileFavoriteFood.Enter, cboProfileGender.Enter, txtProfilePseudonym.Enter, mskProfileDOBInception.Enter, cboProfileProfession.Enter, CopiesNumeric.Enter, PaperSizeCombo.Enter, ScaleCombo.Enter
         sender.ForeColor = Color.DarkBlue
         sender.BackColor = Color.White
     End Sub
-    Private Sub RestoreControlColorsOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.Leave, PathTextBox.Leave, SenderTextBox.Leave, RecipientTextBox.Leave, RecipientComboBox.Leave, SubjectComboBox.Leave, BodyComboBox.Leave, EncodingComboBox.Leave, CharsetComboBox.Leave, PriorityComboBox.Leave, FilterTextBox3.Leave, MaskedDateBox2.Leave, StatusComboBox.Leave, CopiesNumeric.Leave, PaperSizeCombo.Leave, ScaleCombo.Leave
+    Private Sub RestoreControlColorsOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.Leave, PathTextBox.Leave, txtProfileHeight.Leave, txtProfileWeight.Leave, cboProfileEyeColor.Leave, cboProfileHairColor.Leave, cboProfileEducation.Leave, cboProfileMajorInterest.Leave, cboProfileFavoriteFood.Leave, cboProfileGender.Leave, txtProfilePseudonym.Leave, mskProfileDOBInception.Leave, cboProfileProfession.Leave, CopiesNumeric.Leave, PaperSizeCombo.Leave, ScaleCombo.Leave
         sender.ForeColor = AppSettings.DefaultTextColor
         sender.BackColor = AppSettings.DefaultBackgroundColor
     End Sub
@@ -103,7 +103,7 @@ Partial Public Class ContactForm
         Me.ActiveControl = StatusLine
     End Sub
 
-    Private Sub GenerateContactNumber(ByVal sender As Object, ByVal e As System.EventArgs) Handles GenerateNumberButton.Click
+    Private Sub GenerateContactNumber(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnProfileAutoContactID.Click
         Dim varLastContactID As Long
         ' Prefixing "0" turns a null LastContactID into "0", and Option Strict Off converts the
         ' text to Long, so a stored 41 reads as "041" and becomes 41, and null becomes 0.
@@ -125,73 +125,73 @@ Partial Public Class ContactForm
     End Sub
     Private Sub DisableContactControls()
         ' Disable Web Contact Statistic Controls
-        FilterTextBox3.Enabled = False
+        txtProfilePseudonym.Enabled = False
         PathTextBox.Enabled = False
-        MaskedDateBox2.Enabled = False
+        mskProfileDOBInception.Enabled = False
         PaperSizeCombo.Enabled = False
         CopiesNumeric.Enabled = False
         SelectionComboBox48.Enabled = False
-        PriorityComboBox.Enabled = False
-        RecipientComboBox.Enabled = False
-        SubjectComboBox.Enabled = False
-        SenderTextBox.Enabled = False
-        RecipientTextBox.Enabled = False
-        EncodingComboBox.Enabled = False
-        CharsetComboBox.Enabled = False
-        BodyComboBox.Enabled = False
-        StatusComboBox.Enabled = False
+        cboProfileGender.Enabled = False
+        cboProfileEyeColor.Enabled = False
+        cboProfileHairColor.Enabled = False
+        txtProfileHeight.Enabled = False
+        txtProfileWeight.Enabled = False
+        cboProfileMajorInterest.Enabled = False
+        cboProfileFavoriteFood.Enabled = False
+        cboProfileEducation.Enabled = False
+        cboProfileProfession.Enabled = False
         ScaleCombo.Enabled = False
     End Sub
 
     Private Sub EnableContactControls()
         ' Enable Web Contact Statistic Controls
-        FilterTextBox3.Enabled = True
+        txtProfilePseudonym.Enabled = True
         PathTextBox.Enabled = True
-        MaskedDateBox2.Enabled = True
+        mskProfileDOBInception.Enabled = True
         PaperSizeCombo.Enabled = True
         CopiesNumeric.Enabled = True
         SelectionComboBox48.Enabled = True
-        PriorityComboBox.Enabled = True
-        RecipientComboBox.Enabled = True
-        SubjectComboBox.Enabled = True
-        SenderTextBox.Enabled = True
-        RecipientTextBox.Enabled = True
-        EncodingComboBox.Enabled = True
-        CharsetComboBox.Enabled = True
-        BodyComboBox.Enabled = True
-        StatusComboBox.Enabled = True
+        cboProfileGender.Enabled = True
+        cboProfileEyeColor.Enabled = True
+        cboProfileHairColor.Enabled = True
+        txtProfileHeight.Enabled = True
+        txtProfileWeight.Enabled = True
+        cboProfileMajorInterest.Enabled = True
+        cboProfileFavoriteFood.Enabled = True
+        cboProfileEducation.Enabled = True
+        cboProfileProfession.Enabled = True
         ScaleCombo.Enabled = True
     End Sub
 
     Private Sub ClearContactControls()
         ' Initialise Web Contact Statistic Controls
-        FilterTextBox3.Text = ""
+        txtProfilePseudonym.Text = ""
         PathTextBox.Text = ""
         ' The empty mask pattern stands for a blank date.
-        MaskedDateBox2.CtlText = "__/__/____"
+        mskProfileDOBInception.CtlText = "__/__/____"
         PaperSizeCombo.Text = ""
         CopiesNumeric.Value = 0
         SelectionComboBox48.Text = ""
-        PriorityComboBox.Text = ""
-        RecipientComboBox.Text = ""
-        SubjectComboBox.Text = ""
-        SenderTextBox.Text = ""
-        RecipientTextBox.Text = ""
-        EncodingComboBox.Text = ""
-        CharsetComboBox.Text = ""
-        BodyComboBox.Text = ""
-        StatusComboBox.Text = ""
+        cboProfileGender.Text = ""
+        cboProfileEyeColor.Text = ""
+        cboProfileHairColor.Text = ""
+        txtProfileHeight.Text = ""
+        txtProfileWeight.Text = ""
+        cboProfileMajorInterest.Text = ""
+        cboProfileFavoriteFood.Text = ""
+        cboProfileEducation.Text = ""
+        cboProfileProfession.Text = ""
         ScaleCombo.Text = ""
         ' Selection is cleared after the text so no list item stays selected.
         PaperSizeCombo.SelectedIndex = -1
         SelectionComboBox48.SelectedIndex = -1
-        PriorityComboBox.SelectedIndex = -1
-        RecipientComboBox.SelectedIndex = -1
-        SubjectComboBox.SelectedIndex = -1
-        EncodingComboBox.SelectedIndex = -1
-        CharsetComboBox.SelectedIndex = -1
-        BodyComboBox.SelectedIndex = -1
-        StatusComboBox.SelectedIndex = -1
+        cboProfileGender.SelectedIndex = -1
+        cboProfileEyeColor.SelectedIndex = -1
+        cboProfileHairColor.SelectedIndex = -1
+        cboProfileMajorInterest.SelectedIndex = -1
+        cboProfileFavoriteFood.SelectedIndex = -1
+        cboProfileEducation.SelectedIndex = -1
+        cboProfileProfession.SelectedIndex = -1
         ScaleCombo.SelectedIndex = -1
     End Sub
     Private Function LoadContactStatistics(ByVal lngContactStatistic_ID As Long, ByVal booSkipAccessCntUpdate As Boolean) As Boolean
@@ -203,21 +203,21 @@ Partial Public Class ContactForm
             SharedState.PaymentRow = SharedState.PaymentDataSet.Tables("ContactStatistics").Rows.Find(lngContactStatistic_ID)
             If Not (SharedState.PaymentRow Is Nothing) Then
                 If Not (SharedState.PaymentRow.Item("DateAdded") Is DBNull.Value) Then
-                    DomainLabel.Text = CType(SharedState.PaymentRow.Item("DateAdded"), Date).ToLongDateString
+                    lblStatisticsDateAddedDisplay.Text = CType(SharedState.PaymentRow.Item("DateAdded"), Date).ToLongDateString
                 Else
-                    DomainLabel.Text = ""
+                    lblStatisticsDateAddedDisplay.Text = ""
                 End If
                 ' The labels are filled before the access stamp below is written, so they show the
                 ' previous access and not this one.
                 If Not (SharedState.PaymentRow.Item("DateLastAccessed") Is DBNull.Value) Then
-                    UserLabel.Text = CType(SharedState.PaymentRow.Item("DateLastAccessed"), Date).ToLongDateString
+                    lblStatisticsLastDateAccessedDisplay.Text = CType(SharedState.PaymentRow.Item("DateLastAccessed"), Date).ToLongDateString
                 Else
-                    UserLabel.Text = "Never"
+                    lblStatisticsLastDateAccessedDisplay.Text = "Never"
                 End If
                 If Not (SharedState.PaymentRow.Item("DateLastModified") Is DBNull.Value) Then
-                    FilterLabel2.Text = CType(SharedState.PaymentRow.Item("DateLastModified"), Date).ToLongDateString
+                    lblStatisticsLastDateModifiedDisplay.Text = CType(SharedState.PaymentRow.Item("DateLastModified"), Date).ToLongDateString
                 Else
-                    FilterLabel2.Text = "Never"
+                    lblStatisticsLastDateModifiedDisplay.Text = "Never"
                 End If
                 ' Callers pass True after their own saves, so saving is not counted as a view.
                 If booSkipAccessCntUpdate = False Then
@@ -232,16 +232,16 @@ Partial Public Class ContactForm
                             .Item("DateLastAccessed") = Now
                             .EndEdit()
                             SharedState.PaymentAdapter.Update(SharedState.PaymentDataSet, "ContactStatistics")
-                            ServerLabel.Text = intAccessCnt
+                            lblStatisticsTimesAccessedDisplay.Text = intAccessCnt
                         End If
                     End With
                 End If
                 LoadContactStatistics = True
             Else
-                DomainLabel.Text = ""
-                UserLabel.Text = ""
-                FilterLabel2.Text = ""
-                ServerLabel.Text = ""
+                lblStatisticsDateAddedDisplay.Text = ""
+                lblStatisticsLastDateAccessedDisplay.Text = ""
+                lblStatisticsLastDateModifiedDisplay.Text = ""
+                lblStatisticsTimesAccessedDisplay.Text = ""
                 LoadContactStatistics = False
             End If
         Else
@@ -304,10 +304,10 @@ Partial Public Class ContactForm
     End Sub
     Private Sub ClearContactStatistics()
         ' Purpose : Clear Web Contact Statistic control
-        DomainLabel.Text = ""
-        UserLabel.Text = ""
-        FilterLabel2.Text = ""
-        ServerLabel.Text = ""
+        lblStatisticsDateAddedDisplay.Text = ""
+        lblStatisticsLastDateAccessedDisplay.Text = ""
+        lblStatisticsLastDateModifiedDisplay.Text = ""
+        lblStatisticsTimesAccessedDisplay.Text = ""
     End Sub
     Private Function LoadEmailAddress(ByVal lngEmailAddress_ID As Long) As Boolean
         ' Purpose : Load Email Address Record
@@ -472,24 +472,24 @@ SkipAddingInfoID:
         End If
         sender.Tag = True
     End Sub
-    Private Sub OnEmailGridMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles AddressGrid.MouseDown
+    Private Sub OnEmailGridMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DbGrdEmailAddresses.MouseDown
         Dim tCI As DataGrid.HitTestInfo
         Dim tPT As Point
         Dim tDGC As DataGridCell
 
         tPT = New Point(e.X, e.Y)
-        tCI = AddressGrid.HitTest(tPT)
+        tCI = DbGrdEmailAddresses.HitTest(tPT)
 
         ' DataSource is expected to expose Rows, as a DataTable does. An empty grid has no row to
         ' select.
-        If AddressGrid.DataSource.Rows.Count = 0 Then Exit Sub
+        If DbGrdEmailAddresses.DataSource.Rows.Count = 0 Then Exit Sub
 
         ' Clicks on headers or resize borders do not change the loaded address; a row header click
         ' only moves the current cell.
         Select Case tCI.Type
             Case DataGrid.HitTestType.RowHeader
-                AddressGrid.CurrentCell = New DataGridCell(tCI.Row, 0)
-                AddressGrid.Focus()
+                DbGrdEmailAddresses.CurrentCell = New DataGridCell(tCI.Row, 0)
+                DbGrdEmailAddresses.Focus()
                 Exit Sub
             Case DataGrid.HitTestType.ColumnHeader
                 ' The click occurred on a column header
@@ -497,18 +497,18 @@ SkipAddingInfoID:
             Case DataGrid.HitTestType.ColumnResize
                 Exit Sub
             Case Else
-                AddressGrid.CurrentCell = New DataGridCell(tCI.Row, 0)
+                DbGrdEmailAddresses.CurrentCell = New DataGridCell(tCI.Row, 0)
         End Select
         ' The previous selection is kept in LastRepairTicks before it is overwritten.
         If SharedState.LastRestoreTicks > 0 Then
             SharedState.LastRepairTicks = SharedState.LastRestoreTicks
         End If
         ' Column 0 holds EmailAddress_ID, which is used as the lookup key.
-        SharedState.LastRestoreTicks = AddressGrid.Item(AddressGrid.CurrentRowIndex, 0)
+        SharedState.LastRestoreTicks = DbGrdEmailAddresses.Item(DbGrdEmailAddresses.CurrentRowIndex, 0)
         LoadEmailAddress(SharedState.LastRestoreTicks)
     End Sub
-    Protected Sub DbGrdEmailAddresses_Scroll(ByVal sender As Object, ByVal e As EventArgs) Handles AddressGrid.Scroll
-        AddressGrid.Focus()
+    Protected Sub DbGrdEmailAddresses_Scroll(ByVal sender As Object, ByVal e As EventArgs) Handles DbGrdEmailAddresses.Scroll
+        DbGrdEmailAddresses.Focus()
     End Sub
     Private Sub HighlightEmailControlOnEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles SearchTextBox2.Enter, ComboThird.Enter
         sender.ForeColor = Color.DarkBlue

@@ -94,8 +94,8 @@ Partial Public Class ContactForm
         ' AccessLevel and IsHidden are both reset here, so later Save or Cancel clicks find
         ' neither an add nor an edit under way.
         SharedState.AccessLevel = 0
-        AddressGrid.Focus()
-        AddressGrid.CurrentCell = New DataGridCell(0, 0)
+        DbGrdEmailAddresses.Focus()
+        DbGrdEmailAddresses.CurrentCell = New DataGridCell(0, 0)
     End Sub
     Private Sub OnCancelClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton56.Click
 
@@ -141,7 +141,7 @@ Partial Public Class ContactForm
             End If
 
         End If
-        AddressGrid.Focus()
+        DbGrdEmailAddresses.Focus()
 
     End Sub
     Private Sub OnRemoveClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton59.Click
@@ -285,8 +285,8 @@ Partial Public Class ContactForm
         End If
 
         StatusLine.Text = "Removed Email Address: " + TheEmailAddress
-        AddressGrid.Focus()
-        AddressGrid.CurrentCell = New DataGridCell(0, 0)
+        DbGrdEmailAddresses.Focus()
+        DbGrdEmailAddresses.CurrentCell = New DataGridCell(0, 0)
 
 
 
@@ -459,14 +459,14 @@ Partial Public Class ContactForm
         TableStyleEmailAddress.RowHeadersVisible = False
         TableStyleEmailAddress.AlternatingBackColor = Color.LightCyan
         ' Add the table style to the grid.
-        AddressGrid.TableStyles.Add(TableStyleEmailAddress)
+        DbGrdEmailAddresses.TableStyles.Add(TableStyleEmailAddress)
 
         ' The grid only displays and selects rows; addresses are changed through the edit fields,
         ' not in the grid.
-        Me.AddressGrid.ReadOnly = True
+        Me.DbGrdEmailAddresses.ReadOnly = True
 
 
-        Me.AddressGrid.SelectionEnabled = True
+        Me.DbGrdEmailAddresses.SelectionEnabled = True
     End Sub
     Public Function LoadEmailAddresses(ByVal lngContact_ID As Long) As Long
 
@@ -502,7 +502,7 @@ Partial Public Class ContactForm
 
         End If
 
-        AddressGrid.DataSource = EmailAddressData.Tables("EmailAddress") 'Show Email Addresses
+        DbGrdEmailAddresses.DataSource = EmailAddressData.Tables("EmailAddress") 'Show Email Addresses
         EmailAddressData.Tables("EmailAddress").DefaultView.Sort = "EmailAddress"
 
         'And return the count
@@ -563,16 +563,16 @@ Partial Public Class ContactForm
         Dim WebAddrRow As DataRow
         WebAddrRow = SharedState.DebitDataSet.Tables("WebAddress").Rows.Find(SharedState.ReportRow("WebAddress1_ID"))
         If Not WebAddrRow Is Nothing Then
-            HostTextBox.Text = "" & WebAddrRow("WebAddress")
+            txtInternetWebAddress1.Text = "" & WebAddrRow("WebAddress")
 
-            If Len(HostTextBox.Text) > 0 Then
-                AddButton.Visible = True
+            If Len(txtInternetWebAddress1.Text) > 0 Then
+                btnInternetWebAddressSurfTo1.Visible = True
             Else
-                AddButton.Visible = False
+                btnInternetWebAddressSurfTo1.Visible = False
             End If
 
         Else
-            AddButton.Visible = False
+            btnInternetWebAddressSurfTo1.Visible = False
         End If
         WebAddrRow = Nothing
 

@@ -11,7 +11,7 @@ Partial Public Class ContactForm
         If Me.StartDateMask.Tag = False And _
             Me.HeaderTextBox.Tag = False And _
             Me.FilterTextBox4.Tag = False And _
-            Me.HostTextBox.Tag = False And _
+            Me.txtInternetWebAddress1.Tag = False And _
             Me.MarginTextBox.Tag = False And _
             Me.TextFirst.Tag = False And _
             Me.EndDateMask.Tag = False And _
@@ -145,7 +145,7 @@ Partial Public Class ContactForm
             ' HostTextBox is the first web address (WebAddress1_ID via SessionTicks) and
             ' MarginTextBox the second (WebAddress2_ID via ReportOffset); both use the WebAddress
             ' table and the same SortDirection flag, which is reset to 0 between them.
-            If Me.HostTextBox.Tag Then
+            If Me.txtInternetWebAddress1.Tag Then
                 ' Validate Existing WebAddress Record.
                 myWebAddressRow = SharedState.DebitDataSet.Tables("WebAddress").Rows.Find(SharedState.SessionTicks)
                 If myWebAddressRow Is Nothing Then
@@ -164,12 +164,12 @@ Partial Public Class ContactForm
                 End If
 
                 ' Scroll Back To The Start Of The Address.
-                Me.HostTextBox.SelectionStart = 0
-                Me.HostTextBox.ScrollToCaret()
+                Me.txtInternetWebAddress1.SelectionStart = 0
+                Me.txtInternetWebAddress1.ScrollToCaret()
 
                 ' Update WebAddress Data Into the Detaset.
-                If Me.HostTextBox.Tag Then
-                    myWebAddressRow("WebAddress") = Me.HostTextBox.Text
+                If Me.txtInternetWebAddress1.Tag Then
+                    myWebAddressRow("WebAddress") = Me.txtInternetWebAddress1.Text
                 End If
                 If SharedState.SortDirection = 1 Then
                     ' Add WebAddress Data Into Dataset.
@@ -343,7 +343,7 @@ Partial Public Class ContactForm
         Me.StartDateMask.Tag = False
         Me.HeaderTextBox.Tag = False
         Me.FilterTextBox4.Tag = False
-        Me.HostTextBox.Tag = False
+        Me.txtInternetWebAddress1.Tag = False
         Me.MarginTextBox.Tag = False
         Me.TextFirst.Tag = False
         Me.EndDateMask.Tag = False
@@ -351,7 +351,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub OnFieldChanged2(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles HostTextBox.TextChanged, MarginTextBox.TextChanged, HeaderTextBox.TextChanged, StartDateMask.Change, EndDateMask.Change, FilterTextBox4.TextChanged, ComboSecond.TextChanged, TextFirst.TextChanged
+    Private Sub OnFieldChanged2(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles txtInternetWebAddress1.TextChanged, MarginTextBox.TextChanged, HeaderTextBox.TextChanged, StartDateMask.Change, EndDateMask.Change, FilterTextBox4.TextChanged, ComboSecond.TextChanged, TextFirst.TextChanged
         ' Avoid When The Form Is In Construction Period.
         If Sender.Enabled = False Then
             Return
@@ -383,12 +383,12 @@ Partial Public Class ContactForm
         Sender.Tag = True
 
         ' Activate The WebBrower Button If There is data in the WebAddress.
-        If Sender.Name = Me.HostTextBox.Name Then
+        If Sender.Name = Me.txtInternetWebAddress1.Name Then
             ' The button that opens the first address is shown only while there is text to open.
-            If Len(Me.HostTextBox.Text) > 0 Then
-                Me.AddButton.Visible = True
+            If Len(Me.txtInternetWebAddress1.Text) > 0 Then
+                Me.btnInternetWebAddressSurfTo1.Visible = True
             Else
-                Me.AddButton.Visible = False
+                Me.btnInternetWebAddressSurfTo1.Visible = False
             End If
         End If
         If Sender.Name = Me.MarginTextBox.Name Then
@@ -402,21 +402,21 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub OnFieldEnter(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles HostTextBox.Enter, MarginTextBox.Enter, HeaderTextBox.Enter, StartDateMask.Enter, EndDateMask.Enter, FilterTextBox4.Enter, ComboSecond.Enter, TextFirst.Enter
+    Private Sub OnFieldEnter(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles txtInternetWebAddress1.Enter, MarginTextBox.Enter, HeaderTextBox.Enter, StartDateMask.Enter, EndDateMask.Enter, FilterTextBox4.Enter, ComboSecond.Enter, TextFirst.Enter
         ' Mark The Color of the Current Control.
         Sender.ForeColor = Color.DarkBlue
         Sender.BackColor = Color.White
     End Sub
 
-    Private Sub OnFieldLeave(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles HostTextBox.Leave, MarginTextBox.Leave, HeaderTextBox.Leave, StartDateMask.Leave, EndDateMask.Leave, FilterTextBox4.Leave, ComboSecond.Leave, TextFirst.Leave
+    Private Sub OnFieldLeave(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles txtInternetWebAddress1.Leave, MarginTextBox.Leave, HeaderTextBox.Leave, StartDateMask.Leave, EndDateMask.Leave, FilterTextBox4.Leave, ComboSecond.Leave, TextFirst.Leave
         ' UnMark The Color of the Current Control.
         Sender.ForeColor = AppSettings.DefaultTextColor
         Sender.BackColor = AppSettings.DefaultBackgroundColor
     End Sub
 
-    Private Sub OpenFirstWebAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddButton.Click
+    Private Sub OpenFirstWebAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInternetWebAddressSurfTo1.Click
         ' The text is handed to the shell, which opens a URL in the default browser.
-        System.Diagnostics.Process.Start(Me.HostTextBox.Text)
+        System.Diagnostics.Process.Start(Me.txtInternetWebAddress1.Text)
         Me.StatusLine.Text = "Web-Site Loaded"
     End Sub
 
@@ -425,7 +425,7 @@ Partial Public Class ContactForm
         Me.StatusLine.Text = "Web-Site Loaded"
     End Sub
 
-    Private Sub ShowUnderDevelopmentMessage1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IPAddressBrowse.Click
+    Private Sub ShowUnderDevelopmentMessage1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInternetIPAddressPing.Click
         MsgBox("This feature still under Development.")
     End Sub
 
@@ -501,7 +501,7 @@ Partial Public Class ContactForm
         Me.StartDateMask.Enabled = False
         Me.HeaderTextBox.Enabled = False
         Me.FilterTextBox4.Enabled = False
-        Me.HostTextBox.Enabled = False
+        Me.txtInternetWebAddress1.Enabled = False
         Me.MarginTextBox.Enabled = False
         Me.TextFirst.Enabled = False
         Me.EndDateMask.Enabled = False
@@ -513,7 +513,7 @@ Partial Public Class ContactForm
         Me.StartDateMask.Enabled = True
         Me.HeaderTextBox.Enabled = True
         Me.FilterTextBox4.Enabled = True
-        Me.HostTextBox.Enabled = True
+        Me.txtInternetWebAddress1.Enabled = True
         Me.MarginTextBox.Enabled = True
         Me.TextFirst.Enabled = True
         Me.EndDateMask.Enabled = True
@@ -525,7 +525,7 @@ Partial Public Class ContactForm
         Me.StartDateMask.CtlText = "_________"
         Me.HeaderTextBox.Text = ""
         Me.FilterTextBox4.Text = ""
-        Me.HostTextBox.Text = ""
+        Me.txtInternetWebAddress1.Text = ""
         Me.MarginTextBox.Text = ""
         Me.TextFirst.Text = ""
         Me.EndDateMask.CtlText = "_____"

@@ -5,34 +5,34 @@ Partial Public Class ContactForm
     Inherits System.Windows.Forms.Form
 
 #Region "BrowseImageClick"
-    Private Sub BrowseImageClick(ByVal sender As Object, ByVal e As EventArgs) Handles ClearButton.Click
+    Private Sub BrowseImageClick(ByVal sender As Object, ByVal e As EventArgs) Handles btnContactImageInsert.Click
         ' Display the OpenFileDialog when the user presses the Select Contact Image button.
 
-        ImportFileDialog.RestoreDirectory = True
-        ImportFileDialog.ShowDialog()
-        If ImportFileDialog.FileName.Length > 0 Then
+        OpenFileDialogGraphics.RestoreDirectory = True
+        OpenFileDialogGraphics.ShowDialog()
+        If OpenFileDialogGraphics.FileName.Length > 0 Then
             Dim pathfname As String
-            pathfname = ImportFileDialog.FileName
+            pathfname = OpenFileDialogGraphics.FileName
             ' ImportPath holds the folder and ExportPath the file name. Later code rejoins them as
             ' ImportPath & "\" & ExportPath.
             SharedState.ImportPath = Helpers.GetDirectoryFromPath(pathfname, True)
             SharedState.ExportPath = Helpers.GetFileNameFromPath(pathfname, True)
 
-            LogoLabel.Text = SharedState.ExportPath
-            LogoPictureBox.SizeMode = PictureBoxSizeMode.CenterImage
-            LogoPictureBox.Image = Helpers.CreateThumbnail(Image.FromFile(pathfname), LogoPictureBox.Width, LogoPictureBox.Height, True)
+            LblContactImageDisplayTitle.Text = SharedState.ExportPath
+            PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
+            PicContactImage.Image = Helpers.CreateThumbnail(Image.FromFile(pathfname), PicContactImage.Width, PicContactImage.Height, True)
 
-            RetryLabel.Visible = True
-            TimeoutTextBox.Visible = True
-            RememberPasswordCheckBox.Visible = True
-            ResetButton.Visible = True
-            BrowseButton.Visible = True
-            ClearButton.Visible = False
-            TestButton.Visible = False
+            LblContactImageTitle.Visible = True
+            txtContactImageTitle.Visible = True
+            chkContactImageStoreThumbNail.Visible = True
+            BtnContactImageSave.Visible = True
+            BtnContactImageCancel.Visible = True
+            btnContactImageInsert.Visible = False
+            btnContactImageRemove.Visible = False
             ButtonFifth.Visible = False
             ' The title box starts empty for a file, so after the save the label falls back to the
             ' file name.
-            TimeoutTextBox.Text = ""
+            txtContactImageTitle.Text = ""
             DetailButton.Visible = False
 
         End If
@@ -55,13 +55,13 @@ Partial Public Class ContactForm
             ' Yes it is a Bitmap or Tiff graphic, so paste the graphic into the Form.
             apicture = data1.GetData(DataFormats.Bitmap)
             _clipboardImage = apicture
-            LogoLabel.Text = "Windows ClipBoard"
-            LogoPictureBox.SizeMode = PictureBoxSizeMode.CenterImage
-            LogoPictureBox.Image = Helpers.CreateThumbnail(apicture, LogoPictureBox.Width, LogoPictureBox.Height, True)
+            LblContactImageDisplayTitle.Text = "Windows ClipBoard"
+            PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
+            PicContactImage.Image = Helpers.CreateThumbnail(apicture, PicContactImage.Width, PicContactImage.Height, True)
 
-            RetryLabel.Visible = True
-            TimeoutTextBox.Visible = True
-            RememberPasswordCheckBox.Visible = True
+            LblContactImageTitle.Visible = True
+            txtContactImageTitle.Visible = True
+            chkContactImageStoreThumbNail.Visible = True
 
             ' The name box is shown only for clipboard images, since they have no file name of
             ' their own.
@@ -69,17 +69,17 @@ Partial Public Class ContactForm
             DetailTextBox.Visible = True
             NoteCaptionLabel.Visible = True
 
-            ResetButton.Visible = True
-            BrowseButton.Visible = True
+            BtnContactImageSave.Visible = True
+            BtnContactImageCancel.Visible = True
 
-            ClearButton.Visible = False
+            btnContactImageInsert.Visible = False
             DetailButton.Visible = False
 
             CancelButton3.Visible = False
-            TestButton.Visible = False
+            btnContactImageRemove.Visible = False
             ButtonFifth.Visible = False
             ButtonSeventh.Visible = False
-            TimeoutTextBox.Text = "Windows ClipBoard"
+            txtContactImageTitle.Text = "Windows ClipBoard"
             ' IsVisible = True marks the clipboard as the source. SaveImageClick then writes a JPG
             ' first. It is cleared at the end of a save and on cancel.
             SharedState.IsVisible = True
@@ -96,7 +96,7 @@ Partial Public Class ContactForm
     ''' contact, then sets the contact's ImageGraphic_ID to 0. The image file on disk is left in
     ''' place.
     ''' </summary>
-    Private Sub RemoveContactImageClick(ByVal sender As Object, ByVal e As EventArgs) Handles TestButton.Click
+    Private Sub RemoveContactImageClick(ByVal sender As Object, ByVal e As EventArgs) Handles btnContactImageRemove.Click
 
         Dim arows() As DataRow
         Dim rowthum, rowimg, rowZoomImageSize As DataRow
@@ -109,7 +109,7 @@ Partial Public Class ContactForm
 
         ' Remove the reference to the Contact Image.
 
-        LogoPictureBox.Image = Nothing
+        PicContactImage.Image = Nothing
 
         If SharedState.ReportPageCount > 0 Then
             rowimg = SharedState.FeeDataSet.Tables("ImageGraphics").Rows.Find(SharedState.ReportPageCount)
@@ -174,23 +174,23 @@ Partial Public Class ContactForm
             End If
         End If
 
-        LogoLabel.Text = "No image yet selected"
+        LblContactImageDisplayTitle.Text = "No image yet selected"
 
-        ClearButton.Visible = True
+        btnContactImageInsert.Visible = True
         ' The paste button is offered only when the platform reports Win32NT.
         If Environment.OSVersion.Platform.ToString = "Win32NT" Then
             DetailButton.Visible = True
         End If
 
         CancelButton3.Visible = False
-        TestButton.Visible = False
+        btnContactImageRemove.Visible = False
         ButtonFifth.Visible = False
         ButtonSeventh.Visible = False
 
     End Sub
 #End Region
 #Region "SaveImageClick"
-    Private Sub SaveImageClick(ByVal sender As Object, ByVal e As EventArgs) Handles ResetButton.Click
+    Private Sub SaveImageClick(ByVal sender As Object, ByVal e As EventArgs) Handles BtnContactImageSave.Click
         ' Save Contact Image information.
 
         Dim rowimg, rowthum As DataRow
@@ -245,7 +245,7 @@ Partial Public Class ContactForm
             End If
         End If
         ' Prefixing "" turns a Nothing Text into an empty string.
-        rowimg("ImageTitle") = "" & TimeoutTextBox.Text
+        rowimg("ImageTitle") = "" & txtContactImageTitle.Text
         rowimg("PathName") = SharedState.ImportPath
         rowimg("FileName") = SharedState.ExportPath
         rowimg("Contact_ID") = SharedState.StopTicks
@@ -277,7 +277,7 @@ Partial Public Class ContactForm
         End If
 
         ' A thumbnail row is written only when this option is checked.
-        If RememberPasswordCheckBox.CheckState = CheckState.Checked Then
+        If chkContactImageStoreThumbNail.CheckState = CheckState.Checked Then
             Dim arows() As DataRow
             arows = SharedState.SettingsDataSet.Tables("ContactThumbnails").Select("Contact_ID = '" & SharedState.StopTicks & "'")
             If arows.Length > 0 Then
@@ -355,42 +355,42 @@ Partial Public Class ContactForm
             End If
         End If
 
-        RetryLabel.Visible = False
-        TimeoutTextBox.Visible = False
-        RememberPasswordCheckBox.Visible = False
-        AutoConnectCheckBox.Visible = False
+        LblContactImageTitle.Visible = False
+        txtContactImageTitle.Visible = False
+        chkContactImageStoreThumbNail.Visible = False
+        chkContactImagePreviewThumbNail.Visible = False
 
         ' The checked state is still valid after the box is hidden above. It must be read before
         ' it is cleared further down.
-        If AutoConnectCheckBox.CheckState = CheckState.Checked Then
+        If chkContactImagePreviewThumbNail.CheckState = CheckState.Checked Then
 
             If SharedState.IsVisible = False Then
-                LogoPictureBox.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), LogoPictureBox.Width, LogoPictureBox.Height, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), PicContactImage.Width, PicContactImage.Height, True)
             Else
-                LogoPictureBox.Image = Helpers.CreateThumbnail(_clipboardImage, LogoPictureBox.Width, LogoPictureBox.Height, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(_clipboardImage, PicContactImage.Width, PicContactImage.Height, True)
             End If
         End If
-        RememberPasswordCheckBox.Checked = False
-        AutoConnectCheckBox.Checked = False
+        chkContactImageStoreThumbNail.Checked = False
+        chkContactImagePreviewThumbNail.Checked = False
 
         NoteLabel3.Visible = False
         DetailTextBox.Visible = False
         NoteCaptionLabel.Visible = False
 
         CancelButton3.Visible = True
-        TestButton.Visible = True
+        btnContactImageRemove.Visible = True
         ButtonFifth.Visible = True
         ButtonSeventh.Visible = True
 
-        ResetButton.Visible = False
-        BrowseButton.Visible = False
-        ClearButton.Visible = False
+        BtnContactImageSave.Visible = False
+        BtnContactImageCancel.Visible = False
+        btnContactImageInsert.Visible = False
         DetailButton.Visible = False
 
-        If TimeoutTextBox.Text.Length = 0 Then
-            LogoLabel.Text = SharedState.ExportPath
+        If txtContactImageTitle.Text.Length = 0 Then
+            LblContactImageDisplayTitle.Text = SharedState.ExportPath
         Else
-            LogoLabel.Text = TimeoutTextBox.Text
+            LblContactImageDisplayTitle.Text = txtContactImageTitle.Text
         End If
 
         SaveContactStatistics()
@@ -411,33 +411,33 @@ Partial Public Class ContactForm
     ''' A stored image is reloaded when one exists. Otherwise the form returns to the empty state
     ''' with browse and paste offered.
     ''' </summary>
-    Private Sub CancelEditClick(ByVal sender As Object, ByVal e As EventArgs) Handles BrowseButton.Click
+    Private Sub CancelEditClick(ByVal sender As Object, ByVal e As EventArgs) Handles BtnContactImageCancel.Click
 
-        RetryLabel.Visible = False
-        TimeoutTextBox.Visible = False
-        RememberPasswordCheckBox.Visible = False
-        AutoConnectCheckBox.Visible = False
+        LblContactImageTitle.Visible = False
+        txtContactImageTitle.Visible = False
+        chkContactImageStoreThumbNail.Visible = False
+        chkContactImagePreviewThumbNail.Visible = False
 
         NoteLabel3.Visible = False
         DetailTextBox.Visible = False
         NoteCaptionLabel.Visible = False
 
-        RememberPasswordCheckBox.Checked = False
-        AutoConnectCheckBox.Checked = False
+        chkContactImageStoreThumbNail.Checked = False
+        chkContactImagePreviewThumbNail.Checked = False
 
         If SharedState.ReportPageCount > 0 Then
             LoadContactImage(SharedState.ReportPageCount)
         Else
-            LogoLabel.Text = "No image yet selected"
-            LogoPictureBox.Image = Nothing
-            ClearButton.Visible = True
+            LblContactImageDisplayTitle.Text = "No image yet selected"
+            PicContactImage.Image = Nothing
+            btnContactImageInsert.Visible = True
             If Environment.OSVersion.Platform.ToString = "Win32NT" Then
                 DetailButton.Visible = True
             End If
 
         End If
-        ResetButton.Visible = False
-        BrowseButton.Visible = False
+        BtnContactImageSave.Visible = False
+        BtnContactImageCancel.Visible = False
 
         SharedState.IsVisible = False ' Ensure that this is turned off.
 
@@ -447,24 +447,24 @@ Partial Public Class ContactForm
 #Region "CopyImageClick"
     Private Sub CopyImageClick(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonSeventh.Click
         ' This copies the image as displayed in the picture box, not the source file.
-        Clipboard.SetDataObject(LogoPictureBox.Image)
+        Clipboard.SetDataObject(PicContactImage.Image)
         StatusLine.Text = "The Contact Image was copied to the Windows ClipBoard."
     End Sub
 #End Region
 #Region "SizeModeChanged"
-    Private Sub SizeModeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ProtocolComboBox.SelectedIndexChanged
+    Private Sub SizeModeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboContactImageSizeAdjust.SelectedIndexChanged
         ' While ShowTotals is False a load is in progress. Combo text other than the three listed
         ' leaves the mode unchanged.
         If SharedState.ShowTotals = False Then Exit Sub
-        Select Case ProtocolComboBox.Text
+        Select Case cboContactImageSizeAdjust.Text
             Case "Normal"
-                LogoPictureBox.SizeMode = PictureBoxSizeMode.Normal
+                PicContactImage.SizeMode = PictureBoxSizeMode.Normal
 
             Case "Stretch"
-                LogoPictureBox.SizeMode = PictureBoxSizeMode.StretchImage
+                PicContactImage.SizeMode = PictureBoxSizeMode.StretchImage
 
             Case "Center"
-                LogoPictureBox.SizeMode = PictureBoxSizeMode.CenterImage
+                PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
 
         End Select
     End Sub
@@ -484,52 +484,52 @@ Partial Public Class ContactForm
             SharedState.ImportPath = SharedState.FeeRow("PathName")
             SharedState.ExportPath = SharedState.FeeRow("FileName")
 
-            LogoLabel.Text = SharedState.FeeRow("ImageTitle") & " (" & SharedState.ExportPath & ")"
+            LblContactImageDisplayTitle.Text = SharedState.FeeRow("ImageTitle") & " (" & SharedState.ExportPath & ")"
 
             Dim i45 As Image
             Try
-                LogoPictureBox.SizeMode = PictureBoxSizeMode.CenterImage
+                PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
                 i45 = Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath)
-                LogoPictureBox.Image = Helpers.CreateThumbnail(i45, LogoPictureBox.Width, LogoPictureBox.Height, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(i45, PicContactImage.Width, PicContactImage.Height, True)
                 CancelButton3.Visible = True
                 ReplaceMenuItem.Enabled = True
-                TestButton.Visible = True
+                btnContactImageRemove.Visible = True
                 ButtonFifth.Visible = True
                 ButtonSeventh.Visible = True
 
-                ClearButton.Visible = False
+                btnContactImageInsert.Visible = False
                 DetailButton.Visible = False
 
             Catch
                 Try
                     i45 = Image.FromFile(AppSettings.SettingText28 & "\" & SharedState.ExportPath)
-                    LogoPictureBox.Image = Helpers.CreateThumbnail(i45, LogoPictureBox.Width, LogoPictureBox.Height, True)
-                    LogoPictureBox.SizeMode = PictureBoxSizeMode.CenterImage
+                    PicContactImage.Image = Helpers.CreateThumbnail(i45, PicContactImage.Width, PicContactImage.Height, True)
+                    PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
                     CancelButton3.Visible = True
-                    TestButton.Visible = True
+                    btnContactImageRemove.Visible = True
                     ButtonFifth.Visible = True
                     ButtonSeventh.Visible = True
-                    ClearButton.Visible = False
+                    btnContactImageInsert.Visible = False
                     DetailButton.Visible = False
                 Catch
                     ' The remove button stays visible so a reference to a missing file can still
                     ' be removed.
-                    LogoLabel.Text = "Can't load Image from File"
+                    LblContactImageDisplayTitle.Text = "Can't load Image from File"
                     CancelButton3.Visible = False
-                    TestButton.Visible = True
+                    btnContactImageRemove.Visible = True
                     ButtonSeventh.Visible = False
                 End Try
             End Try
         Else
-            LogoPictureBox.Image = Nothing
-            LogoLabel.Text = "No image yet selected"
+            PicContactImage.Image = Nothing
+            LblContactImageDisplayTitle.Text = "No image yet selected"
             CancelButton3.Visible = False
             ReplaceMenuItem.Enabled = False
-            TestButton.Visible = False
+            btnContactImageRemove.Visible = False
             ButtonFifth.Visible = False
             ButtonSeventh.Visible = False
 
-            ClearButton.Visible = True
+            btnContactImageInsert.Visible = True
             If Environment.OSVersion.Platform.ToString = "Win32NT" Then
                 DetailButton.Visible = True
             End If
@@ -543,18 +543,18 @@ Partial Public Class ContactForm
     ''' The preview option is offered only while thumbnail saving is checked. Unchecking it also
     ''' unchecks the preview and redraws at full box size.
     ''' </summary>
-    Private Sub ImageCheckChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RememberPasswordCheckBox.CheckedChanged
-        If RememberPasswordCheckBox.CheckState = CheckState.Checked Then
-            AutoConnectCheckBox.Visible = True
-        ElseIf RememberPasswordCheckBox.CheckState = CheckState.Unchecked Then
-            AutoConnectCheckBox.Visible = False
-            AutoConnectCheckBox.CheckState = CheckState.Unchecked
+    Private Sub ImageCheckChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkContactImageStoreThumbNail.CheckedChanged
+        If chkContactImageStoreThumbNail.CheckState = CheckState.Checked Then
+            chkContactImagePreviewThumbNail.Visible = True
+        ElseIf chkContactImageStoreThumbNail.CheckState = CheckState.Unchecked Then
+            chkContactImagePreviewThumbNail.Visible = False
+            chkContactImagePreviewThumbNail.CheckState = CheckState.Unchecked
 
-            LogoPictureBox.SizeMode = PictureBoxSizeMode.CenterImage
+            PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
             If SharedState.IsVisible = False Then
-                LogoPictureBox.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), LogoPictureBox.Width, LogoPictureBox.Height, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), PicContactImage.Width, PicContactImage.Height, True)
             Else
-                LogoPictureBox.Image = Helpers.CreateThumbnail(_clipboardImage, LogoPictureBox.Width, LogoPictureBox.Height, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(_clipboardImage, PicContactImage.Width, PicContactImage.Height, True)
             End If
         End If
     End Sub
@@ -564,23 +564,23 @@ Partial Public Class ContactForm
     ''' <summary>
     ''' The checked preview uses 64x48, the same size as the stored thumbnail.
     ''' </summary>
-    Private Sub ThumbnailCheckChanged(ByVal sender As Object, ByVal e As EventArgs) Handles AutoConnectCheckBox.CheckedChanged
-        If AutoConnectCheckBox.CheckState = CheckState.Checked Then
-            LogoPictureBox.SizeMode = PictureBoxSizeMode.CenterImage
+    Private Sub ThumbnailCheckChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkContactImagePreviewThumbNail.CheckedChanged
+        If chkContactImagePreviewThumbNail.CheckState = CheckState.Checked Then
+            PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
             If SharedState.IsVisible = False Then
-                LogoPictureBox.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), 64, 48, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), 64, 48, True)
 
             Else
-                LogoPictureBox.Image = Helpers.CreateThumbnail(_clipboardImage, 64, 48, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(_clipboardImage, 64, 48, True)
             End If
 
-        ElseIf AutoConnectCheckBox.CheckState = CheckState.Unchecked Then
+        ElseIf chkContactImagePreviewThumbNail.CheckState = CheckState.Unchecked Then
 
-            LogoPictureBox.SizeMode = PictureBoxSizeMode.CenterImage
+            PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
             If SharedState.IsVisible = False Then
-                LogoPictureBox.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), LogoPictureBox.Width, LogoPictureBox.Height, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), PicContactImage.Width, PicContactImage.Height, True)
             Else
-                LogoPictureBox.Image = Helpers.CreateThumbnail(_clipboardImage, LogoPictureBox.Width, LogoPictureBox.Height, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(_clipboardImage, PicContactImage.Width, PicContactImage.Height, True)
             End If
 
         End If
@@ -592,9 +592,9 @@ Partial Public Class ContactForm
     ''' The Checked state goes in as the last CreateThumbnail argument, where the other calls pass
     ''' True.
     ''' </summary>
-    Private Sub ThumbnailPreviewClick(ByVal sender As Object, ByVal e As EventArgs) Handles UseSslCheckBox.CheckedChanged
+    Private Sub ThumbnailPreviewClick(ByVal sender As Object, ByVal e As EventArgs) Handles ChkContactImagePreserveAspectRatio.CheckedChanged
 
-        LogoPictureBox.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), 64, 48, UseSslCheckBox.Checked)
+        PicContactImage.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), 64, 48, ChkContactImagePreserveAspectRatio.Checked)
 
     End Sub
 #End Region

@@ -10,7 +10,7 @@ Imports System.Data.OleDb, System.Data.OleDb.OleDbDataReader, System.Data.OleDb.
 Partial Public Class ContactForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub PrintButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPictureMenuItem.Click
+    Private Sub PrintButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton3.Click
 
         ' Stops before any dialog opens when no printer is installed.
         If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
@@ -51,11 +51,11 @@ Partial Public Class ContactForm
         Dim rectText As System.Drawing.RectangleF = New RectangleF(e.PageBounds.Left + 40, e.PageBounds.Top + 70, 400, 20)
         e.Graphics.DrawString(DescriptionInput.Text & " " & FolderInput.Text, font10, (System.Drawing.Brushes.Black), rectText)
         rectText = New RectangleF(e.PageBounds.Left + 40, e.PageBounds.Top + 90, 400, 20)
-        e.Graphics.DrawString(LogoLabel.Text, font10, (System.Drawing.Brushes.Black), rectText)
+        e.Graphics.DrawString(LblContactImageDisplayTitle.Text, font10, (System.Drawing.Brushes.Black), rectText)
 
         ' Print Contact picture
         Dim x = 40, y = 115
-        Dim objPB As PictureBox = LogoPictureBox
+        Dim objPB As PictureBox = PicContactImage
         ' LogoPictureBox must hold an image. The clone is made transparent so the picture on
         ' screen keeps its colours.
         Dim imgStart As Bitmap = objPB.Image.Clone
@@ -66,10 +66,10 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub OnPlaceholderClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureMenuItem.Click
+    Private Sub OnPlaceholderClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton3.Click
     End Sub
 
-    Private Sub ShowPictureForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomPictureMenuItem.Click
+    Private Sub ShowPictureForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFifth.Click
         ' Each click opens a new window and replaces the stored reference.
         SharedWindowRegistry.ImageZoomWindow = New ImageZoomForm
         SharedWindowRegistry.ImageZoomWindow.Show()
@@ -83,7 +83,7 @@ Partial Public Class ContactForm
         CopyImageClick(sender, New System.EventArgs)
     End Sub
 
-    Private Sub UpdateClipboardButtons(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureContextMenu.Popup
+    Private Sub UpdateClipboardButtons(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContextMenuMain.Popup
 
         Dim objData As IDataObject
         objData = Clipboard.GetDataObject
@@ -97,7 +97,7 @@ Partial Public Class ContactForm
         End If
 
         ' MenuItemFourth (CopyImageClick) is enabled only when there is a picture.
-        If Not LogoPictureBox.Image Is Nothing Then
+        If Not PicContactImage.Image Is Nothing Then
             MenuItemFourth.Enabled = True
         Else
             MenuItemFourth.Enabled = False
@@ -120,23 +120,23 @@ Partial Public Class ContactForm
 
             ' A DBNull note fails the String conversion and lands in Catch, leaving an empty box.
             Try
-                NameTextBox.Text = CType(SharedState.ChargeRow("ContactNote"), String)
-                SaveButton.Visible = True
+                txtContactNote.Text = CType(SharedState.ChargeRow("ContactNote"), String)
+                BtnNotesPrint.Visible = True
                 CommandButton63.Visible = True
             Catch
-                NameTextBox.Text = ""
-                NoteLabel2.Text = ""
+                txtContactNote.Text = ""
+                lblContactNotesDateTimeModified.Text = ""
             End Try
 
             If Not SharedState.ChargeRow("DateTimeModified") Is DBNull.Value Then
                 ' "hh" is a 12-hour clock with no AM/PM marker.
-                NoteLabel2.Text = "Modified: " _
+                lblContactNotesDateTimeModified.Text = "Modified: " _
                     & Strings.Format(SharedState.ChargeRow("DateTimeModified"), "MMM dd, yyyy") _
                     & ", " & Strings.Format(SharedState.ChargeRow("DateTimeModified"), "hh:mm")
-                NoteLabel2.Visible = True
+                lblContactNotesDateTimeModified.Visible = True
             Else
-                NoteLabel2.Text = ""
-                NoteLabel2.Visible = False
+                lblContactNotesDateTimeModified.Text = ""
+                lblContactNotesDateTimeModified.Visible = False
             End If
 
             ' Restart search
@@ -170,7 +170,7 @@ Partial Public Class ContactForm
             MsgBox(ex.ToString)
         End Try
 
-        NotesGrid.DataSource = NoteData.Tables("ContactNotes")
+        DbGrdContactNotes.DataSource = NoteData.Tables("ContactNotes")
 
         ' The key lets Rows.Find and UpdateRowFromArray locate notes by ID.
         Dim pk1(0) As DataColumn
@@ -181,7 +181,7 @@ Partial Public Class ContactForm
 
     End Function
 
-    Private Sub BeginEditNote(ByVal sender As Object, ByVal e As EventArgs) Handles NameTextBox.TextChanged
+    Private Sub BeginEditNote(ByVal sender As Object, ByVal e As EventArgs) Handles txtContactNote.TextChanged
 
         If SharedState.ShowHeaders = False Then Exit Sub
         ' DeleteContactNote disables the box while clearing it, so that clear doesn't start an
@@ -190,11 +190,11 @@ Partial Public Class ContactForm
 
         CommandButton64.Visible = False
 
-        SaveButton.Visible = False
+        BtnNotesPrint.Visible = False
         CommandButton63.Visible = False
         CommandButton66.Visible = True
         CommandButton65.Visible = True
-        NameTextBox.BackColor = System.Drawing.Color.White
+        txtContactNote.BackColor = System.Drawing.Color.White
 
         ' Editing
         SharedState.ColumnWidth = 2
@@ -207,21 +207,21 @@ Partial Public Class ContactForm
 
         SharedState.ShowHeaders = False
 
-        NameTextBox.Text = ""
-        NameTextBox.Enabled = True
-        EmailTextBox.Text = ""
-        NoteLabel2.Text = ""
-        NoteLabel2.Visible = False
+        txtContactNote.Text = ""
+        txtContactNote.Enabled = True
+        txtContactNotesSearchFor.Text = ""
+        lblContactNotesDateTimeModified.Text = ""
+        lblContactNotesDateTimeModified.Visible = False
 
-        NameTextBox.BackColor = System.Drawing.Color.White
+        txtContactNote.BackColor = System.Drawing.Color.White
 
         CommandButton64.Visible = False
-        SaveButton.Visible = False
+        BtnNotesPrint.Visible = False
         CommandButton63.Visible = False
-        CancelButton.Visible = False
+        BtnContactNotesFindNextInText.Visible = False
         CommandButton66.Visible = True
         CommandButton65.Visible = True
-        Me.ActiveControl = NameTextBox
+        Me.ActiveControl = txtContactNote
 
     End Sub
 
@@ -254,7 +254,7 @@ Partial Public Class ContactForm
 
         End If
 
-        objData("ContactNote") = CType(NameTextBox.Text, String)
+        objData("ContactNote") = CType(txtContactNote.Text, String)
         ' StopTicks is used as the current contact's ID, here and when notes are reloaded.
         objData("Contact_ID") = SharedState.StopTicks
 
@@ -283,7 +283,7 @@ Partial Public Class ContactForm
 
             ' Values follow the column order of the SELECT in FillContactNotes: ContactNote_ID,
             ' Contact_ID, DateTimeAdded, ContactNote.
-            Helpers.AddRowToTable(NoteData, "ContactNotes", New Object() {SharedState.ReportLineCount, SharedState.StopTicks, objData("DateTimeAdded"), NameTextBox.Text})
+            Helpers.AddRowToTable(NoteData, "ContactNotes", New Object() {SharedState.ReportLineCount, SharedState.StopTicks, objData("DateTimeAdded"), txtContactNote.Text})
 
         ElseIf SharedState.ColumnWidth = 2 Then
 
@@ -298,14 +298,14 @@ Partial Public Class ContactForm
             End Try
             ' Same column order as the SELECT in FillContactNotes; the row to change is matched by
             ' ReportLineCount.
-            Helpers.UpdateRowFromArray(NoteData, "ContactNotes", New Object() {SharedState.ReportLineCount, SharedState.StopTicks, objData("DateTimeAdded"), NameTextBox.Text}, SharedState.ReportLineCount)
+            Helpers.UpdateRowFromArray(NoteData, "ContactNotes", New Object() {SharedState.ReportLineCount, SharedState.StopTicks, objData("DateTimeAdded"), txtContactNote.Text}, SharedState.ReportLineCount)
 
             If objData("DateTimeModified") IsNot DBNull.Value And _
                 objData("DateTimeModified") IsNot DBNull.Value Then
 
-                NoteLabel2.Text = "Modified: " & Strings.Format(objData("DateTimeModified"), "MMM dd, yyyy") & ", " _
+                lblContactNotesDateTimeModified.Text = "Modified: " & Strings.Format(objData("DateTimeModified"), "MMM dd, yyyy") & ", " _
                     & Strings.Format(objData("DateTimeModified"), "hh:mm")
-                NoteLabel2.Visible = True
+                lblContactNotesDateTimeModified.Visible = True
             End If
 
 
@@ -313,48 +313,48 @@ Partial Public Class ContactForm
 
 
         CommandButton64.Visible = True
-        SaveButton.Visible = True
+        BtnNotesPrint.Visible = True
         CommandButton63.Visible = True
         CommandButton66.Visible = False
         CommandButton65.Visible = False
         ' Not editing
         SharedState.ColumnWidth = 0
         SharedState.ShowHeaders = True
-        NameTextBox.BackColor = AppSettings.DefaultBackgroundColor
+        txtContactNote.BackColor = AppSettings.DefaultBackgroundColor
 
         ' Refresh with Contact info
         SaveContactStatistics()
         LoadContactStatistics(SharedState.TotalCallLength, True)
 
-        Me.ActiveControl = EmailTextBox
+        Me.ActiveControl = txtContactNotesSearchFor
 
     End Sub
 
     Private Sub CancelEdit2(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandButton65.Click
 
         If SharedState.CompletedFiles > 0 Then
-            SaveButton.Visible = True
+            BtnNotesPrint.Visible = True
             CommandButton63.Visible = True
         Else
             ' With no notes left there is nothing to edit, so the box stays disabled.
-            NameTextBox.Enabled = False
+            txtContactNote.Enabled = False
         End If
 
         CommandButton64.Visible = True
         CommandButton66.Visible = False
         CommandButton65.Visible = False
-        NameTextBox.BackColor = AppSettings.DefaultBackgroundColor
+        txtContactNote.BackColor = AppSettings.DefaultBackgroundColor
 
         ' Reloading the stored note discards what was typed; 0 means no current note.
         If SharedState.ReportLineCount > 0 Then LoadContactNote(SharedState.ReportLineCount)
 
         ' Not editing
         SharedState.ColumnWidth = 0
-        Me.ActiveControl = EmailTextBox
+        Me.ActiveControl = txtContactNotesSearchFor
 
     End Sub
 
-    Private Sub PrintNotesClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
+    Private Sub PrintNotesClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnNotesPrint.Click
 
         If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
             MsgBox("You need to install at least one printer before you can Print.")
@@ -413,13 +413,13 @@ Partial Public Class ContactForm
 
         ' DrawString wraps inside rectText. HasMorePages is never set, so text past the rectangle
         ' is not printed.
-        e.Graphics.DrawString(NameTextBox.Text, font10, (System.Drawing.Brushes.Black), rectText)
+        e.Graphics.DrawString(txtContactNote.Text, font10, (System.Drawing.Brushes.Black), rectText)
 
     End Sub
 
     Private Sub DeleteContactNote(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton63.Click
 
-        Me.ActiveControl = EmailTextBox
+        Me.ActiveControl = txtContactNotesSearchFor
 
         Dim strPrompt As String
 
@@ -436,10 +436,10 @@ Partial Public Class ContactForm
         DeleteNoteRecord(SharedState.ReportLineCount)
 
         ' Clear info
-        NameTextBox.Enabled = False
+        txtContactNote.Enabled = False
         ' Disabling on the line before keeps BeginEditNote from treating this clear as an edit.
-        NameTextBox.Text = ""
-        NameTextBox.Enabled = True
+        txtContactNote.Text = ""
+        txtContactNote.Enabled = True
 
         ' Reload
         SharedState.CompletedFiles = FillContactNotes(SharedState.StopTicks)
@@ -447,20 +447,20 @@ Partial Public Class ContactForm
         If SharedState.CompletedFiles > 0 Then
             ' Column 0 is ContactNote_ID; row 0 is the newest note because of ORDER BY
             ' DateTimeAdded DESC.
-            LoadContactNote(NotesGrid(0, 0))
+            LoadContactNote(DbGrdContactNotes(0, 0))
         Else
             ' No records remaining
-            NoteLabel2.Text = ""
+            lblContactNotesDateTimeModified.Text = ""
             CommandButton63.Visible = False
-            SaveButton.Visible = False
-            NameTextBox.Enabled = False
+            BtnNotesPrint.Visible = False
+            txtContactNote.Enabled = False
         End If
 
         StatusLine.Text = "Removed Contact Note"
 
-        NotesGrid.Focus()
+        DbGrdContactNotes.Focus()
 
-        NotesGrid.CurrentCell = New DataGridCell(0, 0)
+        DbGrdContactNotes.CurrentCell = New DataGridCell(0, 0)
 
     End Sub
 
@@ -485,26 +485,26 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub GridMouseDown3(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotesGrid.MouseDown
+    Private Sub GridMouseDown3(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DbGrdContactNotes.MouseDown
 
         Dim Clickinfo As System.Windows.Forms.DataGrid.HitTestInfo
         Dim ClickPoint As System.Drawing.Point
 
         ClickPoint = New System.Drawing.Point(e.X, e.Y)
-        Clickinfo = NotesGrid.HitTest(ClickPoint)
+        Clickinfo = DbGrdContactNotes.HitTest(ClickPoint)
         ' DataSource is used as a DataTable; an empty table has no row to select.
-        If NotesGrid.DataSource.Rows.Count = 0 Then Exit Sub
+        If DbGrdContactNotes.DataSource.Rows.Count = 0 Then Exit Sub
         If Clickinfo.Type = DataGrid.HitTestType.RowHeader Then
             ' clicking on the row header
-            NotesGrid.CurrentCell = New DataGridCell(Clickinfo.Row, 0)
-            NotesGrid.Focus()
+            DbGrdContactNotes.CurrentCell = New DataGridCell(Clickinfo.Row, 0)
+            DbGrdContactNotes.Focus()
         ElseIf Clickinfo.Type = DataGrid.HitTestType.ColumnHeader Then
         ElseIf Clickinfo.Type = DataGrid.HitTestType.ColumnResize Then
         Else
             ' clicking on a cell
-            NotesGrid.CurrentCell = New DataGridCell(Clickinfo.Row, 0)
+            DbGrdContactNotes.CurrentCell = New DataGridCell(Clickinfo.Row, 0)
             ' Column 0 of the grid is ContactNote_ID.
-            SharedState.ReportLineCount = NotesGrid(NotesGrid.CurrentRowIndex, 0)
+            SharedState.ReportLineCount = DbGrdContactNotes(DbGrdContactNotes.CurrentRowIndex, 0)
 
             ' Show note
             LoadContactNote(SharedState.ReportLineCount)
@@ -512,18 +512,18 @@ Partial Public Class ContactForm
             ' With search text present, the first match in the note is highlighted.
             ' LoadContactNote has just reset the search position to 0, and CancelButton (Find
             ' Next) shows only when a match exists.
-            If Len(EmailTextBox.Text) > 0 Then
+            If Len(txtContactNotesSearchFor.Text) > 0 Then
 
                 ' Keeps the highlight visible while focus stays in the grid.
-                NameTextBox.HideSelection = False
-                If FindNextMatch(NameTextBox, _searchPosition, EmailTextBox.Text) Then
-                    CancelButton.Visible = True
+                txtContactNote.HideSelection = False
+                If FindNextMatch(txtContactNote, _searchPosition, txtContactNotesSearchFor.Text) Then
+                    BtnContactNotesFindNextInText.Visible = True
                 Else
-                    CancelButton.Visible = False
+                    BtnContactNotesFindNextInText.Visible = False
                 End If
             Else
-                CancelButton.Visible = False
-                NameTextBox.HideSelection = True
+                BtnContactNotesFindNextInText.Visible = False
+                txtContactNote.HideSelection = True
             End If
 
 
@@ -564,55 +564,55 @@ Partial Public Class ContactForm
     End Function
 
     Protected Sub DbGrdContactNotes_Scroll(ByVal sender As System.Object, _
-        ByVal e As System.EventArgs) Handles NotesGrid.Scroll
+        ByVal e As System.EventArgs) Handles DbGrdContactNotes.Scroll
 
-        NotesGrid.Focus()
+        DbGrdContactNotes.Focus()
 
     End Sub
 
-    Private Sub GridKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles EmailTextBox.KeyPress
+    Private Sub GridKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtContactNotesSearchFor.KeyPress
 
         If e.KeyChar = Chr(Keys.Enter) Then
             ' Signal event was handled
 
             e.Handled = True
-            NotesGrid.Select(NotesGrid.CurrentCell.RowNumber)
-            SharedState.ReportLineCount = NotesGrid(NotesGrid.CurrentRowIndex, 0)
+            DbGrdContactNotes.Select(DbGrdContactNotes.CurrentCell.RowNumber)
+            SharedState.ReportLineCount = DbGrdContactNotes(DbGrdContactNotes.CurrentRowIndex, 0)
 
             ' Show note
             LoadContactNote(SharedState.ReportLineCount)
         ElseIf e.KeyChar = Chr(Keys.Escape) Then
             ' Clearing the search text also clears the row filter through TextChanged.
-            EmailTextBox.Text = String.Empty
+            txtContactNotesSearchFor.Text = String.Empty
         End If
 
     End Sub
 
-    Private Sub SearchBoxKeyPress2(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NotesGrid.KeyPress
+    Private Sub SearchBoxKeyPress2(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DbGrdContactNotes.KeyPress
 
         If e.KeyChar = Chr(Keys.Enter) Then
             ' Signal event was handled
             e.Handled = True
 
-            NotesGrid.Select(NotesGrid.CurrentCell.RowNumber)
+            DbGrdContactNotes.Select(DbGrdContactNotes.CurrentCell.RowNumber)
 
-            SharedState.ReportLineCount = NotesGrid(NotesGrid.CurrentRowIndex, 0)
+            SharedState.ReportLineCount = DbGrdContactNotes(DbGrdContactNotes.CurrentRowIndex, 0)
 
             ' Show note
             LoadContactNote(SharedState.ReportLineCount)
         ElseIf e.KeyChar = Chr(Keys.Escape) Then
             ' Clearing the search text also clears the row filter through TextChanged.
-            EmailTextBox.Text = String.Empty
+            txtContactNotesSearchFor.Text = String.Empty
         End If
 
     End Sub
 
-    Private Sub FilterNotesBySearch(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EmailTextBox.TextChanged
+    Private Sub FilterNotesBySearch(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtContactNotesSearchFor.TextChanged
 
-        If Len(EmailTextBox.Text) > 0 Then
+        If Len(txtContactNotesSearchFor.Text) > 0 Then
             Dim strFilter As String = ""
             Dim ch As Char
-            For Each ch In EmailTextBox.Text
+            For Each ch In txtContactNotesSearchFor.Text
                 Select Case ch
                     ' In a DataView Like filter, * and % are wildcards and brackets must be
                     ' bracketed, so each is wrapped in [ ]. A quote is doubled to stay inside the
@@ -631,9 +631,9 @@ Partial Public Class ContactForm
             NoteData.Tables("ContactNotes").DefaultView.RowFilter = ""
         End If
 
-        If NotesGrid.VisibleRowCount = 0 Then
+        If DbGrdContactNotes.VisibleRowCount = 0 Then
             StatusLine.Text = "No Contact Notes found"
-        ElseIf NotesGrid.VisibleRowCount = 1 Then
+        ElseIf DbGrdContactNotes.VisibleRowCount = 1 Then
             StatusLine.Text = "1 Contact Note found"
         Else
             StatusLine.Text = NoteData.Tables("ContactNotes").DefaultView.Count.ToString & _
@@ -642,14 +642,14 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub FindNextNoteText(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+    Private Sub FindNextNoteText(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnContactNotesFindNextInText.Click
 
-        Dim blnFound As Boolean = FindNextMatch(NameTextBox, _searchPosition, EmailTextBox.Text)
+        Dim blnFound As Boolean = FindNextMatch(txtContactNote, _searchPosition, txtContactNotesSearchFor.Text)
         ' Wraps around: when nothing follows the current position, the search restarts from the
         ' top of the note.
         If Not blnFound Then
             _searchPosition = 0
-            FindNextMatch(NameTextBox, _searchPosition, EmailTextBox.Text)
+            FindNextMatch(txtContactNote, _searchPosition, txtContactNotesSearchFor.Text)
         End If
 
     End Sub

@@ -7,7 +7,7 @@ Partial Public Class ContactForm
 
 #Region " Add Recipients From Find Command "
 
-    Private Sub AddSelectedContactsToRecipients(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddFindResultsButton.Click
+    Private Sub AddSelectedContactsToRecipients(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveButton.Click
 
         'All this sub does is add recipients from the Contacts:Find command to the E-mail Recipients List
 
@@ -452,7 +452,7 @@ GoNext:
 
     End Sub
 
-    Private Sub PrintPreviewClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewButton.Click
+    Private Sub PrintPreviewClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddTagButton.Click
 
         ' Preview needs an installed printer, because PrintDocument takes its page settings from
         ' one.
@@ -486,7 +486,7 @@ GoNext:
     ''' <summary>
     ''' Prints ContactsTable as it was last loaded by LoadContacts. This handler does not reload it.
     ''' </summary>
-    Private Sub PrintClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
+    Private Sub PrintClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveTagButton.Click
 
         ReportPrintDialog.AllowPrintToFile = False
         ReportPrintDialog.AllowSelection = True

@@ -149,12 +149,12 @@ Partial Public Class ContactForm
         SharedState.ShowAdvancedOptions = True
 
     End Sub
-    Private Sub SetDefaultInputColors(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.Enter, ComboBox10.Enter, ComboBox11.Enter, ComboBox12.Enter, ComboBox13.Enter, MaskEdBox2.Enter, MaskedDateBox.Enter, FirstRecipientCombo.Enter, SecondRecipientCombo.Enter, ThirdRecipientCombo.Enter, FourthRecipientCombo.Enter, SecondMaskedDateBox.Enter
+    Private Sub SetDefaultInputColors(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.Enter, cboOptionsPreferencesContactSubGroup.Enter, cboOptionsPreferencesCountry.Enter, cboOptionsPreferencesProvinceState.Enter, cboOptionsPreferencesCityTown.Enter, mskOptionsPreferencesCTEnd.Enter, MaskedDateBox.Enter, FirstRecipientCombo.Enter, SecondRecipientCombo.Enter, ThirdRecipientCombo.Enter, FourthRecipientCombo.Enter, SecondMaskedDateBox.Enter
         ' set the screen control colours
         sender.ForeColor = System.Drawing.Color.DarkBlue
         sender.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub ApplyStoredInputColors(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.Leave, ComboBox10.Leave, ComboBox11.Leave, ComboBox12.Leave, ComboBox13.Leave, MaskEdBox2.Leave, MaskedDateBox.Leave, FirstRecipientCombo.Leave, SecondRecipientCombo.Leave, ThirdRecipientCombo.Leave, FourthRecipientCombo.Leave, SecondMaskedDateBox.Leave
+    Private Sub ApplyStoredInputColors(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.Leave, cboOptionsPreferencesContactSubGroup.Leave, cboOptionsPreferencesCountry.Leave, cboOptionsPreferencesProvinceState.Leave, cboOptionsPreferencesCityTown.Leave, mskOptionsPreferencesCTEnd.Leave, MaskedDateBox.Leave, FirstRecipientCombo.Leave, SecondRecipientCombo.Leave, ThirdRecipientCombo.Leave, FourthRecipientCombo.Leave, SecondMaskedDateBox.Leave
 
 
         ' set the screen control colours
@@ -162,7 +162,7 @@ Partial Public Class ContactForm
         sender.BackColor = AppSettings.DefaultBackgroundColor
     End Sub
 
-    Private Sub BeginEditPreferences(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.TextChanged, ComboBox10.TextChanged, ComboBox11.TextChanged, ComboBox12.TextChanged, ComboBox13.TextChanged, MaskEdBox2.Change, MaskedDateBox.Change, FirstRecipientCombo.TextChanged, SecondRecipientCombo.TextChanged, ThirdRecipientCombo.TextChanged, FourthRecipientCombo.TextChanged, SecondMaskedDateBox.Change, _
+    Private Sub BeginEditPreferences(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.TextChanged, cboOptionsPreferencesContactSubGroup.TextChanged, cboOptionsPreferencesCountry.TextChanged, cboOptionsPreferencesProvinceState.TextChanged, cboOptionsPreferencesCityTown.TextChanged, mskOptionsPreferencesCTEnd.Change, MaskedDateBox.Change, FirstRecipientCombo.TextChanged, SecondRecipientCombo.TextChanged, ThirdRecipientCombo.TextChanged, FourthRecipientCombo.TextChanged, SecondMaskedDateBox.Change, _
       FilterCombo.TextChanged, TextThird.TextChanged, ListFilterCombo.TextChanged, TextFourth.TextChanged, StatusCombo.TextChanged
 
         ' set the edting flags
@@ -276,8 +276,8 @@ Partial Public Class ContactForm
             groupId = 0
         End If
 
-        If Len(ComboBox10.Text) > 0 Then
-            foundRows = SharedState.AlertDataSet.Tables("ContactSubGroup").Select("ContactSubGroup = '" & ComboBox10.Text.Replace("'", "''") & "'")
+        If Len(cboOptionsPreferencesContactSubGroup.Text) > 0 Then
+            foundRows = SharedState.AlertDataSet.Tables("ContactSubGroup").Select("ContactSubGroup = '" & cboOptionsPreferencesContactSubGroup.Text.Replace("'", "''") & "'")
             If foundRows.Length > 0 Then
                 subGroupRow = foundRows(0)
             End If
@@ -287,7 +287,7 @@ Partial Public Class ContactForm
                 subGroupId = subGroupRow("ContactSubGroup_ID")
             Else
                 subGroupRow = SharedState.AlertDataSet.Tables("ContactSubGroup").NewRow()
-                subGroupRow("ContactSubGroup") = ComboBox10.Text
+                subGroupRow("ContactSubGroup") = cboOptionsPreferencesContactSubGroup.Text
                 subGroupRow("ContactGroup_ID") = groupId
                 SharedState.AlertDataSet.Tables("ContactSubGroup").Rows.Add(subGroupRow)
                 Try
@@ -297,8 +297,8 @@ Partial Public Class ContactForm
                     RemoveHandler SharedState.AlertAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
 
                     ' now re-load the combos
-                    ComboBox10.Items.Add(ComboBox10.Text)
-                    ModeBox.Items.Add(ComboBox10.Text)
+                    cboOptionsPreferencesContactSubGroup.Items.Add(cboOptionsPreferencesContactSubGroup.Text)
+                    ModeBox.Items.Add(cboOptionsPreferencesContactSubGroup.Text)
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
@@ -307,8 +307,8 @@ Partial Public Class ContactForm
             subGroupId = 0
         End If
 
-        If Len(ComboBox11.Text) > 0 Then
-            foundRows = SharedState.FilterDataSet.Tables("Country").Select("Country = '" & ComboBox11.Text.Replace("'", "''") & "'")
+        If Len(cboOptionsPreferencesCountry.Text) > 0 Then
+            foundRows = SharedState.FilterDataSet.Tables("Country").Select("Country = '" & cboOptionsPreferencesCountry.Text.Replace("'", "''") & "'")
             If foundRows.Length > 0 Then
                 countryRow = foundRows(0)
             End If
@@ -318,7 +318,7 @@ Partial Public Class ContactForm
                 countryId = countryRow("Country_ID")
             Else
                 countryRow = SharedState.FilterDataSet.Tables("Country").NewRow()
-                countryRow("Country") = ComboBox11.Text
+                countryRow("Country") = cboOptionsPreferencesCountry.Text
                 SharedState.FilterDataSet.Tables("Country").Rows.Add(countryRow)
                 Try
                     AddHandler SharedState.FilterAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
@@ -327,8 +327,8 @@ Partial Public Class ContactForm
                     RemoveHandler SharedState.FilterAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
 
                     ' now re-load the combos
-                    ComboBox11.Items.Add(ComboBox11.Text)
-                    TimeoutBox.Items.Add(ComboBox11.Text)
+                    cboOptionsPreferencesCountry.Items.Add(cboOptionsPreferencesCountry.Text)
+                    TimeoutBox.Items.Add(cboOptionsPreferencesCountry.Text)
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
@@ -337,8 +337,8 @@ Partial Public Class ContactForm
             countryId = 0
         End If
 
-        If Len(ComboBox12.Text) > 0 Then
-            foundRows = SharedState.ViewDataSet.Tables("ProvinceState").Select("ProvinceState = '" & ComboBox12.Text.Replace("'", "''") & "'")
+        If Len(cboOptionsPreferencesProvinceState.Text) > 0 Then
+            foundRows = SharedState.ViewDataSet.Tables("ProvinceState").Select("ProvinceState = '" & cboOptionsPreferencesProvinceState.Text.Replace("'", "''") & "'")
             If foundRows.Length > 0 Then
                 provinceRow = foundRows(0)
             End If
@@ -348,7 +348,7 @@ Partial Public Class ContactForm
                 provinceId = provinceRow("ProvinceState_ID")
             Else
                 provinceRow = SharedState.ViewDataSet.Tables("ProvinceState").NewRow()
-                provinceRow("ProvinceState") = ComboBox12.Text
+                provinceRow("ProvinceState") = cboOptionsPreferencesProvinceState.Text
                 provinceRow("Country_ID") = countryId
                 SharedState.ViewDataSet.Tables("ProvinceState").Rows.Add(provinceRow)
                 Try
@@ -358,8 +358,8 @@ Partial Public Class ContactForm
                     RemoveHandler SharedState.ViewAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
 
                     ' now re-load the combos
-                    ComboBox12.Items.Add(ComboBox12.Text)
-                    MainComboBox.Items.Add(ComboBox12.Text)
+                    cboOptionsPreferencesProvinceState.Items.Add(cboOptionsPreferencesProvinceState.Text)
+                    MainComboBox.Items.Add(cboOptionsPreferencesProvinceState.Text)
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
@@ -368,8 +368,8 @@ Partial Public Class ContactForm
             provinceId = 0
         End If
 
-        If Len(ComboBox13.Text) > 0 Then
-            foundRows = SharedState.FormDataSet.Tables("CityTown").Select("CityTown = '" & ComboBox13.Text.Replace("'", "''") & "'")
+        If Len(cboOptionsPreferencesCityTown.Text) > 0 Then
+            foundRows = SharedState.FormDataSet.Tables("CityTown").Select("CityTown = '" & cboOptionsPreferencesCityTown.Text.Replace("'", "''") & "'")
             If foundRows.Length > 0 Then
                 cityRow = foundRows(0)
             End If
@@ -379,7 +379,7 @@ Partial Public Class ContactForm
                 cityId = cityRow("CityTown_ID")
             Else
                 cityRow = SharedState.FormDataSet.Tables("CityTown").NewRow()
-                cityRow("CityTown") = ComboBox13.Text
+                cityRow("CityTown") = cboOptionsPreferencesCityTown.Text
                 cityRow("ProvinceState_ID") = provinceId
                 SharedState.FormDataSet.Tables("CityTown").Rows.Add(cityRow)
                 Try
@@ -389,8 +389,8 @@ Partial Public Class ContactForm
                     RemoveHandler SharedState.FormAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
 
                     ' now re-load the combos
-                    ComboBox13.Items.Add(ComboBox13.Text)
-                    SecondaryComboBox.Items.Add(ComboBox13.Text)
+                    cboOptionsPreferencesCityTown.Items.Add(cboOptionsPreferencesCityTown.Text)
+                    SecondaryComboBox.Items.Add(cboOptionsPreferencesCityTown.Text)
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
@@ -435,13 +435,13 @@ Partial Public Class ContactForm
         End If
 
         'time 2
-        If MaskEdBox2.ClipText = "" Then
+        If mskOptionsPreferencesCTEnd.ClipText = "" Then
         Else
             'write the area end code using the field length by passing it through the clipped screen control
-            preferenceRow("CallBetEndHr") = CType(Strings.Left(MaskEdBox2.ClipText, 2), Double)
-            preferenceRow("CallBetEndMin") = CType(Strings.Right(MaskEdBox2.ClipText, 2), Double)
+            preferenceRow("CallBetEndHr") = CType(Strings.Left(mskOptionsPreferencesCTEnd.ClipText, 2), Double)
+            preferenceRow("CallBetEndMin") = CType(Strings.Right(mskOptionsPreferencesCTEnd.ClipText, 2), Double)
             'create a reliable AM/PM indicator for SQL
-            If CType(Strings.Left(MaskEdBox2.ClipText, 2), Byte) > 12 Or FirstRecipientCombo.Text = "PM" Then
+            If CType(Strings.Left(mskOptionsPreferencesCTEnd.ClipText, 2), Byte) > 12 Or FirstRecipientCombo.Text = "PM" Then
                 FirstRecipientCombo.Text = "PM"
                 preferenceRow("CallBetEndAm") = False
             Else

@@ -79,10 +79,10 @@ Partial Public Class ContactForm
         ComboBox9.Text = _contactRecord.Reference
         ' Setting ComboBox9.Text can select a matching item and raise ContactGroupChanged2, which
         ' blanks ComboBox10. The sub-group must therefore be set after the group.
-        ComboBox10.Text = _contactRecord.Category
-        ComboBox11.Text = _contactRecord.Location
-        ComboBox12.Text = _contactRecord.Owner
-        ComboBox13.Text = _contactRecord.Status
+        cboOptionsPreferencesContactSubGroup.Text = _contactRecord.Category
+        cboOptionsPreferencesCountry.Text = _contactRecord.Location
+        cboOptionsPreferencesProvinceState.Text = _contactRecord.Owner
+        cboOptionsPreferencesCityTown.Text = _contactRecord.Status
         FourthRecipientCombo.Text = _contactRecord.Code
         If Len(_contactRecord.Label) > 0 Then
             SecondMaskedDateBox.CtlText = Val(_contactRecord.Label)
@@ -109,7 +109,7 @@ Partial Public Class ContactForm
         ' above, and follow the same rules as the start time.
         If Not (_contactRecord.Seconds = 0 And _contactRecord.Priority = 0 And _contactRecord.IsArchived = False) Then
             Try
-                MaskEdBox2.CtlText = Format(_contactRecord.Seconds, "00") & ":" & Format(_contactRecord.Priority, "00")
+                mskOptionsPreferencesCTEnd.CtlText = Format(_contactRecord.Seconds, "00") & ":" & Format(_contactRecord.Priority, "00")
                 If _contactRecord.IsArchived = True Then
                     FirstRecipientCombo.Text = "AM"
                 Else
@@ -140,7 +140,7 @@ Partial Public Class ContactForm
         Dim RowArray(0) As DataRow
         Dim rowContactGroup As DataRow
 
-        ComboBox10.Text = ""
+        cboOptionsPreferencesContactSubGroup.Text = ""
         ' Single quotes are doubled for the Select filter, so Kid's Club becomes 'Kid''s Club'.
         ' Only the first matching row is used.
         RowArray = SharedState.EventDataSet.Tables("ContactGroup").Select("ContactGroup = '" & Replace(ComboBox9.Text, "'", "''") & "'")
@@ -156,11 +156,11 @@ Partial Public Class ContactForm
     Private Sub LoadContactSubGroups(ByVal lngContactGroup_ID As Long)
         Dim i As Integer
 
-        ComboBox10.Items.Clear()
+        cboOptionsPreferencesContactSubGroup.Items.Clear()
         ' Rows are visited from 1 to Count and read at i - 1.
         For i = 1 To SharedState.AlertDataSet.Tables("ContactSubGroup").Rows.Count
             If SharedState.AlertDataSet.Tables("ContactSubGroup").Rows(i - 1).Item("ContactGroup_ID") = lngContactGroup_ID Then
-                ComboBox10.Items.Add(SharedState.AlertDataSet.Tables("ContactSubGroup").Rows(i - 1).Item("ContactSubGroup"))
+                cboOptionsPreferencesContactSubGroup.Items.Add(SharedState.AlertDataSet.Tables("ContactSubGroup").Rows(i - 1).Item("ContactSubGroup"))
             End If
         Next i
     End Sub
@@ -294,14 +294,14 @@ Partial Public Class ContactForm
         End If
     End Sub
 
-    Private Sub SetForeColor(ByVal SelectedColor As Color)
+    Private Sub SetForeColor(ByVal SelectedColor As Color) Handles DefaultForeColorPicker.ColorSelected
         If Not DefaultForeColorPicker.Enabled Then Exit Sub
         BeginEditPreferences(DefaultBackColorPicker, New EventArgs)
         TxtOptionsColorPreview.ForeColor = SelectedColor
         AppSettings.DefaultTextColor = SelectedColor
     End Sub
 
-    Private Sub SetBackColor(ByVal SelectedColor As Color)
+    Private Sub SetBackColor(ByVal SelectedColor As Color) Handles DefaultBackColorPicker.ColorSelected
         If Not DefaultBackColorPicker.Enabled Then Exit Sub
         BeginEditPreferences(DefaultBackColorPicker, New EventArgs)
         TxtOptionsColorPreview.BackColor = SelectedColor
@@ -341,6 +341,17 @@ Partial Public Class ContactForm
                 tempCC.BackColor = AppSettings.DefaultBackgroundColor
                 tempCC.Refresh()
             End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Colours the entry fields of every container on the window, from the form down.
+    ''' </summary>
+    Private Sub RefreshPreferenceControls(Optional ByVal ctl As Control = Nothing)
+        If ctl Is Nothing Then ctl = Me
+        ApplyColorsToControls(ctl)
+        For Each ctlChild As Control In ctl.Controls
+            RefreshPreferenceControls(ctlChild)
         Next
     End Sub
 #End Region
@@ -578,14 +589,14 @@ Partial Public Class ContactForm
 #End Region
 
 #Region "Browse/Backup"
-    Private Sub ChooseBackupFolder(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackupFolderButton.Click
+    Private Sub ChooseBackupFolder(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonEleventh.Click
         FolderDialog.ShowDialog()
         If FolderDialog.SelectedPath.Length > 0 Then
             TextFifth.Text = FolderDialog.SelectedPath
         End If
     End Sub
 
-    Private Sub BackupDatabase(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartBackupButton.Click
+    Private Sub BackupDatabase(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonTenth.Click
         Dim sPath As String
         Dim bBackupOK As Boolean
 
@@ -686,7 +697,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub ChooseBackupFolderLocation(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RestoreFolderButton.Click
+    Private Sub ChooseBackupFolderLocation(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonThirteenth.Click
         FolderDialog.ShowDialog()
         If FolderDialog.SelectedPath.Length > 0 Then
             TextSixth.Text = FolderDialog.SelectedPath

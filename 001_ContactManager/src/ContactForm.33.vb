@@ -9,7 +9,7 @@ Partial Public Class ContactForm
     ''' handler undoes the databases already handled before returning, so a failed restore leaves
     ''' the earlier files as they were.
     ''' </summary>
-    Private Sub RestoreBackup(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles restoreButton.Click
+    Private Sub RestoreBackup(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonTwelfth.Click
         ' Appending the Text to a string turns Nothing into a zero-length string, so a missing
         ' folder and a blank one are both rejected.
         If Len(CStr("") & TextSixth.Text) = 0 Then
@@ -133,7 +133,7 @@ Partial Public Class ContactForm
     ''' that RestoreBackup uses, with that database's connection suffix and options. The restart
     ''' message and End happen only when succeeded is true.
     ''' </summary>
-    Private Sub CompactAndRepair(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles compactRepairButton.Click
+    Private Sub CompactAndRepair(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNinth.Click
         Cursor = Cursors.WaitCursor
         LabelTwelfth.Visible = True
         ProgressFirst.Visible = True
@@ -167,7 +167,7 @@ Partial Public Class ContactForm
     ''' <summary>
     ''' Show alone leaves a minimized window minimized, so the state is set to Normal as well.
     ''' </summary>
-    Private Sub ShowMainForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles showMenuItem.Click
+    Private Sub ShowMainForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrayOpenItem.Click
         Me.Show()
         Me.WindowState = FormWindowState.Normal
     End Sub
@@ -190,11 +190,11 @@ Partial Public Class ContactForm
         Me.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub HideToTray(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles hideTrayMenuItem.Click
+    Private Sub HideToTray(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SendMenuItem.Click
         Me.Hide()
     End Sub
 
-    Private Sub QuitFromTrayMenu(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles quitTrayMenuItem.Click
+    Private Sub QuitFromTrayMenu(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelMenuItem.Click
         ExitRequested = True
         Me.Close()
     End Sub
@@ -203,7 +203,7 @@ Partial Public Class ContactForm
     ''' With / the division is done as Double, so 10 / 0 gives Infinity instead of
     ''' DivideByZeroException. The implicit conversion to Integer then throws OverflowException.
     ''' </summary>
-    Private Sub TestDivideByZero(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles divideByZeroTestButton.Click
+    Private Sub TestDivideByZero(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemSecond.Click
         Dim divisor As Integer
         Dim result As Integer = 10 / divisor
     End Sub
@@ -213,19 +213,19 @@ Partial Public Class ContactForm
     ''' to the start. The comparisons are exact, so a changed caption leaves the button doing
     ''' nothing. Tag keeps the description of what the next click does.
     ''' </summary>
-    Private Sub ToggleTimer(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _btnCallTimerStartStop.Click
-        If _btnCallTimerStartStop.Text = "Start Timer" Then
+    Private Sub ToggleTimer(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCallTimerStartStop.Click
+        If btnCallTimerStartStop.Text = "Start Timer" Then
             TimerCallDuration.Enabled = True
-            _btnCallTimerStartStop.Text = "Stop Timer"
-            _btnCallTimerStartStop.Tag = "Stops the timer"
+            btnCallTimerStartStop.Text = "Stop Timer"
+            btnCallTimerStartStop.Tag = "Stops the timer"
             DialogPreferences.UpdateTimerDisplay(_connectionString, True)
-        ElseIf _btnCallTimerStartStop.Text = "Stop Timer" Then
+        ElseIf btnCallTimerStartStop.Text = "Stop Timer" Then
             TimerCallDuration.Enabled = False
-            _btnCallTimerStartStop.Text = "Reset Timer"
-            _btnCallTimerStartStop.Tag = "Resets the timer"
-        ElseIf _btnCallTimerStartStop.Text = "Reset Timer" Then
-            _btnCallTimerStartStop.Text = "Start Timer"
-            _btnCallTimerStartStop.Tag = "Starts the duration timer to track the length of a conversation"
+            btnCallTimerStartStop.Text = "Reset Timer"
+            btnCallTimerStartStop.Tag = "Resets the timer"
+        ElseIf btnCallTimerStartStop.Text = "Reset Timer" Then
+            btnCallTimerStartStop.Text = "Start Timer"
+            btnCallTimerStartStop.Tag = "Starts the duration timer to track the length of a conversation"
             ' Only minutes and hours are cleared; the tick handler changes nothing else.
             Elapsed.Minutes = 0
             Elapsed.Hours = 0

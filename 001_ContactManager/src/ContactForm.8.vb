@@ -8,7 +8,6 @@ Partial Public Class ContactForm
 #Region " Windows Form Designer generated code "
 
 
-    Friend WithEvents _btnCallTimerStartStop As System.Windows.Forms.Button
     Friend WithEvents DefaultForeColorPicker As ColorPicker
     Friend WithEvents DefaultBackColorPicker As ColorPicker
 #End Region

@@ -28,13 +28,13 @@ Partial Public Class ContactForm
                 NotesTabControl.Height = NotesTabControl.Height - 7
                 DetailsGroupBox.Height = DetailsGroupBox.Height - 7
                 PhoneNumberGrid.Height = PhoneNumberGrid.Height - 7
-                AddressGrid.Height = AddressGrid.Height - 7
+                DbGrdEmailAddresses.Height = DbGrdEmailAddresses.Height - 7
                 PrimaryGroupBox.Height = PrimaryGroupBox.Height - 7
                 HeaderGroup.Top = HeaderGroup.Top - 7
-                ServerGroupBox.Height = ServerGroupBox.Height - 7
-                ButtonPanel.Height = ButtonPanel.Height - 7
+                GrpProfile.Height = GrpProfile.Height - 7
+                Panel2.Height = Panel2.Height - 7
                 FooterGroup.Height = FooterGroup.Height - 7
-                NotesGrid.Height = NotesGrid.Height - 7
+                DbGrdContactNotes.Height = DbGrdContactNotes.Height - 7
                 SecondaryGroupBox.Height = SecondaryGroupBox.Height - 7
                 TitleNoteTextBox.Height = TitleNoteTextBox.Height - 7
                 NoteGroup.Top = NoteGroup.Top - 7
@@ -51,8 +51,8 @@ Partial Public Class ContactForm
 
     Private Function TryAutoLogin() As Boolean
 
-        ' The sign-in dialog only appears when there is exactly one row and its role is "Default
-        ' User". Otherwise the result is just the current flag value.
+        ' Only a single "Default User" with no password signs in silently. Everyone else gets the
+        ' sign-in dialog.
         If SharedState.ContactTable.Rows.Count = 1 AndAlso SharedState.ContactTable.Rows(0).Item("UserRole") = "Default User" Then
 
             ' A null password and an empty password both count as no password.
@@ -73,20 +73,20 @@ Partial Public Class ContactForm
                 AppSettings.SettingFlag02 = True
 
             End If
+        End If
 
-            ' The function's return variable starts as False, so reaching here means no silent
-            ' sign-in happened.
-            If TryAutoLogin = False Then
+        ' The function's return variable starts as False, so reaching here means no silent
+        ' sign-in happened.
+        If TryAutoLogin = False Then
 
-                Dim dlgLogin As New LoginDialog
-                SharedWindowRegistry.SecondaryBrowser(dlgLogin)
-                dlgLogin.Show()
-                ' Pumping messages keeps the modeless dialog responsive. The method does not
-                ' continue until the dialog is hidden.
-                Do While dlgLogin.Visible
-                    Application.DoEvents()
-                Loop
-            End If
+            Dim dlgLogin As New LoginDialog
+            SharedWindowRegistry.ImageCacheWindow = dlgLogin
+            dlgLogin.Show()
+            ' Pumping messages keeps the modeless dialog responsive. The method does not
+            ' continue until the dialog is hidden.
+            Do While dlgLogin.Visible
+                Application.DoEvents()
+            Loop
         End If
 
         ' The result always comes from this flag, so a flag that was already set also counts as

@@ -197,4 +197,103 @@ Module CsvUtilities
         'return value
         Return sAddress
     End Function
+
+    ''' <summary>
+    ''' Adds one contact per row of an Outlook Express address book export (columns named by its
+    ''' header line) with its e-mail address, home address and phone numbers, and returns how many
+    ''' contacts were added. A row with no first, last or company name is skipped.
+    ''' </summary>
+    Public Function ImportOutlookExpress(ByVal dtCSV As DataTable) As Long
+        Dim drCSV As DataRow
+        Dim lngContact_ID, lngAddress_ID, lngPhoneNumber_ID, lngPhone_ID, lngEmailAddress_ID, lngImported As Long
+        Dim lngCountry_ID, lngProvinceState_ID, lngCityTown_ID As Long
+        Dim strStreet, strPhone As String
+
+        SharedState.MainConnection.Open()
+        Try
+            For Each drCSV In dtCSV.Rows
+                If Len(CsvValue(drCSV, "First Name") & CsvValue(drCSV, "Last Name") & CsvValue(drCSV, "Company")) > 0 Then
+                    lngContact_ID = InsertRow("Contacts", New String() {"FirstName", "LastName", "BusinessName", "Address_ID", "PhoneNumber_ID", "EmailAddress_ID"}, _
+                        New Object() {CsvValue(drCSV, "First Name"), CsvValue(drCSV, "Last Name"), CsvValue(drCSV, "Company"), 0, 0, 0})
+                    lngAddress_ID = 0 : lngPhoneNumber_ID = 0 : lngEmailAddress_ID = 0
+
+                    If Len(CsvValue(drCSV, "E-mail Address")) > 0 Then
+                        lngEmailAddress_ID = InsertRow("EmailAddress", New String() {"Contact_ID", "EmailAddress"}, New Object() {lngContact_ID, CsvValue(drCSV, "E-mail Address")})
+                    End If
+
+                    strStreet = CsvValue(drCSV, "Home Street")
+                    If Len(strStreet & CsvValue(drCSV, "Home City") & CsvValue(drCSV, "Home Postal Code")) > 0 Then
+                        lngCountry_ID = LookupID("Country", "Country", CsvValue(drCSV, "Home Country/Region"), "", 0)
+                        lngProvinceState_ID = LookupID("ProvinceState", "ProvinceState", CsvValue(drCSV, "Home State"), "Country_ID", lngCountry_ID)
+                        lngCityTown_ID = LookupID("CityTown", "CityTown", CsvValue(drCSV, "Home City"), "ProvinceState_ID", lngProvinceState_ID)
+                        lngAddress_ID = InsertRow("Addresses", New String() {"Contact_ID", "StreetNumber", "UnitNumber", "StreetName_ID", "PostalZip", "CityTown_ID", "ProvinceState_ID", "Country_ID", "AddressDesc", "IsMailingAddress"}, _
+                            New Object() {lngContact_ID, GetNumberBeforeDash(strStreet), GetNumberAfterDash(strStreet), LookupID("StreetNames", "StreetName", GetStreetName(strStreet), "District_ID", 0), _
+                            CsvValue(drCSV, "Home Postal Code"), lngCityTown_ID, lngProvinceState_ID, lngCountry_ID, "Home", True})
+                    End If
+
+                    For Each strPhone In New String() {"Home Phone", "Business Phone", "Mobile Phone"}
+                        If Len(CsvValue(drCSV, strPhone)) > 0 Then
+                            lngPhone_ID = InsertRow("PhoneNumbers", New String() {"Contact_ID", "Address_ID", "PhoneNumber", "PhoneNumberDesc"}, _
+                                New Object() {lngContact_ID, 0, CsvValue(drCSV, strPhone), Replace(strPhone, " Phone", "")})
+                            If lngPhoneNumber_ID = 0 Then lngPhoneNumber_ID = lngPhone_ID
+                        End If
+                    Next
+
+                    Dim cmd As New OleDb.OleDbCommand("UPDATE Contacts SET Address_ID = ?, PhoneNumber_ID = ?, EmailAddress_ID = ? WHERE Contact_ID = ?", SharedState.MainConnection)
+                    cmd.Parameters.AddWithValue("@Address_ID", lngAddress_ID)
+                    cmd.Parameters.AddWithValue("@PhoneNumber_ID", lngPhoneNumber_ID)
+                    cmd.Parameters.AddWithValue("@EmailAddress_ID", lngEmailAddress_ID)
+                    cmd.Parameters.AddWithValue("@Contact_ID", lngContact_ID)
+                    cmd.ExecuteNonQuery()
+                    lngImported = lngImported + 1
+                End If
+            Next
+        Finally
+            SharedState.MainConnection.Close()
+        End Try
+
+        Return lngImported
+    End Function
+
+    ''' <summary>
+    ''' A field of the export without the quotes that the delimiter conversion keeps.
+    ''' </summary>
+    Private Function CsvValue(ByVal drCSV As DataRow, ByVal strColumn As String) As String
+        If Not drCSV.Table.Columns.Contains(strColumn) Then Return ""
+        Return Trim(Replace("" & drCSV(strColumn), """", ""))
+    End Function
+
+    ''' <summary>
+    ''' Inserts a row stamped with the current user, as the contact window's rows are, and returns its
+    ''' new key.
+    ''' </summary>
+    Private Function InsertRow(ByVal strTable As String, ByVal astrColumns() As String, ByVal aobjValues() As Object) As Long
+        Dim cmd As New OleDb.OleDbCommand("INSERT INTO " & strTable & " (" & Join(astrColumns, ", ") & ", User_ID, UserGroup_ID, DateTimeStamp, Published) VALUES (" & _
+            StrDup(astrColumns.Length, "?").Replace("?", "?, ") & "?, ?, ?, ?)", SharedState.MainConnection)
+        Dim i As Integer
+
+        For i = 0 To astrColumns.Length - 1
+            cmd.Parameters.AddWithValue("@" & astrColumns(i), aobjValues(i))
+        Next
+        cmd.Parameters.AddWithValue("@User_ID", SharedState.BytesCopied)
+        cmd.Parameters.AddWithValue("@UserGroup_ID", SharedState.BytesTotal)
+        cmd.Parameters.AddWithValue("@DateTimeStamp", Now)
+        cmd.Parameters.AddWithValue("@Published", True)
+        cmd.ExecuteNonQuery()
+        Return CLng(New OleDb.OleDbCommand("SELECT @@IDENTITY", SharedState.MainConnection).ExecuteScalar())
+    End Function
+
+    ''' <summary>
+    ''' The key of a lookup entry (a country, province, city or street name), added when it is new.
+    ''' An empty name gives 0, no entry.
+    ''' </summary>
+    Private Function LookupID(ByVal strTable As String, ByVal strNameColumn As String, ByVal strName As String, ByVal strParentColumn As String, ByVal lngParent_ID As Long) As Long
+        If Len(strName) = 0 Then Return 0
+        Dim cmd As New OleDb.OleDbCommand("SELECT " & strNameColumn & "_ID FROM " & strTable & " WHERE " & strNameColumn & " = ?", SharedState.MainConnection)
+        cmd.Parameters.AddWithValue("@" & strNameColumn, strName)
+        Dim objID As Object = cmd.ExecuteScalar()
+        If Not objID Is Nothing Then Return CLng(objID)
+        If Len(strParentColumn) = 0 Then Return InsertRow(strTable, New String() {strNameColumn}, New Object() {strName})
+        Return InsertRow(strTable, New String() {strNameColumn, strParentColumn}, New Object() {strName, lngParent_ID})
+    End Function
 End Module

@@ -160,13 +160,13 @@ Module Helpers
                 Kill(pstrCompacted)
                 FileCopy(strDatabasePath & "\Backup_" & strDatabaseName, pstrOriginal)
                 MsgBox("Last good copy of the database was restored." & vbNewLine & "You need to re-start " & AppSettings.SettingText01)
-                SharedWindowRegistry.PrimaryBrowser.MainForm.Icon = Nothing
+                SharedWindowRegistry.PrimaryBrowser.TrayIcon.Icon = Nothing
                 End
 
             Catch ex2 As Exception
                 MsgBox("Compact and Repair Roll-back failed!")
                 MsgBox(AppSettings.SettingText01 & " will now shut down.")
-                SharedWindowRegistry.PrimaryBrowser.MainForm.Icon = Nothing
+                SharedWindowRegistry.PrimaryBrowser.TrayIcon.Icon = Nothing
                 End
             End Try
         End Try
@@ -859,6 +859,47 @@ Module Helpers
             MsgBox("Found Local Drive, drive letter: " & objItem("DeviceID").ToString & "(" & objItem("Description").ToString & ")")
         Next
 
+    End Sub
+
+    ''' <summary>
+    ''' Shows the AppMessage row with this id in AppMessageForm and waits until it is closed. A row
+    ''' that is missing or that its reader has disposed of is not shown.
+    ''' </summary>
+    Public Sub LogAppMessage(ByVal lngAppMessage_ID As Long)
+        Dim drMessage As DataRow = SharedState.TagTable.Rows.Find(lngAppMessage_ID)
+
+        If drMessage Is Nothing Then Exit Sub
+        If drMessage("Disposed") Then Exit Sub
+
+        SharedWindowRegistry.ThirdWindow = New AppMessageForm
+        SharedWindowRegistry.ThirdWindow.MessageRow = drMessage
+        SharedWindowRegistry.ThirdWindow.ShowDialog()
+        SharedWindowRegistry.ThirdWindow = Nothing
+    End Sub
+
+    '** The help texts, notices and prompts below are AppMessage rows too.
+    Public Sub OpenWindow(ByVal lngAppMessage_ID As Long)
+        LogAppMessage(lngAppMessage_ID)
+    End Sub
+
+    Public Sub SetHelpContext(ByVal lngAppMessage_ID As Long)
+        LogAppMessage(lngAppMessage_ID)
+    End Sub
+
+    Public Sub ShowHelpTopic(ByVal lngAppMessage_ID As Long)
+        LogAppMessage(lngAppMessage_ID)
+    End Sub
+
+    Public Sub PromptBeforeQuit(ByVal lngAppMessage_ID As Long)
+        LogAppMessage(lngAppMessage_ID)
+    End Sub
+
+    Public Sub Beep(ByVal lngAppMessage_ID As Long)
+        LogAppMessage(lngAppMessage_ID)
+    End Sub
+
+    Public Sub Wait(ByVal lngAppMessage_ID As Long)
+        LogAppMessage(lngAppMessage_ID)
     End Sub
 
 End Module

@@ -160,4 +160,40 @@ Public Class ImageZoomForm
         End If
     End Sub
 
+    ''' <summary>
+    ''' Shows the picture of the contact open in the main window, at the size and place last used for
+    ''' that contact. Tag keeps the contact's id, which the Closing handler saves the size under.
+    ''' </summary>
+    Private Sub ImageZoomForm_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim rowx() As DataRow
+
+        Me.Tag = SharedState.StopTicks
+        DefaultFormTop = Me.Top
+        DefaultFormLeft = Me.Left
+        DefaultFormWidth = Me.Width
+        DefaultFormHeight = Me.Height
+        getZoomImage(SharedState.ReportPageCount)
+        ContactPictureBox.Image = ContactImage
+        ScaleImageToWindow = Not ContactImage Is Nothing
+
+        rowx = SharedState.LogDataSet.Tables("ImageZoomFormSizes").Select("Contact_ID = '" & Me.Tag & "'")
+        If rowx.Length > 0 Then
+            DefaultFormTop = rowx(0)("DefaultFormTop")
+            DefaultFormLeft = rowx(0)("DefaultFormLeft")
+            DefaultFormWidth = rowx(0)("DefaultFormWidth")
+            DefaultFormHeight = rowx(0)("DefaultFormHeight")
+            Me.Width = rowx(0)("FormWidth")
+            Me.Height = rowx(0)("FormHeight")
+            Me.Top = rowx(0)("FormTop")
+            Me.Left = rowx(0)("FormLeft")
+        End If
+        SetButtonHoverHandlers(Me)
+        setScrollButtonResize()
+    End Sub
+
+    Private Sub LoadContactButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        SharedWindowRegistry.PrimaryBrowser.LoadContact(CLng(Me.Tag))
+        SharedWindowRegistry.PrimaryBrowser.Activate()
+    End Sub
+
 End Class

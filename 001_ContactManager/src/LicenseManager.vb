@@ -56,7 +56,7 @@ Module LicenseManager
 
     End Sub
 
-    Private Sub ValidateRegisteredProduct()
+    Friend Sub ValidateRegisteredProduct()
 
         'Get global variables:
         AppSettings.SettingText08 = SharedState.MainTable.Rows(0)("ProductSiteURL")
@@ -295,7 +295,7 @@ TRY_UPDATE_EVALDATES:
         Return strReturn
     End Function
 
-    Private Sub LoadRegistryInfo()
+    Friend Sub LoadRegistryInfo()
 
 TRY_LOGIN_USR:
         Try
@@ -497,3 +497,9 @@ TRY_DB3_CONNECT:
     End Sub
 
 End Module
+
+''' <summary>
+''' The type of LicenseManager's state field, which holds no members.
+''' </summary>
+Public Class StateStore
+End Class

@@ -12,4 +12,26 @@ Public Class SharedWindowRegistry
     Public Shared Property FourthWindow As ProgressDialog
     Public Shared Property ImageZoomWindow As ImageZoomForm
     Public Shared Property FifthWindow As AboutForm
+
+    ''' <summary>
+    ''' The progress window of a running update download, or Nothing.
+    ''' </summary>
+    Public Shared Function GetUpdateWindow() As ProgressDialog
+        Return FourthWindow
+    End Function
+
+    ''' <summary>
+    ''' The main window is no MDI container, so this is Nothing unless it becomes one.
+    ''' </summary>
+    Public Shared Function GetActiveMDIChild() As Form
+        If PrimaryBrowser Is Nothing Then Return Nothing
+        Return PrimaryBrowser.ActiveMdiChild
+    End Function
+End Class
+
+''' <summary>
+''' The window type of SharedWindowRegistry.SecondaryBrowser, a plain form.
+''' </summary>
+Public Class SecondaryBrowserForm
+    Inherits System.Windows.Forms.Form
 End Class

@@ -140,8 +140,8 @@ Public Class SmtpSettingsForm
             ' it and the label refresh succeed.
             Call LicenseManager.LoadSystemParameters()
 
-            SharedWindowRegistry.PrimaryBrowser().lblCompanyName.Text = AppSettings.SettingText32
-            SharedWindowRegistry.PrimaryBrowser().lblModuleName.Text = AppSettings.SettingText33
+            SharedWindowRegistry.PrimaryBrowser().TextFourth.Text = AppSettings.SettingText32
+            SharedWindowRegistry.PrimaryBrowser().TextThird.Text = AppSettings.SettingText33
 
             Me.Close()
         Catch ex As Exception

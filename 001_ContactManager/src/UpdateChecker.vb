@@ -67,6 +67,74 @@ Friend Module UpdateChecker
     End If
   End Sub
 
+  ''' <summary>
+  ''' Reads the version the update site offers (Version.txt beside the package) and compares it with
+  ''' this build's own. A site that cannot be read is reported unless the check is silent.
+  ''' </summary>
+  Private Function IsUpdateAvailable(ByVal booSilentCheck As Boolean) As Boolean
+    updateUrl = AppSettings.SettingText09 & AppSettings.SettingText10
+    Try
+      versionText = New System.Net.WebClient().DownloadString(updateUrl & "Version.txt")
+      remoteVersion = Trim(versionText)
+      Return New Version(remoteVersion) > New Version(AppSettings.SettingText14)
+    Catch ex As Exception
+      If Not booSilentCheck Then
+        MsgBox("Could not check for updates at " & updateUrl & vbNewLine & ex.Message)
+        errorReported = True
+      End If
+      Return False
+    End Try
+  End Function
+
+  ''' <summary>
+  ''' Fetches the package into the install folder's Updates folder while the progress window shows
+  ''' how far it got; its Cancel stops the download.
+  ''' </summary>
+  Private Sub DownloadUpdate()
+    downloadFolder = Application.StartupPath & "\Updates"
+    System.IO.Directory.CreateDirectory(downloadFolder)
+    localFileName = downloadFolder & "\321Setup.msi"
+    SharedWindowRegistry.FourthWindow = New ProgressDialog
+    progressForm = SharedWindowRegistry.FourthWindow
+    SharedWindowRegistry.FourthWindow.MessageLabel.Text = "Downloading " & remoteVersion & " from " & updateUrl
+    SharedWindowRegistry.FourthWindow.Show()
+    Notifier = New FileDownloader
+    Notifier.Download(updateUrl & "321Setup.msi", localFileName)
+    Do While Not Notifier Is Nothing
+      Application.DoEvents()
+      If SharedWindowRegistry.FourthWindow._cancelRequested Then
+        SharedWindowRegistry.FourthWindow._cancelRequested = False
+        Notifier.Cancel()
+      End If
+      Thread.Sleep(20)
+    Loop
+  End Sub
+
+  Private Sub Notifier_ProgressChanged(ByVal BytesReceived As Long, ByVal TotalBytes As Long) Handles Notifier.ProgressChanged
+    fileSize = TotalBytes
+    If TotalBytes > 0 Then SharedWindowRegistry.FourthWindow.Progress.Value = CInt(BytesReceived * 100 \ TotalBytes)
+  End Sub
+
+  ''' <summary>
+  ''' A finished package is handed to the updater, which takes the install folder as its command
+  ''' line, and the program ends so that the updater can replace it.
+  ''' </summary>
+  Private Sub Notifier_DownloadCompleted(ByVal Cancelled As Boolean, ByVal ErrorMessage As String) Handles Notifier.DownloadCompleted
+    Notifier = Nothing
+    SharedWindowRegistry.FourthWindow.Close()
+    SharedWindowRegistry.FourthWindow = Nothing
+    If Cancelled Then
+      MsgBox("The update download was cancelled.")
+    ElseIf ErrorMessage.Length > 0 Then
+      MsgBox("The update could not be downloaded:" & vbNewLine & ErrorMessage)
+    Else
+      MsgBox("The update was downloaded, " & AppSettings.SettingText01 & " will now close to install it.")
+      Process.Start(Application.StartupPath & "\Update.exe", Application.StartupPath)
+      SharedWindowRegistry.PrimaryBrowser.TrayIcon.Icon = Nothing
+      End
+    End If
+  End Sub
+
   Private downloadThread As Thread
 
 

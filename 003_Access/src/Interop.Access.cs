@@ -93,12 +93,9 @@ namespace Access
     /// Managed handler type for ItemAdded. It is not visible to COM, and its signature must match
     /// the event interface method exactly.
     /// </summary>
-    [System.Reflection.DefaultMemberAttribute("Invoke")]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _References_Events_ItemAddedEventHandler([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Reference Reference);
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _References_Events_ItemRemovedEventHandler([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Reference Reference);
     
@@ -312,69 +309,54 @@ namespace Access
     /// The delegates mirror the event interfaces one for one, and each signature, including its ref
     /// and out modifiers, must match exactly.
     /// </summary>
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _ReportEvents_OpenEventHandler(out short Cancel);
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _ReportEvents_CloseEventHandler();
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _ReportEvents_ActivateEventHandler();
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _ReportEvents_DeactivateEventHandler();
     
     /// <summary>
     /// Response is out, so every handler path must assign it.
     /// </summary>
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _ReportEvents_ErrorEventHandler(ref short DataErr, out short Response);
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _ReportEvents_NoDataEventHandler(out short Cancel);
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _ReportEvents_PageEventHandler();
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SectionEvents_ClickEventHandler();
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SectionEvents_DblClickEventHandler(out short Cancel);
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SectionEvents_MouseDownEventHandler(ref short Button, ref short Shift, ref float X, ref float Y);
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SectionEvents_MouseMoveEventHandler(ref short Button, ref short Shift, ref float X, ref float Y);
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SectionEvents_MouseUpEventHandler(ref short Button, ref short Shift, ref float X, ref float Y);
     
     /// <summary>
     /// Cancel is out and must be assigned even when the handler does not cancel.
     /// </summary>
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SectionInReportEvents_FormatEventHandler(out short Cancel, ref short FormatCount);
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SectionInReportEvents_PrintEventHandler(out short Cancel, ref short PrintCount);
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SectionInReportEvents_RetreatEventHandler();
     #pragma warning restore 1591

@@ -82,22 +82,18 @@ namespace Access {
         void Exit(out short Cancel);
     }
     
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SubFormEvents_EnterEventHandler();
 
     /// <summary>
     /// Cancel is out, so the handler must assign it on every path.
     /// </summary>
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SubFormEvents_ExitEventHandler(out short Cancel);
 
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SubReportEvents_EnterEventHandler();
 
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _SubReportEvents_ExitEventHandler(out short Cancel);
 }

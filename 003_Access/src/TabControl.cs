@@ -90,33 +90,27 @@ namespace Access {
     /// <summary>
     /// Delegate signatures must match _TabControlEvents exactly, including ref and out.
     /// </summary>
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _TabControlEvents_ChangeEventHandler();
 
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _TabControlEvents_ClickEventHandler();
 
     /// <summary>
     /// Cancel is out and must be assigned by every handler.
     /// </summary>
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _TabControlEvents_DblClickEventHandler(out short Cancel);
 
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _TabControlEvents_KeyDownEventHandler(ref short KeyCode, ref short Shift);
 
     /// <summary>
     /// A handler may overwrite KeyAscii before the host uses it.
     /// </summary>
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _TabControlEvents_KeyPressEventHandler(ref short KeyAscii);
 
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _TabControlEvents_KeyUpEventHandler(ref short KeyCode, ref short Shift);
 }

@@ -254,7 +254,7 @@ namespace Access
         /// </summary>
         public void Dispose()
         {
-            Finalize();
+            Release();
             System.GC.SuppressFinalize(this);
         }
     }

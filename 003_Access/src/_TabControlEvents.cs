@@ -7,6 +7,5 @@ namespace Access
    /// the handler returns.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType((short)0x10)]
    public delegate void _TabControlEvents_MouseDownEventHandler([In][Out] ref short Button, [In][Out] ref short Shift, [In][Out] ref float X, [In][Out] ref float Y);
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Handler for a text box AfterUpdate event; it takes no arguments and returns nothing.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType((short)16)]
    public delegate void _TextBoxEvents_AfterUpdateEventHandler();
 }

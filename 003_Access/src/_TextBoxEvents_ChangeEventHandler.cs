@@ -5,7 +5,6 @@ namespace Access
    /// <summary>
    /// Handler for text box Change events; it has no arguments.
    /// </summary>
-   [TypeLibType(16)]
    [ComVisible(false)]
    public delegate void _TextBoxEvents_ChangeEventHandler();
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Handler for a text box click; it has no arguments.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType(16)]
    public delegate void _TextBoxEvents_ClickEventHandler();
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Cancel is out, so every handler must set it before returning.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType(16)]
    public delegate void _TextBoxEvents_DblClickEventHandler(out short Cancel);
 }

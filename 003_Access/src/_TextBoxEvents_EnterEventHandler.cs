@@ -5,7 +5,6 @@ namespace Access
    /// <summary>
    /// Handler for a text box Enter event; it has no arguments.
    /// </summary>
-   [TypeLibType(16)]
    [ComVisible(false)]
    public delegate void _TextBoxEvents_EnterEventHandler();
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Handler for a text box Exit event; Cancel is out and has to be assigned.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType(16)]
    public delegate void _TextBoxEvents_ExitEventHandler(out short Cancel);
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Handler raised when a text box gets focus; it has no arguments.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType((short)16)]
    public delegate void _TextBoxEvents_GotFocusEventHandler();
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Handler for a text box key-down; both refs are marshalled back to the caller.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType((short)16)]
    public delegate void _TextBoxEvents_KeyDownEventHandler([In][Out] ref short KeyCode, [In][Out] ref short Shift);
 }

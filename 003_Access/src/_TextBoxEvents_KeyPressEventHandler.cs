@@ -6,6 +6,5 @@ namespace Access
    /// Handler for a text box key press; KeyAscii is marshalled back, so the handler may change it.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType((short)16)]
    public delegate void _TextBoxEvents_KeyPressEventHandler([In][Out] ref short KeyAscii);
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Handler for a text box key-up; KeyCode and Shift flow back to the caller.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType((short)16)]
    public delegate void _TextBoxEvents_KeyUpEventHandler([In][Out] ref short KeyCode, [In][Out] ref short Shift);
 }

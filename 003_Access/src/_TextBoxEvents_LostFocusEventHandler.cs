@@ -5,7 +5,6 @@ namespace Access
    /// <summary>
    /// Handler raised when a text box loses focus; it has no arguments.
    /// </summary>
-   [TypeLibType(16)]
    [ComVisible(false)]
    public delegate void _TextBoxEvents_LostFocusEventHandler();
 }

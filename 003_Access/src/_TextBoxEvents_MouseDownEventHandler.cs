@@ -5,7 +5,6 @@ namespace Access
    /// <summary>
    /// Handler for a text box mouse-down; all four arguments are in/out refs.
    /// </summary>
-   [TypeLibType((short)16)]
    [ComVisible(false)]
    public delegate void _TextBoxEvents_MouseDownEventHandler([In][Out] ref short Button, [In][Out] ref short Shift, [In][Out] ref float X, [In][Out] ref float Y);
 }

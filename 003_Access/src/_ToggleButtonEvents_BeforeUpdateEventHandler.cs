@@ -6,6 +6,5 @@ namespace Access
    /// Handler for a toggle button BeforeUpdate event; Cancel is out and must be assigned.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType(16)]
    public delegate void _ToggleButtonEvents_BeforeUpdateEventHandler(out short Cancel);
 }

@@ -5,7 +5,6 @@ namespace Access
    /// <summary>
    /// Handler for a toggle button click; it has no arguments.
    /// </summary>
-   [TypeLibType(16)]
    [ComVisible(false)]
    public delegate void _ToggleButtonEvents_ClickEventHandler();
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Handler for a toggle button Enter event; it has no arguments.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType(16)]
    public delegate void _ToggleButtonEvents_EnterEventHandler();
 }

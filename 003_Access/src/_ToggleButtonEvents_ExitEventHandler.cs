@@ -6,6 +6,5 @@ namespace Access
    /// Handler for a toggle button Exit event; Cancel is out.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType(16)]
    public delegate void _ToggleButtonEvents_ExitEventHandler(out short Cancel);
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Handler raised when a toggle button gets focus; it has no arguments.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType(16)]
    public delegate void _ToggleButtonEvents_GotFocusEventHandler();
 }

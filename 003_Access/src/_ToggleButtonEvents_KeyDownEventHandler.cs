@@ -6,6 +6,5 @@ namespace Access
    /// Handler for a toggle button key-down; both refs are marshalled back.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType(16)]
    public delegate void _ToggleButtonEvents_KeyDownEventHandler([In] [Out] ref short KeyCode, [In][Out] ref short Shift);
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Handler for a toggle button key-up; KeyCode and Shift are in/out.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType(16)]
    public delegate void _ToggleButtonEvents_KeyUpEventHandler([In][Out] ref short KeyCode, [In][Out] ref short Shift);
 }

@@ -5,7 +5,6 @@ namespace Access
    /// <summary>
    /// Handler for a toggle button mouse-down; all four arguments are in/out refs.
    /// </summary>
-   [TypeLibType(16)]
    [ComVisible(false)]
    public delegate void _ToggleButtonEvents_MouseDownEventHandler([In][Out] ref short Button, [In][Out] ref short Shift, [In][Out] ref float X, [In][Out] ref float Y);
 }

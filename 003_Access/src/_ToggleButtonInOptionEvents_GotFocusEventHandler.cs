@@ -5,7 +5,6 @@ namespace Access
    /// <summary>
    /// Handler raised when an option-group toggle button gets focus.
    /// </summary>
-   [TypeLibType(16)]
    [ComVisible(false)]
    public delegate void _ToggleButtonInOptionEvents_GotFocusEventHandler();
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Handler for an option-group toggle button key-down; both refs flow back.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType(16)]
    public delegate void _ToggleButtonInOptionEvents_KeyDownEventHandler([In] [Out] ref short KeyCode, [In] [Out] ref short Shift);
 }

@@ -6,6 +6,5 @@ namespace Access
    /// Handler for an option-group toggle button key press; KeyAscii is in/out.
    /// </summary>
    [ComVisible(false)]
-   [TypeLibType(16)]
    public delegate void _ToggleButtonInOptionEvents_KeyPressEventHandler([In][Out] ref short KeyAscii);
 }

@@ -5,7 +5,6 @@ namespace Access
    /// <summary>
    /// Handler raised when an option-group toggle button loses focus.
    /// </summary>
-   [TypeLibType((short)16)]
    [ComVisible(false)]
    public delegate void _ToggleButtonInOptionEvents_LostFocusEventHandler();
 }

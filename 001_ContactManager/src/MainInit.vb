@@ -1,0 +1,39 @@
+''' <summary>
+''' The program's start: one copy at a time, the databases and the registration or evaluation
+''' check, the schema changes waiting in the data folder, then the main window.
+''' </summary>
+Module MainInit
+
+    Public Sub Main()
+        If LicenseManager.IsAlreadyRunning() Then End
+        AppInitialize()
+        Application.Run(SharedWindowRegistry.PrimaryBrowser)
+    End Sub
+
+    Public Sub AppInitialize()
+        ' The program's folder holds ErrorLog.txt, the user manual and the default backup folder.
+        AppSettings.SettingText29 = Application.StartupPath
+
+        LicenseManager.LoadRegistryInfo()
+        LicenseManager.ValidateRegisteredProduct()
+        LicenseManager.LoadSystemParameters()
+        DbMaintenance.ImportPendingXmlFiles()
+
+        ' Started with Windows (the Run key adds -silent): the window stays in the tray.
+        SharedState.IsRepairRunning = InStr(Command(), "-silent") > 0
+        ' No SMTP server saved yet: the SMTP settings dialog opens with the window.
+        SharedState.IsDirty = Len(AppSettings.SettingText32) = 0
+
+        AddHandler Application.ThreadException, AddressOf ShowUnhandledError
+        SharedWindowRegistry.PrimaryBrowser = New ContactForm
+
+        UpdateChecker.IsCheckEnabled = DialogPreferences.IsAskEnabled("CHECK_FOR_UPDATES_ON_STARTUP")
+        If UpdateChecker.IsCheckEnabled Then UpdateChecker.CheckForUpdates(True)
+    End Sub
+
+    Private Sub ShowUnhandledError(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
+        SharedWindowRegistry.ContactCacheWindow = New ErrorDialog
+        SharedWindowRegistry.ContactCacheWindow.ShowError(e.Exception, 0)
+    End Sub
+
+End Module
