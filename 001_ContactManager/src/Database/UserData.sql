@@ -352,5 +352,5 @@ CREATE TABLE IPAddress (
     Published YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 0
 );
 
--- The one user, signed in without a password (config LoginUserName "default", LoginPassword "").
+-- The one user: a "Default User" with no password, signed in without the login dialog.
 INSERT INTO Users (UserName, UserPassword, UserFullName, UserRole, UserGroup_ID) VALUES ('default', '', 'Default User', 'Default User', 1);

@@ -1,0 +1,18 @@
+#!/bin/bash
+# Starts the contact manager from its build folder under Mono: builds it, creates each missing
+# database from its script as setup did (the user data with the install day as the first
+# evaluation day), and shows it on $DISPLAY, or under Xvfb when there is none.
+set -e
+cd "$(dirname "$0")/src"
+dotnet build -nologo -v q ContactManager.vbproj >/dev/null
+cd bin/Debug/net48
+mkdir -p Data Pictures
+[ -f Data/Resource.mdb ] || sqlite3 Data/Resource.mdb < Database/Resource.sql
+[ -f Data/Users.mdb ] || sqlite3 Data/Users.mdb < Database/UserPreferences.sql
+if [ ! -f Data/321-ContactMDX.mdb ]; then
+    sqlite3 Data/321-ContactMDX.mdb < Database/UserData.sql
+    sqlite3 Data/321-ContactMDX.mdb "INSERT INTO EvalDates (EvalDate, Context) VALUES (strftime('%m/%d/%Y', 'now', 'localtime'), 'EVAL_DATE');"
+fi
+export MONO_IOMAP=all
+if [ -n "$DISPLAY" ]; then exec mono 321-Contact.Net.exe "$@"; fi
+exec xvfb-run -a mono 321-Contact.Net.exe "$@"

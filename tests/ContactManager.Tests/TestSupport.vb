@@ -1,0 +1,147 @@
+''' <summary>
+''' A fresh install for each test: the three databases made from the shipped scripts (with the
+''' install day as the only evaluation day), in a folder of its own that becomes the current
+''' folder, as the start script does. Modal windows that a test opens are answered by Dialogs.
+''' </summary>
+Public Class Install
+    Implements IDisposable
+
+    Public ReadOnly Folder As String
+
+    Public Sub New(Optional ByVal evalDays As Integer = 1)
+        Folder = IO.Path.Combine(IO.Path.GetTempPath(), "cm-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(Folder, "Data"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(Folder, "Pictures"))
+        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
+        IO.File.Copy(IO.Path.Combine(bin, "UserPreferences.xml"), IO.Path.Combine(Folder, "UserPreferences.xml"))
+        Sql("Resource.mdb", IO.File.ReadAllText(IO.Path.Combine(bin, "Database", "Resource.sql")))
+        Sql("Users.mdb", IO.File.ReadAllText(IO.Path.Combine(bin, "Database", "UserPreferences.sql")))
+        Sql("321-ContactMDX.mdb", IO.File.ReadAllText(IO.Path.Combine(bin, "Database", "UserData.sql")))
+        For d As Integer = evalDays - 1 To 0 Step -1
+            Sql("321-ContactMDX.mdb", "INSERT INTO EvalDates (EvalDate, Context) VALUES ('" & Today.AddDays(-d).ToString("MM/dd/yyyy") & "', 'EVAL_DATE');")
+        Next
+        Environment.CurrentDirectory = Folder
+    End Sub
+
+    ''' <summary>Runs SQL on one of the databases with the sqlite3 tool, as the start script does.</summary>
+    Public Sub Sql(ByVal database As String, ByVal statements As String)
+        Dim p As New Process()
+        p.StartInfo = New ProcessStartInfo("sqlite3", IO.Path.Combine(Folder, "Data", database)) With {.UseShellExecute = False, .RedirectStandardInput = True}
+        p.Start()
+        p.StandardInput.Write(statements)
+        p.StandardInput.Close()
+        p.WaitForExit()
+    End Sub
+
+    ''' <summary>The first column of the first row a query gives, read with the sqlite3 tool.</summary>
+    Public Function Scalar(ByVal database As String, ByVal query As String) As String
+        Dim p As New Process()
+        p.StartInfo = New ProcessStartInfo("sqlite3", IO.Path.Combine(Folder, "Data", database) & " """ & query.Replace("""", "\""") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        p.Start()
+        Dim result As String = p.StandardOutput.ReadToEnd().Trim()
+        p.WaitForExit()
+        Return result
+    End Function
+
+    ''' <summary>Sub Main's start, without its message loop: the window is created and loaded.</summary>
+    Public Function Start() As ContactForm
+        MainInit.AppInitialize()
+        SharedWindowRegistry.PrimaryBrowser.Show()
+        Application.DoEvents()
+        Return SharedWindowRegistry.PrimaryBrowser
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If SharedWindowRegistry.PrimaryBrowser IsNot Nothing Then
+            SharedWindowRegistry.PrimaryBrowser.TrayIcon.Dispose()
+            SharedWindowRegistry.PrimaryBrowser.Dispose()
+            SharedWindowRegistry.PrimaryBrowser = Nothing
+        End If
+        Dialogs.Reset()
+        For Each c In {SharedState.MainConnection, SharedState.RepairConnection, SharedState.BackupConnection}
+            If c IsNot Nothing Then c.Close()
+        Next
+        Environment.CurrentDirectory = IO.Path.GetTempPath()
+        Try
+            IO.Directory.Delete(Folder, True)
+        Catch
+        End Try
+    End Sub
+End Class
+
+''' <summary>
+''' Answers the modal windows (message boxes and the program's dialogs) that open while a test
+''' runs, in order: each queued answer is given the window and closes it; a window with no answer
+''' left is closed as with OK. Shown keeps each window's caption and message.
+''' </summary>
+Public Class Dialogs
+    Public Shared ReadOnly Shown As New List(Of String)
+    Private Shared ReadOnly Answers As New Queue(Of Action(Of Form))
+    Private Shared WithEvents Ticker As Timer
+    Private Shared ReadOnly Handled As New HashSet(Of Form)
+
+    ''' <summary>Queues one answer per window; a message box gets the DialogResult given.</summary>
+    Public Shared Sub Answer(ParamArray results As DialogResult())
+        For Each r In results
+            Dim result As DialogResult = r
+            Answers.Enqueue(Sub(f) f.DialogResult = result)
+        Next
+        StartWatching()
+    End Sub
+
+    Public Shared Sub Answer(ByVal handler As Action(Of Form))
+        Answers.Enqueue(handler)
+        StartWatching()
+    End Sub
+
+    ''' <summary>Closes whatever opens, so that a test is not held up by it.</summary>
+    Public Shared Sub StartWatching()
+        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
+        If Ticker Is Nothing Then Ticker = New Timer With {.Interval = 50}
+        Ticker.Start()
+    End Sub
+
+    Public Shared Sub Reset()
+        If Ticker IsNot Nothing Then Ticker.Stop()
+        Answers.Clear()
+        Shown.Clear()
+        Handled.Clear()
+    End Sub
+
+    Public Shared Function Message(ByVal f As Form) As String
+        Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If field IsNot Nothing Then Return CStr(field.GetValue(f))
+        Return f.Text & ": " & Texts(f)
+    End Function
+
+    Private Shared Function Texts(ByVal c As Control) As String
+        Dim result As String = ""
+        For Each child As Control In c.Controls
+            If TypeOf child Is TextBoxBase OrElse TypeOf child Is Label Then result &= child.Text & " "
+            result &= Texts(child)
+        Next
+        Return result
+    End Function
+
+    Private Shared Sub OnTick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.Modal AndAlso f.Visible AndAlso Handled.Add(f) Then
+                Shown.Add(Message(f))
+                If Answers.Count > 0 Then
+                    Answers.Dequeue()(f)
+                Else
+                    f.DialogResult = DialogResult.OK
+                End If
+                Exit For
+            End If
+        Next
+    End Sub
+End Class
+
+''' <summary>Thrown from an answer to leave a window's caller before it ends the program.</summary>
+Public Class StopProgramException
+    Inherits Exception
+End Class
+
+' The program keeps its state in shared modules, so its tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>

@@ -1,0 +1,21 @@
+Public Class UtilityTests
+
+    <Fact>
+    Public Sub StringCipherDecryptsWhatItEncryptedOnlyWithTheSamePassword()
+        Dim secret As String = StringCipher.Encrypt("Ann|Lee|Acme|ann@acme.test|PE-1.2|HOST", "pass-1")
+        Assert.Equal("Ann|Lee|Acme|ann@acme.test|PE-1.2|HOST", StringCipher.Decrypt(secret, "pass-1"))
+        Assert.NotEqual("Ann|Lee|Acme|ann@acme.test|PE-1.2|HOST", StringCipher.Decrypt(secret, "pass-2"))
+    End Sub
+
+    <Fact>
+    Public Sub ConvertFileDelimitersKeepsQuotedCommasAndJoinsBrokenLines()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim csv As String = IO.Path.Combine(folder, "book.csv")
+        IO.File.WriteAllLines(csv, {"First,Last,Notes", "Ann,Lee,""met in Rome, 2003""", "Bob,Ray,two", "line note"})
+        CsvUtilities.ConvertFileDelimiters(csv, ",", "|", 2)
+        Assert.Equal({"First|Last|Notes", "Ann|Lee|""met in Rome, 2003""", "Bob|Ray|two line note"}, IO.File.ReadAllLines(IO.Path.Combine(folder, "book.tmp")))
+        IO.Directory.Delete(folder, True)
+    End Sub
+
+End Class
