@@ -1,3 +1,6 @@
+' The program keeps its state in shared modules, so its tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' A fresh install for each test: the three databases made from the shipped scripts (with the
 ''' install day as the only evaluation day), in a folder of its own that becomes the current
@@ -142,6 +145,3 @@ End Class
 Public Class StopProgramException
     Inherits Exception
 End Class
-
-' The program keeps its state in shared modules, so its tests run one at a time.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
