@@ -1964,7 +1964,6 @@ Partial Public Class ContactForm
         Me.ClientSize = New System.Drawing.Size(1000, 686)
         Me.Name = "ContactForm"
         Me.Text = "321-Contact.Net"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.ResumeLayout(False)
     End Sub
 

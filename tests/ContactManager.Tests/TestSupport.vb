@@ -11,7 +11,8 @@ Public Class Install
 
     Public ReadOnly Folder As String
 
-    Public Sub New(Optional ByVal evalDays As Integer = 1)
+    Public Sub New(Optional ByVal evalDays As Integer = 1, Optional ByVal lastEvalDay As Date = Nothing)
+        If lastEvalDay = Nothing Then lastEvalDay = Today
         Folder = IO.Path.Combine(IO.Path.GetTempPath(), "cm-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(IO.Path.Combine(Folder, "Data"))
         IO.Directory.CreateDirectory(IO.Path.Combine(Folder, "Pictures"))
@@ -21,7 +22,7 @@ Public Class Install
         Sql("Users.mdb", IO.File.ReadAllText(IO.Path.Combine(bin, "Database", "UserPreferences.sql")))
         Sql("321-ContactMDX.mdb", IO.File.ReadAllText(IO.Path.Combine(bin, "Database", "UserData.sql")))
         For d As Integer = evalDays - 1 To 0 Step -1
-            Sql("321-ContactMDX.mdb", "INSERT INTO EvalDates (EvalDate, Context) VALUES ('" & Today.AddDays(-d).ToString("MM/dd/yyyy") & "', 'EVAL_DATE');")
+            Sql("321-ContactMDX.mdb", "INSERT INTO EvalDates (EvalDate, Context) VALUES ('" & lastEvalDay.AddDays(-d).ToString("MM/dd/yyyy") & "', 'EVAL_DATE');")
         Next
         Environment.CurrentDirectory = Folder
     End Sub
