@@ -12,6 +12,7 @@ Public Class Install
     Public ReadOnly Folder As String
 
     Public Sub New(Optional ByVal evalDays As Integer = 1, Optional ByVal lastEvalDay As Date = Nothing)
+        ResetProgramState()
         If lastEvalDay = Nothing Then lastEvalDay = Today
         Folder = IO.Path.Combine(IO.Path.GetTempPath(), "cm-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(IO.Path.Combine(Folder, "Data"))
@@ -25,6 +26,21 @@ Public Class Install
             Sql("321-ContactMDX.mdb", "INSERT INTO EvalDates (EvalDate, Context) VALUES ('" & lastEvalDay.AddDays(-d).ToString("MM/dd/yyyy") & "', 'EVAL_DATE');")
         Next
         Environment.CurrentDirectory = Folder
+    End Sub
+
+    ''' <summary>
+    ''' Each test is a new start of the program, whose modules keep their state for the life of
+    ''' the process: their fields go back to their first values.
+    ''' </summary>
+    Private Shared Sub ResetProgramState()
+        For Each t As Type In GetType(ContactForm).Assembly.GetTypes()
+            If t.IsDefined(GetType(Microsoft.VisualBasic.CompilerServices.StandardModuleAttribute), False) OrElse t Is GetType(SharedWindowRegistry) Then
+                For Each f In t.GetFields(Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)
+                    If Not f.IsLiteral Then f.SetValue(Nothing, If(f.FieldType.IsValueType, Activator.CreateInstance(f.FieldType), Nothing))
+                Next
+                If t.TypeInitializer IsNot Nothing Then t.TypeInitializer.Invoke(Nothing, Nothing)
+            End If
+        Next
     End Sub
 
     ''' <summary>Runs SQL on one of the databases with the sqlite3 tool, as the start script does.</summary>
@@ -110,6 +126,38 @@ Public Class Dialogs
         Answers.Clear()
         Shown.Clear()
         Handled.Clear()
+        ' A window left open by an earlier test is not this test's to answer.
+        Handled.UnionWith(Application.OpenForms.Cast(Of Form)())
+    End Sub
+
+    ''' <summary>The window's caller is left with an exception, before it can end the program.</summary>
+    Public Shared Sub StopProgram()
+        Answer(Sub(f)
+                   LeaveModalLoop(f)
+                   Throw New StopProgramException()
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Undoes what Mono's modal loop set up for the window, which the exception leaving the loop
+    ''' skips: the modal window, the loop's context and the windows it disabled.
+    ''' </summary>
+    Private Shared Sub LeaveModalLoop(ByVal f As Form)
+        Const Any As Reflection.BindingFlags = Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.Instance
+        Dim xplat As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+        xplat.GetMethod("SetModal", Any).Invoke(Nothing, New Object() {f.Handle, False})
+        Dim thread As Type = GetType(Application).GetNestedType("MWFThread", Any)
+        Dim context As ApplicationContext = CType(thread.GetProperty("Context", Any).GetValue(thread.GetProperty("Current", Any).GetValue(Nothing)), ApplicationContext)
+        ' Without its window the loop's context does not end the thread's message loop.
+        context.MainForm = Nothing
+        f.Dispose()
+        For Each other As Form In Application.OpenForms
+            other.Enabled = True
+        Next
+        ' A timer whose Tick throws never ticks again in Mono: a new one takes over.
+        Ticker.Dispose()
+        Ticker = New Timer With {.Interval = 50}
+        Ticker.Start()
     End Sub
 
     Public Shared Function Message(ByVal f As Form) As String
