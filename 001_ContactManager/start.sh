@@ -14,5 +14,7 @@ if [ ! -f Data/321-ContactMDX.mdb ]; then
     sqlite3 Data/321-ContactMDX.mdb "INSERT INTO EvalDates (EvalDate, Context) VALUES (strftime('%m/%d/%Y', 'now', 'localtime'), 'EVAL_DATE');"
 fi
 export MONO_IOMAP=all
+# What the program opens with the desktop goes to the xdg-open stand-in.
+export PATH="$(cd ../../../../../stubs && pwd):$PATH"
 if [ -n "$DISPLAY" ]; then exec mono 321-Contact.Net.exe "$@"; fi
 exec xvfb-run -a mono 321-Contact.Net.exe "$@"

@@ -139,7 +139,7 @@ Public Class AboutForm
             Exit Sub
             'Actions are made on the MDI Child Form, not the MDI Parent!
         End If
-        Process.Start(AppSettings.SettingText08) 'Go to the product page
+        Helpers.ShellOpen(AppSettings.SettingText08) 'Go to the product page
 
     End Sub
 
@@ -163,7 +163,7 @@ Public Class AboutForm
         ' Shell execution is needed so the mailto: target opens the default mail client instead of
         ' being run as a program.
         pMail.UseShellExecute = True
-        objProc = Process.Start(pMail) 'Send email
+        objProc = Helpers.ShellOpen(pMail) 'Send email
 
     End Sub
 
@@ -183,7 +183,7 @@ Public Class AboutForm
 
         pMail.UseShellExecute = True
 
-        objProc = Process.Start(pMail) 'Send email
+        objProc = Helpers.ShellOpen(pMail) 'Send email
 
     End Sub
 

@@ -68,7 +68,7 @@ Partial Public Class ContactForm
 
             Try
                 'NOTE: The “UseShellExecute = True” is important for this to work
-                objProcess = Process.Start(objProcessInfo)
+                objProcess = Helpers.ShellOpen(objProcessInfo)
             Catch e2 As Exception
                 ' Errors are told apart only by their exact message text. Any other exception ends
                 ' the method with no message.

@@ -44,7 +44,7 @@ Partial Public Class ContactForm
         ' Column 3 holds the web address, the column the "Web Address" sort selects. Process.Start
         ' hands it to the shell, which opens it with the default handler.
         Dim strTheFile As String = SearchWebPagesGrid.Item(SearchWebPagesGrid.CurrentRowIndex, 3)
-        Process.Start(strTheFile)
+        Helpers.ShellOpen(strTheFile)
         StatusLine.Text = "Web-Site Loaded"
 
     End Sub
@@ -57,7 +57,7 @@ Partial Public Class ContactForm
             e.Handled = True
             SearchWebPagesGrid.Select(SearchWebPagesGrid.CurrentCell.RowNumber)
             Dim strTheFile As String = SearchWebPagesGrid.Item(SearchWebPagesGrid.CurrentRowIndex, 3)
-            Process.Start(strTheFile)
+            Helpers.ShellOpen(strTheFile)
             StatusLine.Text = "Web-Site Loaded"
         ElseIf e.KeyChar = ChrW(Keys.Escape) Then
             ' Clearing the text raises TextChanged, which removes the filter.
@@ -71,7 +71,7 @@ Partial Public Class ContactForm
             e.Handled = True
             SearchWebPagesGrid.Select(SearchWebPagesGrid.CurrentCell.RowNumber)
             Dim strTheFile As String = SearchWebPagesGrid.Item(SearchWebPagesGrid.CurrentRowIndex, 3)
-            Process.Start(strTheFile)
+            Helpers.ShellOpen(strTheFile)
             StatusLine.Text = "Web-Site Loaded"
         ElseIf e.KeyChar = ChrW(Keys.Escape) Then
             SearchTextBox3.Text = String.Empty

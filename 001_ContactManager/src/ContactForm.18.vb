@@ -236,7 +236,7 @@ Partial Public Class ContactForm
         strMail = "mailto:" & SearchTextBox.Text
         startInfo.FileName = strMail
         startInfo.UseShellExecute = True
-        mailProcess = System.Diagnostics.Process.Start(startInfo)
+        mailProcess = Helpers.ShellOpen(startInfo)
 
     End Sub
 

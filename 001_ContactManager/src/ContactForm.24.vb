@@ -554,7 +554,7 @@ SkipAddingInfoID:
             Dim EmailAddress As String = "mailto:" & SearchTextBox2.Text
             sei.FileName = EmailAddress
             sei.UseShellExecute = True
-            Dim procWord As Diagnostics.Process = Diagnostics.Process.Start(sei)
+            Dim procWord As Diagnostics.Process = Helpers.ShellOpen(sei)
         End If
 
     End Sub

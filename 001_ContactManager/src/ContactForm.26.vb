@@ -416,12 +416,12 @@ Partial Public Class ContactForm
 
     Private Sub OpenFirstWebAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInternetWebAddressSurfTo1.Click
         ' The text is handed to the shell, which opens a URL in the default browser.
-        System.Diagnostics.Process.Start(Me.txtInternetWebAddress1.Text)
+        Helpers.ShellOpen(Me.txtInternetWebAddress1.Text)
         Me.StatusLine.Text = "Web-Site Loaded"
     End Sub
 
     Private Sub OpenSecondWebAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
-        System.Diagnostics.Process.Start(Me.MarginTextBox.Text)
+        Helpers.ShellOpen(Me.MarginTextBox.Text)
         Me.StatusLine.Text = "Web-Site Loaded"
     End Sub
 

@@ -358,7 +358,7 @@ Partial Public Class ContactForm
         ' Shell execution is needed for the mailto URL to open in the default mail program rather
         ' than being run as an executable path.
         startInfo.UseShellExecute = True
-        proc = Process.Start(startInfo)
+        proc = Helpers.ShellOpen(startInfo)
     End Sub
 
     Private Sub RemoveRecipientClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddBccButton.Click

@@ -862,6 +862,26 @@ Module Helpers
     End Sub
 
     ''' <summary>
+    ''' Opens a document, web address or mailto: link with the desktop's default program, as
+    ''' Process.Start does with UseShellExecute on Windows. Mono here starts only programs that
+    ''' way, so the target is handed to xdg-open; a local file that is missing fails as the
+    ''' Windows shell does.
+    ''' </summary>
+    Public Function ShellOpen(ByVal startInfo As ProcessStartInfo) As Process
+        Dim strTarget As String = startInfo.FileName
+
+        If Not strTarget.Contains(":") Or IO.Path.IsPathRooted(strTarget) Then
+            strTarget = strTarget.Replace("\", "/")
+            If Not IO.File.Exists(strTarget) Then Throw New ComponentModel.Win32Exception(2, "The system cannot find the file specified")
+        End If
+        Return Process.Start(New ProcessStartInfo("xdg-open", """" & strTarget & """") With {.UseShellExecute = False})
+    End Function
+
+    Public Function ShellOpen(ByVal strTarget As String) As Process
+        Return ShellOpen(New ProcessStartInfo(strTarget))
+    End Function
+
+    ''' <summary>
     ''' Shows the AppMessage row with this id in AppMessageForm and waits until it is closed. A row
     ''' that is missing or that its reader has disposed of is not shown.
     ''' </summary>

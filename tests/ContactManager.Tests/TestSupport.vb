@@ -26,7 +26,19 @@ Public Class Install
             Sql("321-ContactMDX.mdb", "INSERT INTO EvalDates (EvalDate, Context) VALUES ('" & lastEvalDay.AddDays(-d).ToString("MM/dd/yyyy") & "', 'EVAL_DATE');")
         Next
         Environment.CurrentDirectory = Folder
+        ' What the program opens with the desktop goes to the xdg-open stand-in, which logs it.
+        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", IO.Path.Combine(Folder, "xdg-open.log"))
+        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(Stubs) Then Environment.SetEnvironmentVariable("PATH", Stubs & ":" & Environment.GetEnvironmentVariable("PATH"))
     End Sub
+
+    Public Shared ReadOnly Stubs As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs"))
+
+    ''' <summary>What the program asked the desktop to open, one line each.</summary>
+    Public Function Opened() As String()
+        Dim log As String = IO.Path.Combine(Folder, "xdg-open.log")
+        If Not IO.File.Exists(log) Then Return New String() {}
+        Return IO.File.ReadAllLines(log)
+    End Function
 
     ''' <summary>
     ''' Each test is a new start of the program, whose modules keep their state for the life of
