@@ -63,6 +63,7 @@ Public Class frmUpdate
         End While
 
         Label1.Text = "Re-starting application..."
+        Application.DoEvents()
         pInfo.FileName = "321-Contact.Net.exe"
         pInfo.Arguments = ""
         pInfo.WorkingDirectory = MainInit.GlbCommandLineArg
