@@ -404,6 +404,7 @@ Partial Public Class ContactForm
         ' returned count is the number of rows after the new fill.
         NotesDataSet.Clear()
         NotesAdapter.Fill(NotesDataSet, "FilteredNotes")
+        NotesDataSet.Tables("FilteredNotes").PrimaryKey = New DataColumn() {NotesDataSet.Tables("FilteredNotes").Columns("ContactNote_ID")}
 
         FilterNotes = NotesDataSet.Tables("FilteredNotes").Rows.Count
     End Function
@@ -567,8 +568,7 @@ Partial Public Class ContactForm
 
         Dim row As DataRow
 
-        ' Rows.Find only works when FilteredNotes has a primary key on ContactNote_ID. Without one
-        ' it throws instead of returning Nothing.
+        ' Rows.Find uses FilteredNotes' primary key, ContactNote_ID (set by FilterNotes).
         row = NotesDataSet.Tables("FilteredNotes").Rows.Find(lngContactNote_ID)
 
         If Not row Is Nothing Then

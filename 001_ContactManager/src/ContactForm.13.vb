@@ -149,6 +149,7 @@ Partial Public Class ContactForm
 
             StatusLine.Text = "Contact Loaded"
             MainTabs.SelectedTab = GeneralPage
+            ListTabs.SelectedTab = SitesPage
 
         ElseIf e.KeyChar() = Microsoft.VisualBasic.ChrW( _
             Keys.Escape) Then
@@ -186,6 +187,7 @@ Partial Public Class ContactForm
 
             StatusLine.Text = "Contact Loaded"
             MainTabs.SelectedTab = GeneralPage
+            ListTabs.SelectedTab = SitesPage
 
         ElseIf e.KeyChar() = Microsoft.VisualBasic.ChrW( _
             Keys.Escape) Then
@@ -451,6 +453,7 @@ Partial Public Class ContactForm
             UpdateBusinessMru(SharedState.StopTicks, FilterTextBox.Text, False)
             StatusLine.Text = "Business Contact Loaded"
             MainTabs.SelectedTab = GeneralPage
+            ListTabs.SelectedTab = SitesPage
 
         ElseIf e.KeyChar() = Microsoft.VisualBasic.ChrW( _
             Keys.Escape) Then
@@ -654,6 +657,7 @@ Partial Public Class ContactForm
         _contactsAdapter = New System.Data.OleDb.OleDbDataAdapter(SqlSearchContactsString, SharedState.MainConnection)
         FilteredContactsSet.Clear()
         _contactsAdapter.Fill(FilteredContactsSet, "FilteredContacts")
+        FilteredContactsSet.Tables("FilteredContacts").PrimaryKey = New DataColumn() {FilteredContactsSet.Tables("FilteredContacts").Columns("Contact_ID")}
 
         If Me.FilteredContactsSet.Tables("FilteredContacts").Rows.Count = 0 Then
             StatusLine.Text = "No Contacts are available"
@@ -704,6 +708,7 @@ Partial Public Class ContactForm
         FilteredBusinessesSet.Clear()
         Try
             _businessesAdapter.Fill(FilteredBusinessesSet, "FilteredBusinesses")
+            FilteredBusinessesSet.Tables("FilteredBusinesses").PrimaryKey = New DataColumn() {FilteredBusinessesSet.Tables("FilteredBusinesses").Columns("Contact_ID")}
         Catch e As Exception
             MsgBox(e.ToString)
         End Try

@@ -16,13 +16,14 @@ Partial Public Class ContactForm
             If SharedState.StopTicks > 0 Then
                 SharedState.PauseTicks = SharedState.StopTicks
             End If
-            ' Column 1 of the selected row holds the key passed to LoadContact and the MRU list.
-            SharedState.StopTicks = SearchBusinessesGrid.Item(SearchBusinessesGrid.CurrentRowIndex, 1)
+            ' Column 0 of the selected row holds the key passed to LoadContact and the MRU list.
+            SharedState.StopTicks = SearchBusinessesGrid.Item(SearchBusinessesGrid.CurrentRowIndex, 0)
             StatusLine.Text = "Loading Business Contact..."
             LoadContact(SharedState.StopTicks)
             UpdateBusinessMru(SharedState.StopTicks, FilterTextBox.Text, False)
             StatusLine.Text = "Business Contact Loaded"
             MainTabs.SelectedTab = GeneralPage
+            ListTabs.SelectedTab = SitesPage
         ElseIf e.KeyChar = ChrW(Keys.Escape) Then
             NameInput.Text = String.Empty
         End If

@@ -357,6 +357,7 @@ Partial Public Class ContactForm
     HelpButton.Visible = False
     CloseButton.Visible = False
     AddButton2.Visible = True
+    btnCallTimerStartStop.Visible = True
     BrowseButton4.Visible = True
     LaunchButton.Visible = True
     FirstButton.Visible = True
@@ -451,6 +452,7 @@ Partial Public Class ContactForm
     HelpButton.Visible = False
     CloseButton.Visible = False
     AddButton2.Visible = True
+    btnCallTimerStartStop.Visible = True
     With Me
       .ActiveControl = StatusLine
     End With

@@ -45,6 +45,9 @@ Partial Public Class ContactForm
         SharedState.IsAutoRefreshEnabled = FilteredContactsSet.Tables("FilteredContacts").Rows.Count = 0
         LoadBusinesses("", "")
         SearchBusinessesGrid.DataSource = FilteredBusinessesSet.Tables("FilteredBusinesses")
+        ' Chosen before the notes are loaded: with notes, its handler sets the grid's current cell, which
+        ' Mono refuses while the grid is not shown.
+        ZoomCombo.SelectedIndex = 0
         FilterNotes("", "")
         NotesGrid2.DataSource = NotesDataSet.Tables("FilteredNotes")
         FilterRecipients("", "FirstName")
@@ -57,7 +60,6 @@ Partial Public Class ContactForm
         LoadFavoritesCatalog()
         RebuildContactMenu(True)
         RebuildBusinessMenu(True)
-        ZoomCombo.SelectedIndex = 0
 
         HookAllButtonHoverEvents(Me)
         RefreshTimer2.Enabled = True
