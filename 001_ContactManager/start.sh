@@ -1,7 +1,8 @@
 #!/bin/bash
 # Starts the contact manager from its build folder under Mono: builds it, creates each missing
 # database from its script as setup did (the user data with the install day as the first
-# evaluation day), and shows it on $DISPLAY, or under Xvfb when there is none.
+# evaluation day), and shows it on $DISPLAY, or under Xvfb with a window manager and a system
+# tray when there is none.
 set -e
 cd "$(dirname "$0")/src"
 dotnet build -nologo -v q ContactManager.vbproj >/dev/null
@@ -13,8 +14,11 @@ if [ ! -f Data/321-ContactMDX.mdb ]; then
     sqlite3 Data/321-ContactMDX.mdb < Database/UserData.sql
     sqlite3 Data/321-ContactMDX.mdb "INSERT INTO EvalDates (EvalDate, Context) VALUES (strftime('%m/%d/%Y', 'now', 'localtime'), 'EVAL_DATE');"
 fi
+# Windows has the per-user Run key ("start with Windows"); Mono keeps the registry in files.
+mkdir -p ~/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run
 export MONO_IOMAP=all
 # What the program opens with the desktop goes to the xdg-open stand-in.
 export PATH="$(cd ../../../../../stubs && pwd):$PATH"
 if [ -n "$DISPLAY" ]; then exec mono 321-Contact.Net.exe "$@"; fi
-exec xvfb-run -a mono 321-Contact.Net.exe "$@"
+# Under Xvfb: a window manager (the window gets activated) and a system tray for the tray icon.
+exec xvfb-run -a sh -c 'openbox & trayer --edge bottom --align right & sleep 1; exec mono 321-Contact.Net.exe "$@"' sh "$@"

@@ -112,6 +112,7 @@ Partial Public Class ContactForm
 
         Helpers.CheckMenuItem(3, 8, RecentMenuItem, HelpMenuItem)
         MainTabs.SelectedTab = GeneralPage
+        ListTabs.SelectedTab = SitesPage
         NotesTabControl.SelectedTab = HistoryPage
     End Sub
 
@@ -120,6 +121,7 @@ Partial Public Class ContactForm
 
         Helpers.CheckMenuItem(3, 8, RecentMenuItem, AboutMenuItem)
         MainTabs.SelectedTab = GeneralPage
+        ListTabs.SelectedTab = SitesPage
         NotesTabControl.SelectedTab = ReportPage
     End Sub
 
@@ -127,6 +129,7 @@ Partial Public Class ContactForm
         'Misc Info
         Helpers.CheckMenuItem(3, 8, RecentMenuItem, ExitMenuItem2)
         MainTabs.SelectedTab = GeneralPage
+        ListTabs.SelectedTab = SitesPage
         NotesTabControl.SelectedTab = AdvancedPage
     End Sub
 
@@ -135,6 +138,7 @@ Partial Public Class ContactForm
 
         Helpers.CheckMenuItem(3, 8, RecentMenuItem, SettingsMenuItem)
         MainTabs.SelectedTab = GeneralPage
+        ListTabs.SelectedTab = SitesPage
         NotesTabControl.SelectedTab = TabPgPicture
     End Sub
 
@@ -142,6 +146,7 @@ Partial Public Class ContactForm
         'Contact Notes
         Helpers.CheckMenuItem(3, 8, RecentMenuItem, ToolsMenuItem)
         MainTabs.SelectedTab = GeneralPage
+        ListTabs.SelectedTab = SitesPage
         NotesTabControl.SelectedTab = DetailsTabPage2
     End Sub
 
@@ -149,6 +154,7 @@ Partial Public Class ContactForm
         'Show summary data
         Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewMenuItem)
         MainTabs.SelectedTab = GeneralPage
+        ListTabs.SelectedTab = SitesPage
         NotesTabControl.SelectedTab = SecondTabPage
 
         ActiveControl = CheckOptionFourth

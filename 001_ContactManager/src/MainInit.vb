@@ -8,6 +8,8 @@ Module MainInit
         If LicenseManager.IsAlreadyRunning() Then End
         AppInitialize()
         Application.Run(SharedWindowRegistry.PrimaryBrowser)
+        ' Mono takes the icon out of a system tray only here: left to its finalizer, the exit hangs.
+        SharedWindowRegistry.PrimaryBrowser.TrayIcon.Dispose()
     End Sub
 
     Public Sub AppInitialize()
