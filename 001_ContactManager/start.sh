@@ -16,7 +16,7 @@ if [ ! -f Data/321-ContactMDX.mdb ]; then
 fi
 # Windows has the per-user Run key ("start with Windows"); Mono keeps the registry in files.
 mkdir -p ~/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run
-export MONO_IOMAP=all
+export MONO_IOMAP=all FONTCONFIG_FILE="$(cd ../../../.. && pwd)/fonts.conf"
 # What the program opens with the desktop goes to the xdg-open stand-in.
 export PATH="$(cd ../../../../../stubs && pwd):$PATH"
 if [ -n "$DISPLAY" ]; then exec mono 321-Contact.Net.exe "$@"; fi
