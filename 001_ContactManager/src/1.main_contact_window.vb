@@ -326,7 +326,8 @@ Partial Public Class ContactForm
         End If
         StatusLine.Text = "Removed Address: " & strDesc
         PhoneNumberGrid.Focus()
-        PhoneNumberGrid.CurrentCell = New DataGridCell(0, 0)
+        ' An empty grid gets no current cell: .NET ignores it, Mono's DataGrid throws.
+        If SharedState.TotalFiles > 0 Then PhoneNumberGrid.CurrentCell = New DataGridCell(0, 0)
 
 
     End Sub
@@ -343,7 +344,7 @@ Partial Public Class ContactForm
             If SharedState.ElapsedHours = 0 & contactRow.Item("Address_ID") Then
                 MsgBox(strDesc & " is already the Default Address.")
             Else
-                answer = MessageBox.Show("Make " & strDesc & " the Default Address for this Contact?", "Change Default Phone Number", MessageBoxButtons.YesNo)
+                answer = MessageBox.Show("Make " & strDesc & " the Default Address for this Contact?", "Change Default Address", MessageBoxButtons.YesNo)
                 If answer = DialogResult.No Then Exit Sub
                 contactRow.BeginEdit()
                 contactRow.Item("Address_ID") = SharedState.ElapsedHours
@@ -497,6 +498,9 @@ Partial Public Class ContactForm
             "WHERE Contact_ID = " & CStr(lngContact_ID)
 
         _addressAdapter = New OleDbDataAdapter(strSQL, SharedState.MainConnection)
+        ' Mono's DataGrid does not follow a refill of its table: it is unbound while the table is
+        ' refilled and bound again below.
+        PhoneNumberGrid.DataSource = Nothing
         ' Clears every table in the dataset, so the previous contact's addresses are not left
         ' alongside the new ones.
         RelatedDataSetTwo.Clear()
@@ -506,6 +510,9 @@ Partial Public Class ContactForm
             MsgBox(myException.ToString)
         End Try
 
+        ' Rows are never added in the grid; this also keeps Mono's DataGrid from failing to take
+        ' the focus while the table is empty.
+        RelatedDataSetTwo.Tables("Addresses").DefaultView.AllowNew = False
         PhoneNumberGrid.DataSource = RelatedDataSetTwo.Tables("Addresses")
         ' The row count is returned to callers, which use it to show or hide the remove and
         ' default buttons.

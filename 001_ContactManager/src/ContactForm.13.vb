@@ -654,6 +654,7 @@ Partial Public Class ContactForm
         _contactsAdapter = New System.Data.OleDb.OleDbDataAdapter(SqlSearchContactsString, SharedState.MainConnection)
         FilteredContactsSet.Clear()
         _contactsAdapter.Fill(FilteredContactsSet, "FilteredContacts")
+        FilteredContactsSet.Tables("FilteredContacts").PrimaryKey = New DataColumn() {FilteredContactsSet.Tables("FilteredContacts").Columns("Contact_ID")}
 
         If Me.FilteredContactsSet.Tables("FilteredContacts").Rows.Count = 0 Then
             StatusLine.Text = "No Contacts are available"
@@ -704,6 +705,7 @@ Partial Public Class ContactForm
         FilteredBusinessesSet.Clear()
         Try
             _businessesAdapter.Fill(FilteredBusinessesSet, "FilteredBusinesses")
+            FilteredBusinessesSet.Tables("FilteredBusinesses").PrimaryKey = New DataColumn() {FilteredBusinessesSet.Tables("FilteredBusinesses").Columns("Contact_ID")}
         Catch e As Exception
             MsgBox(e.ToString)
         End Try

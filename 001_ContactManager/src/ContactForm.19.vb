@@ -165,8 +165,6 @@ Partial Public Class ContactForm
         End If
         SharedState.UseFileLock = 0
 
-        ' The mode is reset before the grid reloads, so later clicks start from the idle state.
-        SharedState.CompressionLevel = 0
         RefreshButton.Visible = False
         PrintButton.Visible = False
         ' The row count drives button visibility. DeleteButton (set default) only appears when
@@ -187,8 +185,12 @@ Partial Public Class ContactForm
                 Helpers.UpdateRowFromArray(FilteredBusinessesSet, "FilteredBusinesses", New Object() {SharedState.StopTicks, FilterTextBox.Text, TextSecond.Text, SearchTextBox.Text, LanguageBox.Text, ModeBox.Text}, SharedState.StopTicks)
             End If
         End If
+        ' The mode is reset after the search lists are updated, so later clicks start from the
+        ' idle state.
+        SharedState.CompressionLevel = 0
         ContactPhoneNumbersGrid.Focus()
-        ContactPhoneNumbersGrid.CurrentCell = New DataGridCell(0, 0)
+        ' An empty grid gets no current cell: .NET ignores it, Mono's DataGrid throws.
+        If SharedState.ProgressMax > 0 Then ContactPhoneNumbersGrid.CurrentCell = New DataGridCell(0, 0)
 
     End Sub
 
@@ -314,7 +316,8 @@ Partial Public Class ContactForm
 
         StatusLine.Text = "Removed Phone Number: " & strStateName
         ContactPhoneNumbersGrid.Focus()
-        ContactPhoneNumbersGrid.CurrentCell = New DataGridCell(0, 0)
+        ' An empty grid gets no current cell: .NET ignores it, Mono's DataGrid throws.
+        If SharedState.ProgressMax > 0 Then ContactPhoneNumbersGrid.CurrentCell = New DataGridCell(0, 0)
 
     End Sub
 
@@ -532,6 +535,9 @@ Partial Public Class ContactForm
         ' A new adapter is built for each load, so PhoneNumberAdapter always matches the last
         ' contact loaded.
         PhoneNumberAdapter = New OleDbDataAdapter(strQuery, SharedState.MainConnection)
+        ' Mono's DataGrid does not follow a refill of its table: it is unbound while the table is
+        ' refilled and bound again below.
+        ContactPhoneNumbersGrid.DataSource = Nothing
         ' Clearing first stops Fill from appending to rows from the previous contact.
         ContactPhoneNumbersSet.Clear()
 
@@ -548,6 +554,9 @@ Partial Public Class ContactForm
             End If
         End If
 
+        ' Rows are never added in the grid; this also keeps Mono's DataGrid from failing to take
+        ' the focus while the table is empty.
+        ContactPhoneNumbersSet.Tables("ContactPhoneNumbers").DefaultView.AllowNew = False
         ContactPhoneNumbersGrid.DataSource = ContactPhoneNumbersSet.Tables("ContactPhoneNumbers")
         ' Callers store this count in ProgressMax to decide which buttons to show.
         LoadContactPhoneNumbers = ContactPhoneNumbersSet.Tables("ContactPhoneNumbers").Rows.Count

@@ -116,7 +116,6 @@ Partial Public Class ContactForm
                     DR_EyeColor("DateTimeStamp") = Now()
                     DR_EyeColor("Published") = True
                     DR_EyeColor("EyeColor") = cboProfileEyeColor.Text
-                    DR_EyeColor("EyeColor_ID") = SharedState.TotalRecords
                     SharedState.CalendarDataSet.Tables("EyeColors").Rows.Add(DR_EyeColor)
                     Try
                         AddHandler SharedState.CalendarAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
@@ -149,7 +148,6 @@ Partial Public Class ContactForm
                     DR_HairColor("DateTimeStamp") = Now()
                     DR_HairColor("Published") = True
                     DR_HairColor("HairColor") = cboProfileHairColor.Text
-                    DR_HairColor("HairColor_ID") = SharedState.SkippedRecords
                     SharedState.AccountDataSet.Tables("HairColors").Rows.Add(DR_HairColor)
                     Try
                         AddHandler SharedState.AccountAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
@@ -183,7 +181,6 @@ Partial Public Class ContactForm
                     DR_MajorInterest("DateTimeStamp") = Now()
                     DR_MajorInterest("Published") = True
                     DR_MajorInterest("MajorInterest") = cboProfileMajorInterest.Text
-                    DR_MajorInterest("MajorInterest_ID") = SharedState.ErrorCount
                     SharedState.BillingDataSet.Tables("MajorInterests").Rows.Add(DR_MajorInterest)
                     Try
                         AddHandler SharedState.BillingAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
@@ -217,7 +214,6 @@ Partial Public Class ContactForm
                     DR_FavoriteFood("DateTimeStamp") = Now()
                     DR_FavoriteFood("Published") = True
                     DR_FavoriteFood("FavoriteFood") = cboProfileFavoriteFood.Text
-                    DR_FavoriteFood("FavoriteFood_ID") = SharedState.WarningCount
                     SharedState.ReminderDataSet.Tables("FavoriteFoods").Rows.Add(DR_FavoriteFood)
                     Try
                         AddHandler SharedState.ReminderAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity

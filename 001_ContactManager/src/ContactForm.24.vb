@@ -83,11 +83,7 @@ Partial Public Class ContactForm
         DisableContactControls()
         ClearContactControls()
         ' The stored record is reloaded so any unsaved edits are discarded.
-        If SharedState.LastBackupTicks > 0 Then
-            LoadAddress(SharedState.LastBackupTicks)
-        Else
-            LoadContactProfile(SharedState.ColumnCount)
-        End If
+        LoadContactProfile(SharedState.ColumnCount)
         If SharedState.Precision = 2 Then
             StatusLine.Text = "Editing of Contact Profile was Cancelled"
         End If

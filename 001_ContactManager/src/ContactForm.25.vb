@@ -95,7 +95,8 @@ Partial Public Class ContactForm
         ' neither an add nor an edit under way.
         SharedState.AccessLevel = 0
         DbGrdEmailAddresses.Focus()
-        DbGrdEmailAddresses.CurrentCell = New DataGridCell(0, 0)
+        ' An empty grid gets no current cell: .NET ignores it, Mono's DataGrid throws.
+        If SharedState.RetryCount > 0 Then DbGrdEmailAddresses.CurrentCell = New DataGridCell(0, 0)
     End Sub
     Private Sub OnCancelClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton56.Click
 
@@ -286,7 +287,8 @@ Partial Public Class ContactForm
 
         StatusLine.Text = "Removed Email Address: " + TheEmailAddress
         DbGrdEmailAddresses.Focus()
-        DbGrdEmailAddresses.CurrentCell = New DataGridCell(0, 0)
+        ' An empty grid gets no current cell: .NET ignores it, Mono's DataGrid throws.
+        If SharedState.RetryCount > 0 Then DbGrdEmailAddresses.CurrentCell = New DataGridCell(0, 0)
 
 
 
@@ -486,6 +488,9 @@ Partial Public Class ContactForm
         '        Create the data Adapter to fill the EmailAddress Table
         EmailAddressAdapter = New OleDb.OleDbDataAdapter(SQL, SharedState.MainConnection)
 
+        ' Mono's DataGrid does not follow a refill of its table: it is unbound while the table is
+        ' refilled and bound again below.
+        DbGrdEmailAddresses.DataSource = Nothing
         ' Fill adds to whatever the table already holds, so it is cleared first. Otherwise the
         ' previous contact's addresses would stay in the grid and in the returned count.
         EmailAddressData.Clear()
@@ -502,6 +507,9 @@ Partial Public Class ContactForm
 
         End If
 
+        ' Rows are never added in the grid; this also keeps Mono's DataGrid from failing to take
+        ' the focus while the table is empty.
+        EmailAddressData.Tables("EmailAddress").DefaultView.AllowNew = False
         DbGrdEmailAddresses.DataSource = EmailAddressData.Tables("EmailAddress") 'Show Email Addresses
         EmailAddressData.Tables("EmailAddress").DefaultView.Sort = "EmailAddress"
 

@@ -1156,7 +1156,6 @@ Partial Public Class ContactForm
         Me.PaperSizeCombo.Size = New System.Drawing.Size(188, 21)
         Me.PaperSizeCombo.Enabled = False
         Me.PaperSizeCombo.Items.AddRange(New Object() {"Jan", "Feb", "Mar", "Apr", "May", "Jun", "Jul", "Aug", "Sep", "Oct", "Nov", "Dec"})
-        Me.PaperSizeCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.GrpProfile.Controls.Add(Me.PaperSizeCombo)
         Me.CopiesNumeric.Name = "CopiesNumeric"
         Me.CopiesNumeric.Location = New System.Drawing.Point(204, 48)
@@ -1225,7 +1224,6 @@ Partial Public Class ContactForm
         Me.BtnProfileAutoContactID.Location = New System.Drawing.Point(596, 18)
         Me.BtnProfileAutoContactID.Size = New System.Drawing.Size(96, 24)
         Me.BtnProfileAutoContactID.BackColor = System.Drawing.Color.Silver
-        Me.BtnProfileAutoContactID.Enabled = False
         Me.GrpProfile.Controls.Add(Me.BtnProfileAutoContactID)
         Me.CommandButton47.Name = "CommandButton47"
         Me.CommandButton47.Text = "Save"
