@@ -445,7 +445,7 @@ Partial Public Class ContactForm
                 FirstRecipientCombo.Text = "PM"
                 preferenceRow("CallBetEndAm") = False
             Else
-                ProtocolBox.Text = "AM"
+                FirstRecipientCombo.Text = "AM"
                 preferenceRow("CallBetEndAm") = True
             End If
         End If

@@ -68,7 +68,7 @@ Partial Public Class ContactForm
         Catch ex As Exception
             Kill(AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
             Rename(AppSettings.SettingText22 & "\_" & AppSettings.SettingText23, AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
-            Kill(AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
+            If Len(Dir(AppSettings.SettingText24 & "\" & AppSettings.SettingText25)) > 0 Then Kill(AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
             Rename(AppSettings.SettingText24 & "\_" & AppSettings.SettingText25, AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
             MsgBox("Restore Failed!" & vbCrLf & ex.Message)
             ProgressThird.Visible = False
@@ -102,7 +102,7 @@ Partial Public Class ContactForm
             Rename(AppSettings.SettingText22 & "\_" & AppSettings.SettingText23, AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
             Kill(AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
             Rename(AppSettings.SettingText24 & "\_" & AppSettings.SettingText25, AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
-            Kill(AppSettings.SettingText26 & "\" & AppSettings.SettingText27)
+            If Len(Dir(AppSettings.SettingText26 & "\" & AppSettings.SettingText27)) > 0 Then Kill(AppSettings.SettingText26 & "\" & AppSettings.SettingText27)
             Rename(AppSettings.SettingText26 & "\_" & AppSettings.SettingText27, AppSettings.SettingText26 & "\" & AppSettings.SettingText27)
             MsgBox("Restore Failed!" & vbCrLf & ex.Message)
             ProgressThird.Visible = False

@@ -1879,7 +1879,7 @@ Partial Public Class ContactForm
         Me.OptionsGroup2.Controls.Add(Me.BrowseButton3)
         Me.LabelFifth.Name = "LabelFifth"
         Me.LabelFifth.Location = New System.Drawing.Point(8, 48)
-        Me.LabelFifth.Size = New System.Drawing.Size(464, 18)
+        Me.LabelFifth.Size = New System.Drawing.Size(464, 28)
         Me.OptionsGroup2.Controls.Add(Me.LabelFifth)
         Me.GroupSecond.Name = "GroupSecond"
         Me.GroupSecond.Text = "Compact and Repair"
