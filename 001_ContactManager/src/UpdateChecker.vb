@@ -97,15 +97,16 @@ Friend Module UpdateChecker
     SharedWindowRegistry.FourthWindow = New ProgressDialog
     progressForm = SharedWindowRegistry.FourthWindow
     SharedWindowRegistry.FourthWindow.MessageLabel.Text = "Downloading " & remoteVersion & " from " & updateUrl
+    SharedWindowRegistry.FourthWindow.Progress.Visible = True
     SharedWindowRegistry.FourthWindow.Show()
     Notifier = New FileDownloader
     Notifier.Download(updateUrl & "321Setup.msi", localFileName)
     Do While Not Notifier Is Nothing
-      Application.DoEvents()
       If SharedWindowRegistry.FourthWindow._cancelRequested Then
         SharedWindowRegistry.FourthWindow._cancelRequested = False
         Notifier.Cancel()
       End If
+      Application.DoEvents()
       Thread.Sleep(20)
     Loop
   End Sub

@@ -130,10 +130,10 @@ INSERT INTO AppMessage (AppMessage_ID, MessageCaption, AppMessage, Printable, Pe
     (11, '321-Contact.Net', '321-Contact.Net is still running.|Closing the window only hides it; choose Exit from the File menu to quit.', 0, 1, 1),
     (800, 'Import from Outlook Express', 'In Outlook Express choose File, Export, Address Book, and save it as a comma separated text file.|Then select that file here and import it.', 1, 1, 1),
     (801, 'Import from Eudora', 'Importing from Eudora is not available in this version.', 0, 1, 1),
-    (900, 'Update', 'Please wait while the update is downloaded.', 0, 0, 0),
+    (900, 'Update', 'The update is downloaded when you close this message.|The progress window shows how far the download got; its Cancel button stops it.', 0, 0, 0),
     (950, 'Welcome', 'Welcome to 321-Contact.Net.|Your 31-day evaluation starts today. Register to keep adding contacts after the evaluation.', 1, 0, 1),
     (951, 'Evaluation Ended', 'Your 31-day evaluation of 321-Contact.Net has ended.|Adding contacts is disabled until you register.', 1, 0, 0),
-    (1000, '321-Contact.Net', 'Thank you for using 321-Contact.Net.', 0, 0, 1);
+    (1000, 'License Agreement', '321-Contact.Net License Agreement||This copy of 321-Contact.Net is licensed, not sold, to one user on one computer.|You may use it free of charge for a 31-day evaluation. To go on using it after the evaluation you must register it with an Unlock Key for your computer.|You may not copy, sell, rent or share an Unlock Key, and you may not change or take apart the program.|The program is provided "as is", without warranty of any kind. The author is not liable for any loss of data or other damage from its use.||By installing or using 321-Contact.Net you accept this agreement.', 1, 0, 0);
 
 -- MRUContacts and MRUBusinesses hold exactly 10 slots; an empty slot has no DateTimeStamp.
 INSERT INTO MRUContacts (Contact_ID, IsChecked) VALUES (0, 0), (0, 0), (0, 0), (0, 0), (0, 0), (0, 0), (0, 0), (0, 0), (0, 0), (0, 0);
