@@ -225,7 +225,6 @@ Partial Public Class AboutForm
         'AboutForm
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(488, 341)
         Me.ControlBox = False
         Me.Controls.Add(Me.AboutGroup)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
@@ -235,6 +234,7 @@ Partial Public Class AboutForm
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "About"
+        Me.ClientSize = New System.Drawing.Size(488, 341)
         Me.AboutGroup.ResumeLayout(False)
         Me.ResumeLayout(False)
 

@@ -86,7 +86,6 @@ Partial Class AppMessageForm
     'AppMessageForm
     '
     Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-    Me.ClientSize = New System.Drawing.Size(464, 285)
     Me.ControlBox = False
     Me.Controls.Add(Me.PrintButton)
     Me.Controls.Add(Me.DiscardCheckBox)
@@ -97,6 +96,7 @@ Partial Class AppMessageForm
     Me.ShowInTaskbar = False
     Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
     Me.Text = "frmAppMessage"
+    Me.ClientSize = New System.Drawing.Size(464, 285)
     Me.TopMost = True
     Me.ResumeLayout(False)
 

@@ -209,7 +209,6 @@ Partial Class ErrorDialog
         'frmErrorHandler
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(478, 359)
         Me.ControlBox = False
         Me.Controls.Add(Me.cmdQuitProgram)
         Me.Controls.Add(Me.StatBarErrorHandler)
@@ -231,6 +230,7 @@ Partial Class ErrorDialog
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "mineVan.Net Error"
+        Me.ClientSize = New System.Drawing.Size(478, 359)
         Me.ResumeLayout(False)
 
     End Sub

@@ -100,7 +100,6 @@ Partial Class LoginDialog
         'frmUserAppLogin
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(206, 109)
         Me.ControlBox = False
         Me.Controls.Add(Me.LoginGroup)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
@@ -110,6 +109,7 @@ Partial Class LoginDialog
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "321-Contact.Net Login"
+        Me.ClientSize = New System.Drawing.Size(206, 109)
         Me.TopMost = True
         Me.LoginGroup.ResumeLayout(False)
         Me.ResumeLayout(False)

@@ -65,7 +65,6 @@ Partial Class MessageDialog
         'MessageDialog
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(232, 119)
         Me.ControlBox = False
         Me.Controls.Add(Me.NoButton)
         Me.Controls.Add(Me.YesButton)
@@ -78,6 +77,7 @@ Partial Class MessageDialog
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Window Title"
+        Me.ClientSize = New System.Drawing.Size(232, 119)
         Me.TopMost = True
         Me.ResumeLayout(False)
 

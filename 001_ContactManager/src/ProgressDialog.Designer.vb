@@ -69,7 +69,6 @@ Partial Class ProgressDialog
         'frmProgress
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(406, 114)
         Me.Controls.Add(Me.ProgressGroup)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
@@ -77,6 +76,7 @@ Partial Class ProgressDialog
         Me.Name = "frmProgress"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Progress"
+        Me.ClientSize = New System.Drawing.Size(406, 114)
         Me.ProgressGroup.ResumeLayout(False)
         Me.ResumeLayout(False)
 

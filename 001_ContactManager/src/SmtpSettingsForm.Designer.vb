@@ -161,7 +161,6 @@ Partial Class SmtpSettingsForm
         'SmtpSettingsForm
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(384, 285)
         Me.ControlBox = False
         Me.Controls.Add(Me.SmtpGroup)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -169,6 +168,7 @@ Partial Class SmtpSettingsForm
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Enter SMTP and Email Address for Bug Reporting"
+        Me.ClientSize = New System.Drawing.Size(384, 285)
         Me.SmtpGroup.ResumeLayout(False)
         Me.ResumeLayout(False)
 

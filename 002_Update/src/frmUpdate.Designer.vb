@@ -36,12 +36,12 @@ Partial Public Class frmUpdate
         'frmUpdate
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(328, 69)
         Me.ControlBox = False
         Me.Controls.Add(Me.Label1)
         Me.Name = "frmUpdate"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Product Update"
+        Me.ClientSize = New System.Drawing.Size(328, 69)
         Me.ResumeLayout(False)
 
     End Sub
