@@ -16,5 +16,8 @@ fi
 export MONO_IOMAP=all
 # What the program opens with the desktop goes to the xdg-open stand-in.
 export PATH="$(cd ../../../../../stubs && pwd):$PATH"
-if [ -n "$DISPLAY" ]; then exec mono 321-Contact.Net.exe "$@"; fi
-exec xvfb-run -a mono 321-Contact.Net.exe "$@"
+# The SMTP server of the e-mail jobs (SMTP address 127.0.0.1), while the program runs; it prints
+# each message it receives here.
+/usr/bin/python3 -u -m aiosmtpd -n -l 127.0.0.1:25 & trap "kill $! 2>/dev/null" EXIT
+if [ -n "$DISPLAY" ]; then mono 321-Contact.Net.exe "$@"; exit; fi
+xvfb-run -a mono 321-Contact.Net.exe "$@"

@@ -174,6 +174,7 @@ Partial Public Class ContactForm
             ' With no catalog file, an empty WebSites table is still created, because later code
             ' clears, sorts and writes this table by name.
             CatalogDataSet.Tables.Add(CreateWebSitesTable("WebSites"))
+            SearchWebPagesGrid.DataSource = CatalogDataSet.Tables("WebSites") 'Bind it to the Find Grid
         End If
         CatalogDataSet.Tables("WebSites").DefaultView.Sort = "IEUrlFileName"
     End Sub
@@ -204,10 +205,6 @@ Partial Public Class ContactForm
             End If
 
             If c = DialogResult.No Then Exit Sub
-            FoundCount = 0
-            SearchAborted = False
-            IsSearching = True
-            SearchButton.Text = "Abort Search"
         Else
             c = MessageBox.Show("Do you want to abort the search?", "Abort Favorites Search", MessageBoxButtons.YesNo)
             If c = DialogResult.No Then Exit Sub
@@ -250,11 +247,6 @@ Partial Public Class ContactForm
 
         End If
 
-        ' Only the in-memory rows are cleared here. The file on disk is replaced only after a scan
-        ' that finds something.
-        CatalogDataSet.Tables("WebSites").Clear()
-        SearchWebPagesGrid.DataSource = Nothing
-
         Try
             ' Exactly two characters ending in ':' are accepted, e.g. "C:". The first character is
             ' not checked here.
@@ -270,6 +262,16 @@ Partial Public Class ContactForm
             MsgBox("Invalid Drive Letter entered")
             GoTo SkipIt1
         End Try
+
+        FoundCount = 0
+        SearchAborted = False
+        IsSearching = True
+        SearchButton.Text = "Abort Search"
+
+        ' Only the in-memory rows are cleared here. The file on disk is replaced only after a scan
+        ' that finds something.
+        CatalogDataSet.Tables("WebSites").Clear()
+        SearchWebPagesGrid.DataSource = Nothing
 
         Me.Cursor = Cursors.WaitCursor
         StatusLine.Text = "Searching Drive " & DriveLetter & " for Web Sites..."

@@ -570,7 +570,7 @@ Module Helpers
     Public Sub AddRowToTable(ByVal DSetObject As DataSet, ByVal strTableName As String, ByVal ValuesArray As Object)
         '** Adds a row to a dataset using only values from a variant array
 
-        DSetObject.Tables(strTableName).Rows.Add(ValuesArray)
+        DSetObject.Tables(strTableName).Rows.Add(CType(ValuesArray, Object()))
 
     End Sub
 

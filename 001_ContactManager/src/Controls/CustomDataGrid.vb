@@ -66,6 +66,21 @@ Public NotInheritable Class SelectionGrid
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Mono's DataGrid starts editing its current cell when it gets the focus, also when it has no
+    ''' rows (no data source, or an empty one), and then fails to find that cell; and it ends the
+    ''' edit of its data source when it loses the focus, also when it has none.
+    ''' </summary>
+    Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
+        If Me.ListManager Is Nothing OrElse Me.ListManager.Count = 0 Then Exit Sub
+        MyBase.OnEnter(e)
+    End Sub
+
+    Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
+        If Me.ListManager Is Nothing Then Exit Sub
+        MyBase.OnLeave(e)
+    End Sub
+
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
         MyBase.OnKeyDown(e)
         ' After arrow or other keys move the current cell, the highlight follows it.
