@@ -19,6 +19,9 @@ mkdir -p ~/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/
 export MONO_IOMAP=all FONTCONFIG_FILE="$(cd ../../../.. && pwd)/fonts.conf"
 # What the program opens with the desktop goes to the xdg-open stand-in.
 export PATH="$(cd ../../../../../stubs && pwd):$PATH"
-if [ -n "$DISPLAY" ]; then exec mono 321-Contact.Net.exe "$@"; fi
+# The SMTP server of the e-mail jobs (SMTP address 127.0.0.1), while the program runs; it prints
+# each message it receives here.
+/usr/bin/python3 -u -m aiosmtpd -n -l 127.0.0.1:25 & trap "kill $! 2>/dev/null" EXIT
+if [ -n "$DISPLAY" ]; then mono 321-Contact.Net.exe "$@"; exit; fi
 # Under Xvfb: a window manager (the window gets activated) and a system tray for the tray icon.
-exec xvfb-run -a sh -c 'openbox & trayer --edge bottom --align right & sleep 1; exec mono 321-Contact.Net.exe "$@"' sh "$@"
+xvfb-run -a sh -c 'openbox & trayer --edge bottom --align right & sleep 1; exec mono 321-Contact.Net.exe "$@"' sh "$@"
