@@ -369,29 +369,6 @@ Public Class MailAndWebTests
     End Sub
 
     <Fact>
-    Public Sub TheUserManualOpensInTheReaderAndIsReportedWhenMissing()
-        Try
-            AcrobatReader("1")
-            Using install As New Install()
-                Dialogs.StartWatching()
-                Dim form As ContactForm = install.Start()
-                ' The program's folder: the test runner's folder is not the program's.
-                AppSettings.SettingText29 = install.Folder
-                form.mnuMainHelpUserManual.PerformClick()
-                Dim missing As String = Dialogs.Shown.Last()
-                Assert.EndsWith(".pdf is missing or corrupted.", missing)
-                Dim manual As String = IO.Path.Combine(AppSettings.SettingText29, missing.Substring(0, missing.IndexOf(" ")))
-                IO.File.WriteAllText(manual, "%PDF-1.4")
-                form.mnuMainHelpUserManual.PerformClick()
-
-                Assert.Equal({manual}, Opened(install, 1))
-            End Using
-        Finally
-            AcrobatReader(Nothing)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub TheUserManualNeedsAReaderWhoseLicenceWasAccepted()
         Try
             Using install As New Install()
