@@ -19,6 +19,10 @@ mkdir -p ~/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/
 export MONO_IOMAP=all FONTCONFIG_FILE="$(cd ../../../.. && pwd)/fonts.conf"
 # What the program opens with the desktop goes to the xdg-open stand-in.
 export PATH="$(cd ../../../../../stubs && pwd):$PATH"
+# The printer: CUPS with the PDF printer as its default (a printout lands in ~/PDF).
+pgrep -x cupsd >/dev/null || cupsd
+until lpstat -r | grep -q "scheduler is running"; do sleep 1; done
+lpstat -d | grep -q PDF || { lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null; lpadmin -d PDF; }
 # The SMTP server of the e-mail jobs (SMTP address 127.0.0.1), while the program runs; it prints
 # each message it receives here.
 /usr/bin/python3 -u -m aiosmtpd -n -l 127.0.0.1:25 & trap "kill $! 2>/dev/null" EXIT

@@ -14,9 +14,10 @@ Partial Public Class ContactForm
             Dim pathfname As String
             pathfname = OpenFileDialogGraphics.FileName
             ' ImportPath holds the folder and ExportPath the file name. Later code rejoins them as
-            ' ImportPath & "\" & ExportPath.
-            SharedState.ImportPath = Helpers.GetDirectoryFromPath(pathfname, True)
-            SharedState.ExportPath = Helpers.GetFileNameFromPath(pathfname, True)
+            ' ImportPath & "\" & ExportPath. Both keep their case, which a Linux file system needs to
+            ' find the file again.
+            SharedState.ImportPath = Helpers.GetDirectoryFromPath(pathfname, False)
+            SharedState.ExportPath = Helpers.GetFileNameFromPath(pathfname, False)
 
             LblContactImageDisplayTitle.Text = SharedState.ExportPath
             PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
@@ -224,7 +225,9 @@ Partial Public Class ContactForm
 
                 SharedState.ExportPath = DetailTextBox.Text
             End If
-            _clipboardImage.Save(SharedState.ImportPath & "\" & SharedState.ExportPath, ImageFormat.Jpeg)
+            Using picture As IO.Stream = IO.File.Create(SharedState.ImportPath & "\" & SharedState.ExportPath)
+                _clipboardImage.Save(picture, ImageFormat.Jpeg)
+            End Using
         End If
 
         Dim rowuser As DataRow
@@ -304,7 +307,7 @@ Partial Public Class ContactForm
 
             ' The thumbnail is read back from the file on disk, which for a clipboard image is the
             ' JPG just written. 64x48 matches the preview size in ThumbnailCheckChanged.
-            Dim imageTN As Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), 64, 48, True)
+            Dim imageTN As Image = Helpers.CreateThumbnail(Helpers.ImageFromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), 64, 48, True)
 
             rowthum("ImageThumbNail") = Helpers.ImageToByteArray(imageTN, ImageFormat.Png)
             rowthum("Contact_ID") = SharedState.StopTicks
@@ -365,7 +368,7 @@ Partial Public Class ContactForm
         If chkContactImagePreviewThumbNail.CheckState = CheckState.Checked Then
 
             If SharedState.IsVisible = False Then
-                PicContactImage.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), PicContactImage.Width, PicContactImage.Height, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(Helpers.ImageFromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), PicContactImage.Width, PicContactImage.Height, True)
             Else
                 PicContactImage.Image = Helpers.CreateThumbnail(_clipboardImage, PicContactImage.Width, PicContactImage.Height, True)
             End If
@@ -489,7 +492,7 @@ Partial Public Class ContactForm
             Dim i45 As Image
             Try
                 PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
-                i45 = Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath)
+                i45 = Helpers.ImageFromFile(SharedState.ImportPath & "\" & SharedState.ExportPath)
                 PicContactImage.Image = Helpers.CreateThumbnail(i45, PicContactImage.Width, PicContactImage.Height, True)
                 CancelButton3.Visible = True
                 ReplaceMenuItem.Enabled = True
@@ -502,7 +505,7 @@ Partial Public Class ContactForm
 
             Catch
                 Try
-                    i45 = Image.FromFile(AppSettings.SettingText28 & "\" & SharedState.ExportPath)
+                    i45 = Helpers.ImageFromFile(AppSettings.SettingText28 & "\" & SharedState.ExportPath)
                     PicContactImage.Image = Helpers.CreateThumbnail(i45, PicContactImage.Width, PicContactImage.Height, True)
                     PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
                     CancelButton3.Visible = True
@@ -552,7 +555,7 @@ Partial Public Class ContactForm
 
             PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
             If SharedState.IsVisible = False Then
-                PicContactImage.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), PicContactImage.Width, PicContactImage.Height, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(Helpers.ImageFromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), PicContactImage.Width, PicContactImage.Height, True)
             Else
                 PicContactImage.Image = Helpers.CreateThumbnail(_clipboardImage, PicContactImage.Width, PicContactImage.Height, True)
             End If
@@ -568,7 +571,7 @@ Partial Public Class ContactForm
         If chkContactImagePreviewThumbNail.CheckState = CheckState.Checked Then
             PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
             If SharedState.IsVisible = False Then
-                PicContactImage.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), 64, 48, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(Helpers.ImageFromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), 64, 48, True)
 
             Else
                 PicContactImage.Image = Helpers.CreateThumbnail(_clipboardImage, 64, 48, True)
@@ -578,7 +581,7 @@ Partial Public Class ContactForm
 
             PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
             If SharedState.IsVisible = False Then
-                PicContactImage.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), PicContactImage.Width, PicContactImage.Height, True)
+                PicContactImage.Image = Helpers.CreateThumbnail(Helpers.ImageFromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), PicContactImage.Width, PicContactImage.Height, True)
             Else
                 PicContactImage.Image = Helpers.CreateThumbnail(_clipboardImage, PicContactImage.Width, PicContactImage.Height, True)
             End If
@@ -594,7 +597,7 @@ Partial Public Class ContactForm
     ''' </summary>
     Private Sub ThumbnailPreviewClick(ByVal sender As Object, ByVal e As EventArgs) Handles ChkContactImagePreserveAspectRatio.CheckedChanged
 
-        PicContactImage.Image = Helpers.CreateThumbnail(Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), 64, 48, ChkContactImagePreserveAspectRatio.Checked)
+        PicContactImage.Image = Helpers.CreateThumbnail(Helpers.ImageFromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), 64, 48, ChkContactImagePreserveAspectRatio.Checked)
 
     End Sub
 #End Region

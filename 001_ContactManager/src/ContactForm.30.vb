@@ -503,6 +503,8 @@ GoNext:
             ReportPageSetup.PageSettings.Landscape = False 'Sets Page to Portrait
 
             ReportPrintDocument.DefaultPageSettings = ReportPageSetup.PageSettings
+            ' Mono's preview leaves its own print controller on the document: the printer's goes back.
+            ReportPrintDocument.PrintController = New Printing.StandardPrintController
 
             ReportPrintDocument.Print()
         Catch OE As Exception

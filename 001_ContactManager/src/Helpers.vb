@@ -661,6 +661,14 @@ Module Helpers
 
     End Function
 
+    ''' <summary>
+    ''' A picture file, read through a stream: Mono's GDI+ opens a file by its name as given, while
+    ''' the stream finds the program's Windows path, with its backslashes, under MONO_IOMAP.
+    ''' </summary>
+    Public Function ImageFromFile(ByVal strPathAndFileName As String) As Drawing.Image
+        Return Drawing.Image.FromStream(IO.File.OpenRead(strPathAndFileName))
+    End Function
+
     Public Function CreateThumbnail(ByVal imgImage As Drawing.Image, ByVal iWidth As Integer, _
             ByVal iHeight As Integer, ByVal booPreserveAspect As Boolean) As Drawing.Image
         '** We need to resize an image in this function.  Since the image is displayed
@@ -794,8 +802,8 @@ Module Helpers
             strPathAndFileName = Left(strPathAndFileName, strPathAndFileName.Length - 1)
         End If
 
-        '** Count backwards to the first backslash
-        Do Until Mid(strPathAndFileName, iLoopCounter, 1) = "\"
+        '** Count backwards to the first backslash (or slash, as Mono's file dialogs give)
+        Do Until Mid(strPathAndFileName, iLoopCounter, 1) Like "[\/]"
             iLoopCounter = iLoopCounter - 1
         Loop
 
@@ -826,8 +834,8 @@ Module Helpers
             strPathAndFileName = Left(strPathAndFileName, strPathAndFileName.Length - 1)
         End If
 
-        '** Count backwards to the first backslash
-        Do Until Mid(strPathAndFileName, iLoopCounter, 1) = "\"
+        '** Count backwards to the first backslash (or slash, as Mono's file dialogs give)
+        Do Until Mid(strPathAndFileName, iLoopCounter, 1) Like "[\/]"
             iLoopCounter = iLoopCounter - 1
         Loop
 

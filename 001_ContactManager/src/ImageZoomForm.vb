@@ -69,7 +69,7 @@ Public Class ImageZoomForm
             SharedState.ImportPath = CStr(SharedState.FeeRow("PathName"))
             SharedState.ExportPath = CStr(SharedState.FeeRow("FileName"))
             Try
-                ContactImage = System.Drawing.Image.FromFile(SharedState.ImportPath & "\" & SharedState.ExportPath)
+                ContactImage = Helpers.ImageFromFile(SharedState.ImportPath & "\" & SharedState.ExportPath)
             Catch
                 Try
                     ContactPictureBox.SizeMode = PictureBoxSizeMode.CenterImage

@@ -277,7 +277,7 @@ Public Class MailAndWebTests
             Assert.Equal("1 Web Site", form.StatusLine.Text)
             ClickCell(form.SearchWebPagesGrid, 0, 0)
             form.mnuContextWebSearchUrlCopy.PerformClick()
-            Assert.Equal("http://mail.example/inbox", Clipboard.GetText())
+            Assert.Equal("http://mail.example/inbox", Xclip("-o -t UTF8_STRING"))
             Dialogs.Answer(DialogResult.Yes)
             form.mnuContextWebSearchUrlRemove.PerformClick()
 

@@ -191,6 +191,8 @@ Public Class Dialogs
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f.Modal AndAlso f.Visible AndAlso Handled.Add(f) Then
                 Shown.Add(Message(f))
+                ' A window shown again (Mono's file dialogs keep theirs) is answered again.
+                AddHandler f.FormClosed, Sub(closed, args) Handled.Remove(CType(closed, Form))
                 If Answers.Count > 0 Then
                     Answers.Dequeue()(f)
                 Else
@@ -206,3 +208,19 @@ End Class
 Public Class StopProgramException
     Inherits Exception
 End Class
+
+''' <summary>The X11 clipboard that the program's copy and paste use.</summary>
+Public Module DesktopClipboard
+    ''' <summary>Runs xclip on the X11 clipboard, as another program would, and gives what it printed.</summary>
+    Public Function Xclip(ByVal arguments As String) As String
+        ' A copy leaves xclip in the background as the clipboard's owner: its output goes nowhere.
+        Dim info As New ProcessStartInfo("sh", "-c ""xclip -selection clipboard " & arguments & If(arguments.StartsWith("-o"), " 2>/dev/null", " >/dev/null 2>&1") & """")
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        Using p As Process = Process.Start(info)
+            Dim output As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return output
+        End Using
+    End Function
+End Module
