@@ -192,7 +192,7 @@ Public Class Dialogs
             If f.Modal AndAlso f.Visible AndAlso Handled.Add(f) Then
                 Shown.Add(Message(f))
                 ' A window shown again (Mono's file dialogs keep theirs) is answered again.
-                AddHandler f.FormClosed, Sub(closed, args) Handled.Remove(CType(closed, Form))
+                AddHandler f.VisibleChanged, Sub(shown, args) If Not CType(shown, Form).Visible Then Handled.Remove(CType(shown, Form))
                 If Answers.Count > 0 Then
                     Answers.Dequeue()(f)
                 Else
