@@ -114,7 +114,7 @@ Public Class PicturesNotesPrintingTests
             Dialogs.Answer(DialogResult.Yes)
             form.btnContactImageRemove.PerformClick()
             Assert.Equal("No image yet selected", form.LblContactImageDisplayTitle.Text)
-            Assert.Equal("0|0|0", install.Scalar(Data, "SELECT (SELECT COUNT(*) FROM ContactThumbnails) || '|' || (SELECT ImageGraphic_ID FROM Contacts) || '|' || 0"))
+            Assert.Equal("0|0", install.Scalar(Data, "SELECT (SELECT COUNT(*) FROM ContactThumbnails) || '|' || (SELECT ImageGraphic_ID FROM Contacts)"))
             Assert.Equal("0", install.Scalar(Prefs, "SELECT COUNT(*) FROM ImageGraphics"))
             Assert.True(IO.File.Exists(png))
         End Using
