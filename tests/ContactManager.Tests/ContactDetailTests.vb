@@ -6,19 +6,6 @@ Public Class ContactDetailTests
 
     Private Const Data As String = "321-ContactMDX.mdb"
 
-    ''' <summary>Starts the program with Ann Lee stored and opens her on the given page.</summary>
-    Private Shared Function OpenAnn(ByVal install As Install, ByVal page As Func(Of ContactForm, TabPage), Optional ByVal addressId As Integer = 0) As ContactForm
-        install.Sql(Data, "INSERT INTO Contacts (FirstName, LastName, Address_ID, PhoneNumber_ID, EmailAddress_ID) VALUES ('Ann', 'Lee', " & addressId & ", 0, 0);")
-        Dialogs.StartWatching()
-        Dim form As ContactForm = install.Start()
-        form.MainTabs.SelectedTab = form.GeneralPage
-        form.ListTabs.SelectedTab = form.SitesPage
-        Assert.True(form.LoadContact(1))
-        form.NotesTabControl.SelectedTab = page(form)
-        Application.DoEvents()
-        Return form
-    End Function
-
     ''' <summary>A mouse press and release on a row of a grid, as the user clicks it.</summary>
     Private Shared Sub ClickRow(ByVal grid As DataGrid, ByVal row As Integer)
         Dim cell As Rectangle = grid.GetCellBounds(row, 2)

@@ -9,29 +9,6 @@ Public Class MailAndWebTests
         "INSERT INTO Contacts (FirstName, LastName, BusinessName, ContactGroup_ID, Address_ID, PhoneNumber_ID, EmailAddress_ID) VALUES ('Ann', 'Lee', '', 1, 0, 0, 1), ('Bob', 'Ray', 'Acme', 2, 0, 0, 3), ('Cy', 'Day', '', 2, 0, 0, 4), ('Di', 'Fox', '', 2, 0, 0, 0);" &
         "INSERT INTO EmailAddress (Contact_ID, EmailAddress, EmailAddressDesc) VALUES (1, 'ann@example.org', 'Home'), (1, 'ann.work@example.org', 'Work'), (2, 'bob@acme.example', 'Work'), (3, 'cy@example.net', 'Home'), (4, 'di@example.net', 'Home');"
 
-    ''' <summary>A left click at a point of a grid, as the grid and its MouseDown handlers receive it.</summary>
-    Private Shared Sub Click(ByVal grid As DataGrid, ByVal x As Integer, ByVal y As Integer)
-        Dim onMouseDown = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        onMouseDown.Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
-    End Sub
-
-    ''' <summary>
-    ''' A click on a cell, where the grid's hit test finds it; Mono's DataGrid does not always
-    ''' place a cell where its GetCellBounds says, which is then only the fallback.
-    ''' </summary>
-    Private Shared Sub ClickCell(ByVal grid As DataGrid, ByVal row As Integer, ByVal column As Integer)
-        Application.DoEvents()
-        Dim cell As Rectangle = grid.GetCellBounds(row, column)
-        For y As Integer = 0 To grid.Height - 1
-            Dim hit As DataGrid.HitTestInfo = grid.HitTest(cell.X + 2, y)
-            If hit.Type = DataGrid.HitTestType.Cell AndAlso hit.Row = row AndAlso hit.Column = column Then
-                Click(grid, cell.X + 2, y)
-                Exit Sub
-            End If
-        Next
-        Click(grid, cell.X + 2, cell.Y + cell.Height \ 2)
-    End Sub
-
     ''' <summary>The grid row (in the order shown) whose column holds the text.</summary>
     Private Shared Function RowOf(ByVal grid As DataGrid, ByVal column As String, ByVal text As String) As Integer
         Dim view As DataView = CType(grid.DataSource, DataTable).DefaultView
@@ -293,7 +270,7 @@ Public Class MailAndWebTests
     Public Sub AnEmptyCatalogAndADriveTheCodeCannotTakeLeaveTheSearchReady()
         Using install As New Install()
             Dim form As ContactForm = OpenWebPages(install)
-            Click(form.SearchWebPagesGrid, form.SearchWebPagesGrid.Width \ 2, form.SearchWebPagesGrid.Height \ 2)
+            ClickAt(form.SearchWebPagesGrid, form.SearchWebPagesGrid.Width \ 2, form.SearchWebPagesGrid.Height \ 2)
             ' The drive list holds this machine's mount points, such as "/".
             form.OrientationCombo.SelectedIndex = 0
             Dialogs.Answer(DialogResult.Yes)
@@ -302,7 +279,7 @@ Public Class MailAndWebTests
             Assert.StartsWith("/", form.OrientationCombo.Text)
             Assert.Equal("Invalid Drive Letter entered", Dialogs.Shown.Last())
             Assert.Equal("Refresh Web Addresses", form.SearchButton.Text)
-            Click(form.SearchWebPagesGrid, form.SearchWebPagesGrid.Width \ 2, form.SearchWebPagesGrid.Height \ 2)
+            ClickAt(form.SearchWebPagesGrid, form.SearchWebPagesGrid.Width \ 2, form.SearchWebPagesGrid.Height \ 2)
             Assert.Empty(install.Opened())
 
             form.OrientationCombo.Text = "D:"

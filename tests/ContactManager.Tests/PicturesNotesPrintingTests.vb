@@ -8,19 +8,6 @@ Public Class PicturesNotesPrintingTests
     Private Const Data As String = "321-ContactMDX.mdb"
     Private Const Prefs As String = "Users.mdb"
 
-    ''' <summary>Starts the program with Ann Lee stored and opens her on the given page.</summary>
-    Private Shared Function OpenAnn(ByVal install As Install, ByVal page As Func(Of ContactForm, TabPage), Optional ByVal imageId As Integer = 0) As ContactForm
-        install.Sql(Data, "INSERT INTO Contacts (FirstName, LastName, Address_ID, PhoneNumber_ID, EmailAddress_ID, ImageGraphic_ID) VALUES ('Ann', 'Lee', 0, 0, 0, " & imageId & ");")
-        Dialogs.StartWatching()
-        Dim form As ContactForm = install.Start()
-        form.MainTabs.SelectedTab = form.GeneralPage
-        form.ListTabs.SelectedTab = form.SitesPage
-        Assert.True(form.LoadContact(1))
-        form.NotesTabControl.SelectedTab = page(form)
-        Application.DoEvents()
-        Return form
-    End Function
-
     ''' <summary>A picture file of the given size and format, in the install folder.</summary>
     Private Shared Function PictureFile(ByVal install As Install, ByVal name As String, ByVal format As Imaging.ImageFormat) As String
         Dim path As String = IO.Path.Combine(install.Folder, name)
@@ -163,7 +150,7 @@ Public Class PicturesNotesPrintingTests
         Using install As New Install()
             PictureFile(install, "ann.png", Imaging.ImageFormat.Png)
             install.Sql(Prefs, "INSERT INTO ImageGraphics (Contact_ID, ImageTitle, PathName, FileName) VALUES (1, 'Portrait', '" & install.Folder & "', 'ann.png');")
-            Dim form As ContactForm = OpenAnn(install, Function(f) f.TabPgPicture, 1)
+            Dim form As ContactForm = OpenAnn(install, Function(f) f.TabPgPicture, imageId:=1)
 
             form.ButtonSeventh.PerformClick()
             Assert.Contains("image/png", Xclip("-o -t TARGETS"))
@@ -234,8 +221,7 @@ Public Class PicturesNotesPrintingTests
             Assert.Equal(1, CType(form.DbGrdContactNotes.DataSource, DataTable).DefaultView.Count)
 
             ' A click on the note highlights the first match; Find Next moves on and wraps round.
-            Dim cell As Rectangle = form.DbGrdContactNotes.GetCellBounds(0, 1)
-            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.DbGrdContactNotes, New Object() {New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0)})
+            ClickCell(form.DbGrdContactNotes, 0, 1)
             Assert.Equal(6, form.txtContactNote.SelectionStart)
             Assert.True(form.BtnContactNotesFindNextInText.Visible)
             Dim starts As New List(Of Integer)

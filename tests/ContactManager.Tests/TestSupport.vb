@@ -224,3 +224,42 @@ Public Module DesktopClipboard
         End Using
     End Function
 End Module
+
+''' <summary>What several test classes do on the main window: open a contact, click a grid.</summary>
+Public Module MainWindowSteps
+    ''' <summary>Starts the program with Ann Lee stored and opens her on the given page of her record.</summary>
+    Public Function OpenAnn(ByVal install As Install, ByVal page As Func(Of ContactForm, TabPage), Optional ByVal addressId As Integer = 0, Optional ByVal imageId As Integer = 0) As ContactForm
+        install.Sql("321-ContactMDX.mdb", "INSERT INTO Contacts (FirstName, LastName, Address_ID, PhoneNumber_ID, EmailAddress_ID, ImageGraphic_ID) VALUES ('Ann', 'Lee', " & addressId & ", 0, 0, " & imageId & ");")
+        Dialogs.StartWatching()
+        Dim form As ContactForm = install.Start()
+        form.MainTabs.SelectedTab = form.GeneralPage
+        form.ListTabs.SelectedTab = form.SitesPage
+        Assert.True(form.LoadContact(1))
+        form.NotesTabControl.SelectedTab = page(form)
+        Application.DoEvents()
+        Return form
+    End Function
+
+    ''' <summary>A left click at a point of a grid, as the grid and its MouseDown handlers receive it.</summary>
+    Public Sub ClickAt(ByVal grid As DataGrid, ByVal x As Integer, ByVal y As Integer)
+        Dim onMouseDown = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        onMouseDown.Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    End Sub
+
+    ''' <summary>
+    ''' A click on a cell, where the grid's hit test finds it; Mono's DataGrid does not always
+    ''' place a cell where its GetCellBounds says, which is then only the fallback.
+    ''' </summary>
+    Public Sub ClickCell(ByVal grid As DataGrid, ByVal row As Integer, ByVal column As Integer)
+        Application.DoEvents()
+        Dim cell As Rectangle = grid.GetCellBounds(row, column)
+        For y As Integer = 0 To grid.Height - 1
+            Dim hit As DataGrid.HitTestInfo = grid.HitTest(cell.X + 2, y)
+            If hit.Type = DataGrid.HitTestType.Cell AndAlso hit.Row = row AndAlso hit.Column = column Then
+                ClickAt(grid, cell.X + 2, y)
+                Exit Sub
+            End If
+        Next
+        ClickAt(grid, cell.X + 2, cell.Y + cell.Height \ 2)
+    End Sub
+End Module
