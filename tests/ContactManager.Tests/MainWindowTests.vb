@@ -125,14 +125,19 @@ Public Class MainWindowTests
         End Using
     End Sub
 
+    ''' <summary>Starts a user who has the SMTP settings, a saved window size and a contact.</summary>
+    Private Shared Function StartSettledUser(ByVal install As Install) As ContactForm
+        install.Sql("Users.mdb", "UPDATE SystemParameters SET SMTPAddress = '127.0.0.1';" &
+            "INSERT INTO FormSizes (User_ID, FormName, DesktopWidth, DesktopHeight, FormWidth, FormHeight) VALUES (1, 'ContactForm', 1, 1, 800, 600);")
+        install.Sql("321-ContactMDX.mdb", "INSERT INTO Contacts (FirstName, LastName, Address_ID, PhoneNumber_ID) VALUES ('Ann', 'Lee', 0, 0);")
+        Dialogs.StartWatching()
+        Return install.Start()
+    End Function
+
     <Fact>
     Public Sub AUserWithSmtpSettingsASavedWindowAndContactsIsNotAsked()
         Using install As New Install(2)
-            install.Sql("Users.mdb", "UPDATE SystemParameters SET SMTPAddress = '127.0.0.1';" &
-                "INSERT INTO FormSizes (User_ID, FormName, DesktopWidth, DesktopHeight, FormWidth, FormHeight) VALUES (1, 'ContactForm', 1, 1, 800, 600);")
-            install.Sql("321-ContactMDX.mdb", "INSERT INTO Contacts (FirstName, LastName, Address_ID, PhoneNumber_ID) VALUES ('Ann', 'Lee', 0, 0);")
-            Dialogs.StartWatching()
-            Dim form As ContactForm = install.Start()
+            Dim form As ContactForm = StartSettledUser(install)
             Dialogs.Shown.Clear()
             Handle(form, "OnMainFormActivated")
             Assert.Empty(Dialogs.Shown)
@@ -142,11 +147,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub StartedWithSilentTheWindowGoesToTheTrayWhenItIsFirstActivated()
         Using install As New Install(2)
-            install.Sql("Users.mdb", "UPDATE SystemParameters SET SMTPAddress = '127.0.0.1';" &
-                "INSERT INTO FormSizes (User_ID, FormName, DesktopWidth, DesktopHeight, FormWidth, FormHeight) VALUES (1, 'ContactForm', 1, 1, 800, 600);")
-            install.Sql("321-ContactMDX.mdb", "INSERT INTO Contacts (FirstName, LastName, Address_ID, PhoneNumber_ID) VALUES ('Ann', 'Lee', 0, 0);")
-            Dialogs.StartWatching()
-            Dim form As ContactForm = install.Start()
+            Dim form As ContactForm = StartSettledUser(install)
             ' What Sub Main sets when the command line holds -silent, as the Run value does.
             SharedState.IsRepairRunning = True
             Handle(form, "OnMainFormActivated")
