@@ -38,10 +38,7 @@ Public Class FindAndContactTests
         Invoke(form, handler, sender, New KeyPressEventArgs(ChrW(key)))
     End Sub
 
-    ''' <summary>
-    ''' Types into a box as a user does, a key at a time after clearing it. (Mono's grid counts its
-    ''' visible rows before it lays them out, so the first key after an empty result counts none.)
-    ''' </summary>
+    ''' <summary>Types into a box as a user does, a key at a time after clearing it.</summary>
     Private Shared Sub TypeText(ByVal box As TextBox, ByVal text As String)
         box.Text = ""
         For i As Integer = 1 To text.Length
@@ -111,6 +108,14 @@ Public Class FindAndContactTests
             Assert.Equal("Day", form.FolderInput.Text)
             Assert.Same(form.SitesPage, form.ListTabs.SelectedTab)
             Assert.Equal({"&0 Cy Day"}, MenuTexts(form.FileMenuOpenItem))
+
+            ' After an empty result, emptying the box shows every row again, and a click opens its row.
+            ShowContactSearch(form)
+            TypeText(form.UrlInput, "Nobody")
+            form.UrlInput.Text = ""
+            Assert.Equal("4 Contacts found", form.StatusLine.Text)
+            ClickRow(form, form.SearchContactsGrid, 3, "OnContactGridMouseDown")
+            Assert.Equal("Dora", form.DescriptionInput.Text)
         End Using
     End Sub
 
@@ -149,8 +154,10 @@ Public Class FindAndContactTests
             form.MainTabs.SelectedTab = form.SitesTab
             form.SubTabs.SelectedTab = form.SettingsTab2
             Application.DoEvents()
+            form.SearchTextBox4.Focus()
             TypeText(form.SearchTextBox4, "ann")
             Assert.Equal("1 Note found", form.StatusLine.Text)
+            Assert.True(form.SearchTextBox4.Focused)
 
             ClickRow(form, form.NotesGrid2, 0, "SearchNotesGridMouseDown")
             Dim note As String = "Met Ann at the fair. Ann likes tea; call Ann in May."

@@ -98,9 +98,10 @@ Public Class MailAndWebTests
             form.ComposeTabs.SelectedTab = form.ComposeTab
             ClickCell(find, RowOf(find, "FirstName", "Bob"), 1)
             Assert.Equal("Added Bob Ray (Acme) to the list of Cc Email Recipients", form.StatusLine.Text)
+            ClickCell(form.CcRecipientsGrid, 1, 1)
             form.FindRecipientsButton.PerformClick()
 
-            Assert.Equal({"mailto:ann.work@example.org?Subject=<%20Enter%20your%20Subject%20>&CC=ann@example.org,bob@acme.example&BCC=cy@example.net,di@example.net"}, Opened(install, 1))
+            Assert.Equal({"mailto:ann.work@example.org?Subject=<%20Enter%20your%20Subject%20>&CC=bob@acme.example&BCC=cy@example.net,di@example.net"}, Opened(install, 1))
         End Using
     End Sub
 
@@ -252,6 +253,9 @@ Public Class MailAndWebTests
             form.SearchTextBox3.Text = "mail"
             Assert.Equal({"Web Mail"}, Titles(form))
             Assert.Equal("1 Web Site", form.StatusLine.Text)
+            form.SortOrderCombo.Text = "In Folder"
+            Assert.Equal("No Web Sites found", form.StatusLine.Text)
+            form.SortOrderCombo.Text = "Web Address"
             ClickCell(form.SearchWebPagesGrid, 0, 0)
             form.mnuContextWebSearchUrlCopy.PerformClick()
             Assert.Equal("http://mail.example/inbox", Xclip("-o -t UTF8_STRING"))

@@ -70,11 +70,69 @@ Public NotInheritable Class SelectionGrid
     ''' Mono's DataGrid starts editing its current cell when it gets the focus, also when it has no
     ''' rows (no data source, or an empty one), and then fails to find that cell; and it ends the
     ''' edit of its data source when it loses the focus, also when it has none.
+    ''' It also gives the focus to its current cell's editor when its list changes, while the user
+    ''' types into a search box beside it; the .NET Framework's grid leaves the focus there. A click,
+    ''' the keyboard or Focus enters with a button down or with the grid itself active.
     ''' </summary>
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
         If Me.ListManager Is Nothing OrElse Me.ListManager.Count = 0 Then Exit Sub
+        Dim typedInto As Control = FocusedControl(Me.FindForm())
+        If Control.MouseButtons = MouseButtons.None AndAlso Me.FindForm().ActiveControl IsNot Me AndAlso typedInto IsNot Nothing Then
+            ' Focus does nothing here: the box still has the keyboard focus.
+            Me.FindForm().ActiveControl = typedInto
+            Exit Sub
+        End If
         MyBase.OnEnter(e)
     End Sub
+
+    Private Shared Function FocusedControl(ByVal parent As Control) As Control
+        For Each child As Control In parent.Controls
+            If child.Focused Then Return child
+            Dim focused As Control = FocusedControl(child)
+            If focused IsNot Nothing Then Return focused
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Mono's DataGrid moves to the first row of a list that grows from no rows before it makes its
+    ''' rows, fails there, and from then on ignores every CurrentCell set. Told first, this grid
+    ''' binds its list again, which makes the rows.
+    ''' </summary>
+    Private boundList As CurrencyManager
+    Private binding As Boolean
+
+    Protected Overrides Sub OnDataSourceChanged(ByVal e As System.EventArgs)
+        MyBase.OnDataSourceChanged(e)
+        If binding Then Exit Sub
+        binding = True
+        If boundList IsNot Nothing Then RemoveHandler boundList.PositionChanged, AddressOf OnListMoving
+        boundList = Me.ListManager
+        If boundList IsNot Nothing Then
+            AddHandler boundList.PositionChanged, AddressOf OnListMoving
+            ' Bound again, the grid's own handler comes after this one.
+            Me.SetDataBinding(Me.DataSource, Me.DataMember)
+        End If
+        binding = False
+    End Sub
+
+    Private Sub OnListMoving(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Me.VisibleRowCount > 0 OrElse Me.ListManager.Count = 0 Then Exit Sub
+        Dim source As Object = Me.DataSource, member As String = Me.DataMember
+        Me.SetDataBinding(Nothing, "")
+        Me.SetDataBinding(source, member)
+    End Sub
+
+    ''' <summary>Mono's DataGrid fails to set its current cell when its list has no rows; the .NET Framework's leaves it.</summary>
+    Public Shadows Property CurrentCell() As DataGridCell
+        Get
+            Return MyBase.CurrentCell
+        End Get
+        Set(ByVal Value As DataGridCell)
+            If Me.ListManager Is Nothing OrElse Me.ListManager.Count = 0 Then Exit Property
+            MyBase.CurrentCell = Value
+        End Set
+    End Property
 
     Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
         If Me.ListManager Is Nothing Then Exit Sub
