@@ -289,6 +289,7 @@ Partial Public Class ContactForm
         DisableEditControls()
         ClearEditControls()
         EnableEditControls()
+        LoadContactPhoneNumbers(SharedState.StopTicks)
       End If
       If SharedState.LastRestoreTicks > 0 Then
         ' Rows.Find needs a primary key on the EmailAddress table. If no row matches, the link is

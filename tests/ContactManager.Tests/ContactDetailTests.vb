@@ -33,7 +33,14 @@ Public Class ContactDetailTests
     <Fact>
     Public Sub AddressesAreAddedEditedMadeDefaultAndRemoved()
         Using install As New Install()
-            Dim form As ContactForm = OpenAnn(install, Function(f) f.HistoryPage)
+            ' Ann is added in the running program, with no phone number.
+            Dialogs.StartWatching()
+            Dim form As ContactForm = install.Start()
+            form.MainTabs.SelectedTab = form.GeneralPage
+            form.AddButton2.PerformClick()
+            form.DescriptionInput.Text = "Ann"
+            form.HelpButton.PerformClick()
+            form.NotesTabControl.SelectedTab = form.HistoryPage
 
             form.LaunchButton.PerformClick()
             form.PromptTextBox.Text = "12"
