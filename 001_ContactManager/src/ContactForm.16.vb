@@ -547,6 +547,7 @@ Partial Public Class ContactForm
 
                 ' After an insert, the Contacts table is reloaded keyed on Contact_ID.
                 Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.ReportAdapter, SharedState.ReportCommandBuilder, SharedState.ReportDataSet, "Contacts", "", Nothing, "Contact_ID", True)
+                SharedState.ReportRow = SharedState.ReportDataSet.Tables("Contacts").Rows.Find(SharedState.StopTicks)
             Catch ex As Data.DBConcurrencyException
                 MsgBox("Contact Update Failed:" & vbCrLf & ex.Message)
             End Try

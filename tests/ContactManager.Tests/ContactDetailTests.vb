@@ -293,6 +293,15 @@ Public Class ContactDetailTests
             Assert.Equal("http://example.org/work", form.MarginTextBox.Text)
             Assert.True(form.PreviewButton.Visible)
             Assert.True(form.BrowseButton2.Visible)
+
+            ' A contact added now goes back to its own data, which is none.
+            form.AddButton2.PerformClick()
+            form.DescriptionInput.Text = "Bob"
+            form.HelpButton.PerformClick()
+            form.NotesTabControl.SelectedTab = form.ReportPage
+            form.txtInternetWebAddress1.Text = "http://example.org/bob"
+            form.SelectAllButton.PerformClick()
+            Assert.Equal("", form.txtInternetWebAddress1.Text)
         End Using
     End Sub
 
