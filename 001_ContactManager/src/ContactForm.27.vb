@@ -287,15 +287,13 @@ Partial Public Class ContactForm
                 rowthum = arows(0) ' Just use the 1st row found in ContactThumbnails.
             End If
 
-            ' This Find by ImportRowCount decides the row, replacing whatever the Select above
-            ' returned. ImportRowCount is 0 after a remove, so a new thumbnail row is built in
-            ' that case.
-            rowthum = SharedState.SettingsDataSet.Tables("ContactThumbnails").Rows.Find(SharedState.ImportRowCount)
-
+            ' The contact's own row is edited; a contact with none gets a new row, and
+            ' ImportRowCount 0 tells the insert below.
             If rowthum IsNot Nothing Then
                 SharedState.ImportRowCount = rowthum("ContactThumbnail_ID")
                 rowthum.BeginEdit() ' Start an Edit Session.
             Else
+                SharedState.ImportRowCount = 0
                 rowthum = SharedState.SettingsDataSet.Tables("ContactThumbnails").NewRow
                 ' These fields are filled only for new thumbnail rows. Edits keep the stored
                 ' values.

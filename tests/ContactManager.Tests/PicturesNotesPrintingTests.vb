@@ -89,6 +89,17 @@ Public Class PicturesNotesPrintingTests
             Assert.Equal("1", install.Scalar(Data, "SELECT ImageGraphic_ID FROM Contacts"))
             Assert.Equal("1|1|89504E47", install.Scalar(Data, "SELECT Contact_ID || '|' || ImageGraphic_ID || '|' || hex(substr(ImageThumbNail, 1, 4)) FROM ContactThumbnails"))
 
+            ' Bob, added now, gets a thumbnail row of his own: Ann's stays hers.
+            form.AddButton2.PerformClick()
+            form.DescriptionInput.Text = "Bob"
+            form.HelpButton.PerformClick()
+            form.NotesTabControl.SelectedTab = form.TabPgPicture
+            Choose(form, png)
+            form.btnContactImageInsert.PerformClick()
+            form.chkContactImageStoreThumbNail.Checked = True
+            form.BtnContactImageSave.PerformClick()
+            Assert.Equal("1|2", install.Scalar(Data, "SELECT group_concat(Contact_ID, '|') FROM ContactThumbnails"))
+
             ' Opened again, the contact shows the picture under its title, and the size option
             ' changes how it is drawn.
             Assert.True(form.LoadContact(1))
@@ -101,8 +112,8 @@ Public Class PicturesNotesPrintingTests
             Dialogs.Answer(DialogResult.Yes)
             form.btnContactImageRemove.PerformClick()
             Assert.Equal("No image yet selected", form.LblContactImageDisplayTitle.Text)
-            Assert.Equal("0|0", install.Scalar(Data, "SELECT (SELECT COUNT(*) FROM ContactThumbnails) || '|' || (SELECT ImageGraphic_ID FROM Contacts)"))
-            Assert.Equal("0", install.Scalar(Prefs, "SELECT COUNT(*) FROM ImageGraphics"))
+            Assert.Equal("0|0", install.Scalar(Data, "SELECT (SELECT COUNT(*) FROM ContactThumbnails WHERE Contact_ID = 1) || '|' || (SELECT ImageGraphic_ID FROM Contacts WHERE Contact_ID = 1)"))
+            Assert.Equal("0", install.Scalar(Prefs, "SELECT COUNT(*) FROM ImageGraphics WHERE Contact_ID = 1"))
             Assert.True(IO.File.Exists(png))
         End Using
     End Sub
