@@ -484,7 +484,7 @@ GoNext:
     End Sub
 
     ''' <summary>
-    ''' Prints ContactsTable as it was last loaded by LoadContacts. This handler does not reload it.
+    ''' Loads ContactsTable with LoadContacts for the chosen group and columns, and prints it.
     ''' </summary>
     Private Sub PrintClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveTagButton.Click
 
@@ -506,6 +506,7 @@ GoNext:
             ' Mono's preview leaves its own print controller on the document: the printer's goes back.
             ReportPrintDocument.PrintController = New Printing.StandardPrintController
 
+            LoadContacts()
             ReportPrintDocument.Print()
         Catch OE As Exception
             MsgBox(OE.Message)

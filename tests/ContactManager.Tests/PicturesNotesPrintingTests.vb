@@ -292,6 +292,17 @@ Public Class PicturesNotesPrintingTests
             form.ReportSelectCombo.SelectedItem = "Friends"
             form.IncludeAttachmentsCheck.Checked = True
             form.CategoryComboBox.Text = "Last Name"
+            ' Printed without a preview first.
+            Dim report As String = Printed(Sub() form.RemoveTagButton.PerformClick())
+            Dim pages As String() = report.Split(ControlChars.FormFeed).Where(Function(p) p.Trim().Length > 0).ToArray()
+            Assert.Equal(2, pages.Length)
+            ' (Mono's GDI+ puts printed text at 100/72 of its place: the page number falls off the
+            ' page's right edge, and a full page's last rows off its bottom.)
+            Assert.Contains("Contacts Report", pages(1))
+            Assert.Contains("555-0101", pages(0))
+            Assert.Contains("555-0150", pages(1))
+            Assert.DoesNotContain("555-0151", report)
+
             Dim previewed As Integer
             Dialogs.Answer(Sub(f)
                                Dim preview As PrintPreviewControl = f.Controls.OfType(Of PrintPreviewControl)().Single()
@@ -302,16 +313,6 @@ Public Class PicturesNotesPrintingTests
                            End Sub)
             form.AddTagButton.PerformClick()
             Assert.Equal(2, previewed)
-
-            Dim report As String = Printed(Sub() form.RemoveTagButton.PerformClick())
-            Dim pages As String() = report.Split(ControlChars.FormFeed).Where(Function(p) p.Trim().Length > 0).ToArray()
-            Assert.Equal(2, pages.Length)
-            ' (Mono's GDI+ puts printed text at 100/72 of its place: the page number falls off the
-            ' page's right edge, and a full page's last rows off its bottom.)
-            Assert.Contains("Contacts Report", pages(1))
-            Assert.Contains("555-0101", pages(0))
-            Assert.Contains("555-0150", pages(1))
-            Assert.DoesNotContain("555-0151", report)
 
             ' A group with no contacts gives no report.
             install.Sql(Data, "DELETE FROM Contacts WHERE ContactGroup_ID = 2;")
