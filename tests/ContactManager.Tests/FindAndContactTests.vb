@@ -179,6 +179,14 @@ Public Class FindAndContactTests
             Assert.Equal(note, form.txtContactNote.Text)
             Assert.Equal("ann", form.txtContactNotesSearchFor.Text)
             Assert.Equal({"&0 Ann Lee"}, MenuTexts(form.FileMenuOpenItem))
+
+            ' A note added now is found too.
+            form.CommandButton64.PerformClick()
+            form.txtContactNote.Text = "Ann paints boats."
+            form.CommandButton66.PerformClick()
+            form.MainTabs.SelectedTab = form.SitesTab
+            TypeText(form.SearchTextBox4, "boats")
+            Assert.Equal("1 Note found", form.StatusLine.Text)
         End Using
     End Sub
 
