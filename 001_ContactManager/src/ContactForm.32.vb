@@ -132,6 +132,7 @@ Partial Public Class ContactForm
             TextFourth.Text = AppSettings.SettingText32
         End If
         TextThird.Text = AppSettings.SettingText33
+        ShowHeaderCheck.Checked = Len(Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Run", "321-Contact", "")) > 0
         SharedState.IsDebugMode = True
     End Sub
 

@@ -274,14 +274,17 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub ThePreferencesCheckBoxWritesAndClearsTheRunValueWithSilent()
+    Public Sub ThePreferencesCheckBoxShowsWritesAndClearsTheRunValueWithSilent()
         Using install As New Install(2)
             Dim run As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RunKey)
             Try
+                ' Written at an earlier start: the box shows it.
+                run.SetValue("321-Contact", "321-Contact.Net.exe -silent")
                 Dialogs.StartWatching()
                 Dim form As ContactForm = install.Start()
                 form.MainTabs.SelectedTab = form.LogTabPage
                 form.MainTabs2.SelectedTab = form.TabPgOptionsPreferences
+                Assert.True(form.ShowHeaderCheck.Checked)
                 form.ShowHeaderCheck.Checked = True
                 Assert.Equal(Application.ExecutablePath & " -silent", run.GetValue("321-Contact"))
                 form.ShowHeaderCheck.Checked = False
