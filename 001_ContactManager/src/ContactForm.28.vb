@@ -325,11 +325,7 @@ Partial Public Class ContactForm
         ' Refresh with Contact info
         SaveContactStatistics()
         LoadContactStatistics(SharedState.TotalCallLength, True)
-        ' Mono's DataGrid does not follow a refill of its table: it is unbound while the notes are
-        ' searched again and bound again after, as at the start.
-        NotesGrid2.DataSource = Nothing
         FilterNotes("", "")
-        NotesGrid2.DataSource = NotesDataSet.Tables("FilteredNotes")
 
         Me.ActiveControl = txtContactNotesSearchFor
 
