@@ -6,10 +6,22 @@ Module MainInit
 
     Public Sub Main()
         If LicenseManager.IsAlreadyRunning() Then End
+        AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf DisposeWindows
         AppInitialize()
         Application.Run(SharedWindowRegistry.PrimaryBrowser)
-        ' Mono takes the icon out of a system tray only here: left to its finalizer, the exit hangs.
-        SharedWindowRegistry.PrimaryBrowser.TrayIcon.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Every exit raises ProcessExit on the thread that ends the program, End's too. Left to the
+    ''' finalizers that Mono runs on a thread of their own as the program ends, the tray icon (it
+    ''' leaves a system tray only when disposed) and the open windows (they own their message boxes)
+    ''' hang or crash the exit over X, so they are disposed here.
+    ''' </summary>
+    Private Sub DisposeWindows(ByVal sender As Object, ByVal e As EventArgs)
+        If SharedWindowRegistry.PrimaryBrowser IsNot Nothing Then SharedWindowRegistry.PrimaryBrowser.TrayIcon.Dispose()
+        For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+            Application.OpenForms(i).Dispose()
+        Next
     End Sub
 
     Public Sub AppInitialize()

@@ -89,14 +89,24 @@ Public Class MainWindowTests
     Public Sub CancelAtTheLoginDialogEndsTheProgram()
         Using install As New Install(2)
             install.Sql("321-ContactMDX.mdb", "UPDATE Users SET UserPassword = 'secret';")
-            Dim program As Process = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "321-Contact.Net.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = install.Folder})
+            ' A window manager and a system tray for the tray icon, as the start script gives.
+            Dim desktop As Process() = {Process.Start("openbox"), Process.Start("trayer")}
+            Tool("timeout", "10 xdotool search --sync --name ^panel$")
+            Dim program As Process = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "321-Contact.Net.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = install.Folder, .RedirectStandardError = True})
             Try
                 Assert.NotEqual("", Tool("timeout", "30 xdotool search --sync --onlyvisible --name ""^321-Contact.Net Login$"""))
+                ' Ok with no user name: its message is answered first.
+                Tool("xdotool", "search --onlyvisible --name ^Ok$ mousemove --window %1 5 5 click 1")
+                Assert.NotEqual("", Tool("timeout", "10 xdotool search --sync --onlyvisible --name ^321-Contact.Net$"))
+                Tool("xdotool", "search --onlyvisible --name ^OK$ mousemove --window %2 5 5 click 1")
+                WaitFor(Function() Tool("xdotool", "search --onlyvisible --name ^321-Contact.Net$") = "")
                 Tool("xdotool", "search --onlyvisible --name ^Cancel$ mousemove --window %1 5 5 click 1")
-                Assert.True(program.WaitForExit(20000))
+                Assert.True(program.WaitForExit(10000))
                 Assert.Equal(0, program.ExitCode)
+                Assert.DoesNotContain("FATAL", program.StandardError.ReadToEnd())
             Finally
                 If Not program.HasExited Then program.Kill()
+                Array.ForEach(desktop, Sub(p) p.Kill())
             End Try
         End Using
     End Sub
