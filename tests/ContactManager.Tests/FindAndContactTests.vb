@@ -22,9 +22,14 @@ Public Class FindAndContactTests
         Return install.Start()
     End Function
 
+    ''' <summary>
+    ''' Calls a handler once the events waiting have run, so that a test checks what the handler
+    ''' left before later events change it (X's pointer crossings put a button's hint, or nothing,
+    ''' in the status line).
+    ''' </summary>
     Private Shared Sub Invoke(ByVal form As ContactForm, ByVal handler As String, ByVal sender As Object, ByVal e As EventArgs)
-        GetType(ContactForm).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(form, {sender, e})
         Application.DoEvents()
+        GetType(ContactForm).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(form, {sender, e})
     End Sub
 
     ''' <summary>A left click on a grid row, given to the grid's MouseDown handler.</summary>
@@ -42,8 +47,8 @@ Public Class FindAndContactTests
     Private Shared Sub TypeText(ByVal box As TextBox, ByVal text As String)
         box.Text = ""
         For i As Integer = 1 To text.Length
-            box.Text = text.Substring(0, i)
             Application.DoEvents()
+            box.Text = text.Substring(0, i)
         Next
     End Sub
 
