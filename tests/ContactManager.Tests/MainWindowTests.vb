@@ -99,7 +99,7 @@ Public Class MainWindowTests
                 Tool("xdotool", "search --onlyvisible --name ^Ok$ mousemove --window %1 5 5 click 1")
                 Assert.NotEqual("", Tool("timeout", "10 xdotool search --sync --onlyvisible --name ^321-Contact.Net$"))
                 Tool("xdotool", "search --onlyvisible --name ^OK$ mousemove --window %2 5 5 click 1")
-                WaitFor(Function() Tool("xdotool", "search --onlyvisible --name ^321-Contact.Net$") = "")
+                Tool("timeout", "10 sh -c ""while xdotool search --onlyvisible --name '^321-Contact.Net$'; do sleep 0.1; done""")
                 Tool("xdotool", "search --onlyvisible --name ^Cancel$ mousemove --window %1 5 5 click 1")
                 Assert.True(program.WaitForExit(10000))
                 Assert.Equal(0, program.ExitCode)
