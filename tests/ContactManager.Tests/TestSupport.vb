@@ -138,8 +138,9 @@ Public Class Dialogs
         Answers.Clear()
         Shown.Clear()
         Handled.Clear()
-        ' A window left open by an earlier test is not this test's to answer.
-        Handled.UnionWith(Application.OpenForms.Cast(Of Form)())
+        ' A window left open by an earlier test is not this test's to answer; one that is hidden is
+        ' answered when it is shown again.
+        Handled.UnionWith(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible))
     End Sub
 
     ''' <summary>The window's caller is left with an exception, before it can end the program.</summary>
@@ -188,6 +189,7 @@ Public Class Dialogs
     End Function
 
     Private Shared Sub OnTick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        Handled.RemoveWhere(Function(f) Not f.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f.Modal AndAlso f.Visible AndAlso Handled.Add(f) Then
                 Shown.Add(Message(f))
