@@ -36,10 +36,7 @@ Public Class MainWindowTests
     End Sub
 
     Private Shared Function Tool(ByVal name As String, ByVal args As String) As String
-        Dim p As Process = Process.Start(New ProcessStartInfo(name, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim output As String = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
-        Return output.Trim()
+        Return Output(name, args).Trim()
     End Function
 
     Private Shared Sub WaitFor(ByVal condition As Func(Of Boolean))

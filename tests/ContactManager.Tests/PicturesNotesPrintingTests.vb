@@ -50,12 +50,7 @@ Public Class PicturesNotesPrintingTests
             size = New IO.FileInfo(pdf).Length
             Threading.Thread.Sleep(500)
         End While
-        Dim info As New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p As Process = Process.Start(info)
-            Dim text As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
+        Return Output("pdftotext", "-layout """ & pdf & """ -")
     End Function
 
     <Fact>

@@ -67,12 +67,7 @@ Public Class Install
 
     ''' <summary>The first column of the first row a query gives, read with the sqlite3 tool.</summary>
     Public Function Scalar(ByVal database As String, ByVal query As String) As String
-        Dim p As New Process()
-        p.StartInfo = New ProcessStartInfo("sqlite3", IO.Path.Combine(Folder, "Data", database) & " """ & query.Replace("""", "\""") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        p.Start()
-        Dim result As String = p.StandardOutput.ReadToEnd().Trim()
-        p.WaitForExit()
-        Return result
+        Return Output("sqlite3", IO.Path.Combine(Folder, "Data", database) & " """ & query.Replace("""", "\""") & """").Trim()
     End Function
 
     ''' <summary>Sub Main's start, without its message loop: the window is created and loaded.</summary>
@@ -216,13 +211,15 @@ Public Module DesktopClipboard
     ''' <summary>Runs xclip on the X11 clipboard, as another program would, and gives what it printed.</summary>
     Public Function Xclip(ByVal arguments As String) As String
         ' A copy leaves xclip in the background as the clipboard's owner: its output goes nowhere.
-        Dim info As New ProcessStartInfo("sh", "-c ""xclip -selection clipboard " & arguments & If(arguments.StartsWith("-o"), " 2>/dev/null", " >/dev/null 2>&1") & """")
-        info.UseShellExecute = False
-        info.RedirectStandardOutput = True
-        Using p As Process = Process.Start(info)
-            Dim output As String = p.StandardOutput.ReadToEnd()
+        Return Output("sh", "-c ""xclip -selection clipboard " & arguments & If(arguments.StartsWith("-o"), " 2>/dev/null", " >/dev/null 2>&1") & """")
+    End Function
+
+    ''' <summary>Runs a program of this machine and gives what it printed.</summary>
+    Public Function Output(ByVal name As String, ByVal arguments As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo(name, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim text As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
-            Return output
+            Return text
         End Using
     End Function
 End Module
