@@ -92,13 +92,16 @@ Public Class MainWindowTests
             Dim program As Process = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "321-Contact.Net.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = install.Folder, .RedirectStandardError = True})
             Try
                 Assert.NotEqual("", Tool("timeout", "30 xdotool search --sync --onlyvisible --name ""^321-Contact.Net Login$"""))
-                ' Ok with no user name: its message is answered first.
-                Tool("xdotool", "search --onlyvisible --name ^Ok$ mousemove --window %1 5 5 click 1")
-                Assert.NotEqual("", Tool("timeout", "10 xdotool search --sync --onlyvisible --name ^321-Contact.Net$"))
-                Tool("xdotool", "search --onlyvisible --name ^OK$ mousemove --window %2 5 5 click 1")
-                Tool("timeout", "10 sh -c ""while xdotool search --onlyvisible --name '^321-Contact.Net$'; do sleep 0.1; done""")
-                Tool("xdotool", "search --onlyvisible --name ^Cancel$ mousemove --window %1 5 5 click 1")
-                Assert.True(program.WaitForExit(10000))
+                ' Ok with no user name: its message is answered first. A click that comes before its
+                ' window takes input is lost, as it would be for the user, who clicks again.
+                Assert.NotEqual("", Tool("timeout", "10 sh -c ""until xdotool search --onlyvisible --name '^321-Contact.Net$'; do xdotool search --onlyvisible --name ^Ok$ mousemove --window %1 5 5 click 1; sleep 0.5; done"""))
+                ' The message's OK is the newest of the login's and its windows named OK.
+                Tool("timeout", "10 sh -c ""while xdotool search --onlyvisible --name '^321-Contact.Net$'; do xdotool mousemove --window $(xdotool search --onlyvisible --name ^OK$ | sort -n | tail -1) 5 5 click 1; sleep 0.5; done""")
+                Dim until As Date = Now.AddSeconds(10)
+                Do
+                    Tool("xdotool", "search --onlyvisible --name ^Cancel$ mousemove --window %1 5 5 click 1")
+                Loop Until program.WaitForExit(1000) OrElse Now > until
+                Assert.True(program.HasExited)
                 Assert.Equal(0, program.ExitCode)
                 Assert.DoesNotContain("FATAL", program.StandardError.ReadToEnd())
             Finally

@@ -8,9 +8,13 @@ Public Class PicturesNotesPrintingTests
     Private Const Data As String = "321-ContactMDX.mdb"
     Private Const Prefs As String = "Users.mdb"
 
-    ''' <summary>A picture file of the given size and format, in the install folder.</summary>
+    ''' <summary>
+    ''' A picture file of the given size and format, in a folder of its own: Mono's file window,
+    ''' which opens in the install folder, makes no thumbnails there, whose thread would deadlock
+    ''' with the window's closing.
+    ''' </summary>
     Private Shared Function PictureFile(ByVal install As Install, ByVal name As String, ByVal format As Imaging.ImageFormat) As String
-        Dim path As String = IO.Path.Combine(install.Folder, name)
+        Dim path As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(install.Folder, "Photos")).FullName, name)
         Using picture As New Bitmap(120, 90)
             Graphics.FromImage(picture).Clear(Color.SteelBlue)
             picture.Save(path, format)
@@ -80,7 +84,7 @@ Public Class PicturesNotesPrintingTests
             Assert.Equal(New Size(64, 48), form.PicContactImage.Image.Size)
             form.BtnContactImageSave.PerformClick()
             Assert.Equal("Ann at home", form.LblContactImageDisplayTitle.Text)
-            Assert.Equal("1|Ann at home|" & install.Folder & "|Ann.png", install.Scalar(Prefs, "SELECT Contact_ID || '|' || ImageTitle || '|' || PathName || '|' || FileName FROM ImageGraphics"))
+            Assert.Equal("1|Ann at home|" & IO.Path.GetDirectoryName(png) & "|Ann.png", install.Scalar(Prefs, "SELECT Contact_ID || '|' || ImageTitle || '|' || PathName || '|' || FileName FROM ImageGraphics"))
             Assert.Equal("1", install.Scalar(Data, "SELECT ImageGraphic_ID FROM Contacts"))
             Assert.Equal("1|1|89504E47", install.Scalar(Data, "SELECT Contact_ID || '|' || ImageGraphic_ID || '|' || hex(substr(ImageThumbNail, 1, 4)) FROM ContactThumbnails"))
 
@@ -154,8 +158,8 @@ Public Class PicturesNotesPrintingTests
     <Fact>
     Public Sub APictureIsCopiedZoomedAtItsRememberedSizeAndPrinted()
         Using install As New Install()
-            PictureFile(install, "ann.png", Imaging.ImageFormat.Png)
-            install.Sql(Prefs, "INSERT INTO ImageGraphics (Contact_ID, ImageTitle, PathName, FileName) VALUES (1, 'Portrait', '" & install.Folder & "', 'ann.png');")
+            Dim ann As String = PictureFile(install, "ann.png", Imaging.ImageFormat.Png)
+            install.Sql(Prefs, "INSERT INTO ImageGraphics (Contact_ID, ImageTitle, PathName, FileName) VALUES (1, 'Portrait', '" & IO.Path.GetDirectoryName(ann) & "', 'ann.png');")
             Dim form As ContactForm = OpenAnn(install, Function(f) f.TabPgPicture, imageId:=1)
 
             form.ButtonSeventh.PerformClick()

@@ -84,6 +84,11 @@ Public Class Install
             SharedWindowRegistry.PrimaryBrowser.Dispose()
             SharedWindowRegistry.PrimaryBrowser = Nothing
         End If
+        ' The program's end closes every window it left open, whose clocks would tick on.
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If TypeOf f Is ContactForm Then CType(f, ContactForm).TrayIcon.Dispose()
+            f.Dispose()
+        Next
         Dialogs.Reset()
         For Each c In {SharedState.MainConnection, SharedState.RepairConnection, SharedState.BackupConnection}
             If c IsNot Nothing Then c.Close()
@@ -183,10 +188,18 @@ Public Class Dialogs
         Return result
     End Function
 
+    ''' <summary>
+    ''' Mono raises Shown once a window is up, after its Load handler, which may run the waiting
+    ''' events itself: a window is answered as the user would, once it is seen.
+    ''' </summary>
+    Private Shared Function IsUp(ByVal f As Form) As Boolean
+        Return CBool(GetType(Form).GetField("shown_raised", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+    End Function
+
     Private Shared Sub OnTick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
         Handled.RemoveWhere(Function(f) Not f.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If f.Modal AndAlso f.Visible AndAlso Handled.Add(f) Then
+            If f.Modal AndAlso f.Visible AndAlso IsUp(f) AndAlso Handled.Add(f) Then
                 Shown.Add(Message(f))
                 ' A window shown again (Mono's file dialogs keep theirs) is answered again.
                 AddHandler f.VisibleChanged, Sub(shown, args) If Not CType(shown, Form).Visible Then Handled.Remove(CType(shown, Form))
