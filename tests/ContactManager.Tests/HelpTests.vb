@@ -143,7 +143,9 @@ Public Class UpdateSite
     End Sub
 
     Public Sub Start()
-        _server = Process.Start(New ProcessStartInfo("python3", "-m http.server --bind 127.0.0.1 " & _port) With {.UseShellExecute = False, .WorkingDirectory = _folder, .RedirectStandardError = True, .RedirectStandardOutput = True})
+        ' Python's file server, sending 64 KB each 20 ms, as a far site would: a download takes
+        ' its time, whatever else this machine does.
+        _server = Process.Start(New ProcessStartInfo("python3", "-c ""import http.server as h, time; h.SimpleHTTPRequestHandler.copyfile = lambda self, source, target: [(target.write(b), time.sleep(0.02)) for b in iter(lambda: source.read(65536), b'')]; h.test(h.SimpleHTTPRequestHandler, h.ThreadingHTTPServer, port=" & _port & ", bind='127.0.0.1')""") With {.UseShellExecute = False, .WorkingDirectory = _folder, .RedirectStandardError = True, .RedirectStandardOutput = True})
         For i As Integer = 1 To 100
             Try
                 Using client As New Net.Sockets.TcpClient("127.0.0.1", _port)
