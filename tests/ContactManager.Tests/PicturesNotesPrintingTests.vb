@@ -9,9 +9,9 @@ Public Class PicturesNotesPrintingTests
     Private Const Prefs As String = "Users.mdb"
 
     ''' <summary>
-    ''' A picture file of the given size and format, in a folder of its own: Mono's file window,
-    ''' which opens in the install folder, makes no thumbnails there, whose thread would deadlock
-    ''' with the window's closing.
+    ''' A picture file of the given size and format, in a folder of its own: Mono's file window
+    ''' makes thumbnails of the pictures in the folder it shows, on a thread that deadlocks with
+    ''' the window's quick close.
     ''' </summary>
     Private Shared Function PictureFile(ByVal install As Install, ByVal name As String, ByVal format As Imaging.ImageFormat) As String
         Dim path As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(install.Folder, "Photos")).FullName, name)
@@ -22,8 +22,12 @@ Public Class PicturesNotesPrintingTests
         Return path
     End Function
 
-    ''' <summary>Answers the picture file window with the given file.</summary>
+    ''' <summary>
+    ''' Answers the picture file window with the given file. The window opens in the install
+    ''' folder, not in the folder of the file chosen last, where it would make thumbnails.
+    ''' </summary>
     Private Shared Sub Choose(ByVal form As ContactForm, ByVal path As String)
+        form.OpenFileDialogGraphics.FileName = ""
         Dialogs.Answer(Sub(f)
                            form.OpenFileDialogGraphics.FileName = path
                            f.DialogResult = DialogResult.OK
