@@ -88,18 +88,18 @@ Public Class MainWindowTests
             install.Sql("321-ContactMDX.mdb", "UPDATE Users SET UserPassword = 'secret';")
             ' A window manager and a system tray for the tray icon, as the start script gives.
             Dim desktop As Process() = {Process.Start("openbox"), Process.Start("trayer")}
-            Tool("timeout", "10 xdotool search --sync --name ^panel$")
+            ' xdotool's search fails now and then while windows come and go, and a click that comes
+            ' before its window takes input is lost, as it would be for the user, who clicks again.
+            Tool("timeout", "10 sh -c ""until xdotool search --name ^panel$; do sleep 0.2; done""")
             Dim program As Process = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "321-Contact.Net.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = install.Folder, .RedirectStandardError = True})
             Try
-                Assert.NotEqual("", Tool("timeout", "30 xdotool search --sync --onlyvisible --name ""^321-Contact.Net Login$"""))
-                ' Ok with no user name: its message is answered first. A click that comes before its
-                ' window takes input is lost, as it would be for the user, who clicks again.
-                Assert.NotEqual("", Tool("timeout", "10 sh -c ""until xdotool search --onlyvisible --name '^321-Contact.Net$'; do xdotool search --onlyvisible --name ^Ok$ mousemove --window %1 5 5 click 1; sleep 0.5; done"""))
-                ' The message's OK is the newest of the login's and its windows named OK.
-                Tool("timeout", "10 sh -c ""while xdotool search --onlyvisible --name '^321-Contact.Net$'; do xdotool mousemove --window $(xdotool search --onlyvisible --name ^OK$ | sort -n | tail -1) 5 5 click 1; sleep 0.5; done""")
-                Dim until As Date = Now.AddSeconds(10)
+                Assert.NotEqual("", Tool("timeout", "30 sh -c ""until xdotool search --onlyvisible --name '^321-Contact.Net Login$'; do sleep 0.2; done"""))
+                ' Ok with no user name: its message is answered first.
+                Assert.NotEqual("", Tool("timeout", "20 sh -c ""until xdotool search --onlyvisible --name '^321-Contact.Net$'; do xdotool search --onlyvisible --name ^Ok$ mousemove --window %1 5 5 click 1; sleep 0.5; done"""))
+                ' Then Cancel. The message's OK is the newest of the login's and its windows named OK.
+                Dim until As Date = Now.AddSeconds(20)
                 Do
-                    Tool("xdotool", "search --onlyvisible --name ^Cancel$ mousemove --window %1 5 5 click 1")
+                    Tool("sh", "-c ""if xdotool search --onlyvisible --name '^321-Contact.Net$'; then xdotool mousemove --window $(xdotool search --onlyvisible --name ^OK$ | sort -n | tail -1) 5 5 click 1; else xdotool search --onlyvisible --name ^Cancel$ mousemove --window %1 5 5 click 1; fi""")
                 Loop Until program.WaitForExit(1000) OrElse Now > until
                 Assert.True(program.HasExited)
                 Assert.Equal(0, program.ExitCode)
