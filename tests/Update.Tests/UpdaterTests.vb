@@ -10,11 +10,16 @@ Public Class UpdaterTests
     <Fact>
     Public Sub WithoutAnInstallFolderTheUpdaterShowsItsMessageAndEnds()
         Dim updater As Process = Process.Start(New ProcessStartInfo("mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Update.exe")) With {.UseShellExecute = False})
-        ' The message box is titled with the program's name; OK closes it.
-        Dim window As String = Tool("timeout", "20 xdotool search --sync --onlyvisible --name ^Update$").Split(ChrW(10))(0)
+        ' The message box is titled with the program's name; OK closes it. xdotool's search fails
+        ' now and then while windows come and go, and a key that comes before the window takes
+        ' input is lost, as it would be for the user, who presses it again.
+        Dim window As String = Tool("timeout", "20 sh -c ""until xdotool search --onlyvisible --name ^Update$; do sleep 0.2; done""").Split(ChrW(10))(0)
         Assert.NotEqual("", window)
-        Tool("xdotool", "windowfocus --sync " & window & " key Return")
-        Assert.True(updater.WaitForExit(20000))
+        Dim until As Date = Now.AddSeconds(20)
+        Do
+            Tool("xdotool", "windowfocus --sync " & window & " key Return")
+        Loop Until updater.WaitForExit(1000) OrElse Now > until
+        Assert.True(updater.HasExited)
         Assert.Equal(0, updater.ExitCode)
         Assert.Equal("", Tool("xdotool", "search --name ""Product Update"""))
     End Sub
