@@ -432,9 +432,10 @@ Partial Public Class ContactForm
         Dim pt As New System.Drawing.Point(e.X, e.Y)
         Dim hitInfo As System.Windows.Forms.DataGrid.HitTestInfo = NotesGrid2.HitTest(pt)
 
-        ' This is a late-bound call, so DataSource must expose Rows (a DataTable, not a DataView).
+        ' This is a late-bound call, so DataSource must expose DefaultView (a DataTable, not a
+        ' DataView), whose filtered rows the grid shows.
         ' On an empty grid every click is ignored before the hit test is used.
-        If NotesGrid2.DataSource.Rows.Count = 0 Then
+        If NotesGrid2.DataSource.DefaultView.Count = 0 Then
             Exit Sub
         End If
 

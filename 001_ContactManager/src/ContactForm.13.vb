@@ -89,7 +89,7 @@ Partial Public Class ContactForm
         Dim myHitTest As DataGrid.HitTestInfo = Me.SearchContactsGrid.HitTest( _
             dbMouseDown)
         With SearchContactsGrid
-            If .DataSource.Rows.Count = 0 Then Exit Sub
+            If .DataSource.DefaultView.Count = 0 Then Exit Sub
             If myHitTest.Type = DataGrid.HitTestType.RowHeader Then
                 .CurrentCell = New DataGridCell( _
                     myHitTest.Row, _
@@ -392,7 +392,7 @@ Partial Public Class ContactForm
         Dim myHitTest As DataGrid.HitTestInfo = Me.SearchBusinessesGrid.HitTest( _
             dbMouseDown)
         With SearchBusinessesGrid
-            If .DataSource.Rows.Count = 0 Then Exit Sub
+            If .DataSource.DefaultView.Count = 0 Then Exit Sub
             If myHitTest.Type = DataGrid.HitTestType.RowHeader Then
                 .CurrentCell = New DataGridCell( _
                     myHitTest.Row, _

@@ -25,8 +25,9 @@ Partial Public Class ContactForm
         Dim hti As DataGrid.HitTestInfo
         hti = SearchWebPagesGrid.HitTest(New Point(e.X, e.Y))
 
-        ' An empty catalog has no row to open. DataSource is late bound and must expose Rows.
-        If SearchWebPagesGrid.DataSource.Rows.Count = 0 Then Exit Sub
+        ' An empty or wholly filtered-out catalog has no row to open. DataSource is late bound and
+        ' must expose DefaultView, the filtered rows the grid shows.
+        If SearchWebPagesGrid.DataSource.DefaultView.Count = 0 Then Exit Sub
 
         ' Clicks on headers or resize borders only select or resize and must not open a site.
         Select Case hti.Type

@@ -15,9 +15,9 @@ Partial Public Class ContactForm
         'Point.
         hti = Me.FindRecipientsGrid.HitTest(pt)
 
-        ' Returns before hti.Row is used when the grid's source has no rows. DataSource is read
-        ' late-bound, so it must expose Rows.
-        If FindRecipientsGrid.DataSource.Rows.Count = 0 Then Exit Sub
+        ' Returns before hti.Row is used when the grid shows no rows. DataSource is read
+        ' late-bound, so it must expose DefaultView, the filtered rows the grid shows.
+        If FindRecipientsGrid.DataSource.DefaultView.Count = 0 Then Exit Sub
 
         ' A row-header click only selects the row. Any cell click adds that contact to the active
         ' list.

@@ -67,6 +67,19 @@ Public Class FindAndContactTests
         Using install As New Install()
             Dim form As ContactForm = StartWithContacts(install)
             ShowContactSearch(form)
+            ' On an empty result a click in the grid and keys typed into it do nothing.
+            TypeText(form.UrlInput, "zz")
+            Assert.Equal("No Contacts found", form.StatusLine.Text)
+            ClickAt(form.SearchContactsGrid, form.SearchContactsGrid.Width \ 2, form.SearchContactsGrid.Height \ 2)
+            form.SearchContactsGrid.Focus()
+            ' Each key reaches the grid as a typed key does: a WM_KEYDOWN to its window procedure.
+            Dim wndProc = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each key As Keys In {Keys.A, Keys.B, Keys.C}
+                wndProc.Invoke(form.SearchContactsGrid, {Message.Create(form.SearchContactsGrid.Handle, &H100, New IntPtr(key), IntPtr.Zero)})
+            Next
+            Application.DoEvents()
+            Assert.Equal("No Contacts found", form.StatusLine.Text)
+
             form.UrlInput.Text = "L"
             Assert.Equal("2 Contacts found", form.StatusLine.Text)
 

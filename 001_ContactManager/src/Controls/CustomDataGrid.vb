@@ -141,7 +141,9 @@ Public NotInheritable Class SelectionGrid
 
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
         MyBase.OnKeyDown(e)
-        ' After arrow or other keys move the current cell, the highlight follows it.
+        ' After arrow or other keys move the current cell, the highlight follows it; an empty list
+        ' has no row to highlight.
+        If Me.ListManager Is Nothing OrElse Me.ListManager.Count = 0 Then Exit Sub
         Me.Select(Me.CurrentCell.RowNumber)
     End Sub
 
