@@ -80,6 +80,12 @@ namespace Access
                 System.Threading.Monitor.Enter(this);
                 try
                 {
+                    // Before the first add and after the last remove there is no list, and
+                    // removing then does nothing.
+                    if ((this.m_aEventSinkHelpers == null))
+                    {
+                        return;
+                    }
                     // Index of the last sink, not the count. An empty list gives -1, so the loop
                     // is skipped and removing an unknown handler does nothing.
                     int eventSinkCount = (this.m_aEventSinkHelpers.Count - 1);
@@ -150,6 +156,10 @@ namespace Access
                 System.Threading.Monitor.Enter(this);
                 try
                 {
+                    if ((this.m_aEventSinkHelpers == null))
+                    {
+                        return;
+                    }
                     int eventSinkCount = (this.m_aEventSinkHelpers.Count - 1);
                     int i = 0;
                     if ((i <= eventSinkCount))
@@ -209,6 +219,10 @@ namespace Access
                 System.Threading.Monitor.Enter(this);
                 try
                 {
+                    if ((this.m_aEventSinkHelpers == null))
+                    {
+                        return;
+                    }
                     int eventSinkCount = (this.m_aEventSinkHelpers.Count - 1);
                     int i = 0;
                     if ((i <= eventSinkCount))

@@ -59,6 +59,20 @@ public class GroupLevelEventsTests : IDisposable
    }
 
    [Fact]
+   public void RemovingBeforeAnyAddAndAfterTheLastRemovalDoesNothing()
+   {
+      events.Format -= OnFormat;
+      events.Retreat += OnRetreat;
+      events.Retreat -= OnRetreat;
+      events.Print -= OnPrint;
+      events.Retreat -= OnRetreat;
+
+      host.RaiseRetreat();
+
+      Assert.Empty(received);
+   }
+
+   [Fact]
    public void AHandlerAddedTwiceIsRemovedOnePerRemoval()
    {
       events.Retreat += OnRetreat;
