@@ -43,7 +43,7 @@ Public Class frmUpdate
         End Try
         ' DoEvents keeps the label repainting, and the install must not start until the removal
         ' ends.
-        While Not p.HasExited
+        While p IsNot Nothing AndAlso Not p.HasExited
             Application.DoEvents()
         End While
 
@@ -57,8 +57,9 @@ Public Class frmUpdate
             p = Process.Start(pInfo)
         Catch ex As Exception
             MsgBox("Can't install update")
+            p = Nothing
         End Try
-        While Not p.HasExited
+        While p IsNot Nothing AndAlso Not p.HasExited
             Application.DoEvents()
         End While
 
@@ -75,7 +76,7 @@ Public Class frmUpdate
         End Try
 
         ' The installer has exited by now, but the restarted application is not waited for.
-        Kill(MainInit.GlbCommandLineArg & "\Updates\321Setup.msi")
+        If IO.File.Exists(MainInit.GlbCommandLineArg & "\Updates\321Setup.msi") Then Kill(MainInit.GlbCommandLineArg & "\Updates\321Setup.msi")
         End
 
     End Sub

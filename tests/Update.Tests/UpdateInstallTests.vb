@@ -61,4 +61,31 @@ Public Class UpdateInstallTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AMissingPackageEndsTheUpdaterWithoutAnError()
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(Root, "app", "Updates")).Parent.FullName
+        IO.File.WriteAllText(IO.Path.Combine(folder, "321-Contact.Net.exe"), "#!/bin/sh" & vbLf & "pwd > started.txt" & vbLf)
+        Run(folder, "", "chmod", "+x 321-Contact.Net.exe").WaitForExit()
+        Dim xvfb As Process = Run(Root, "", "Xvfb", "-displayfd 1 -nolisten tcp")
+        Dim display As String = ":" & xvfb.StandardOutput.ReadLine()
+        Dim wm As Process = Run(Root, display, "openbox", "")
+        Dim updater As Process = Nothing
+        Try
+            Dim ready As Process
+            Do
+                ready = Run(Root, display, "xdotool", "get_num_desktops")
+                ready.WaitForExit()
+            Loop Until ready.ExitCode = 0 OrElse wm.HasExited
+            updater = Run(folder, display, "mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Update.exe") & " " & folder)
+            ' Mono prints an exception that leaves the updater's handler; Windows would show it.
+            Assert.DoesNotContain("Exception", updater.StandardOutput.ReadToEnd())
+            Assert.True(updater.WaitForExit(30000))
+        Finally
+            If updater IsNot Nothing AndAlso Not updater.HasExited Then updater.Kill()
+            wm.Kill()
+            xvfb.Kill()
+            IO.Directory.Delete(Root, True)
+        End Try
+    End Sub
+
 End Class
