@@ -126,6 +126,7 @@ Module DbMaintenance
         Dim strTable As String = "DS_TargetTable"
         Dim strSQL As String
         Dim lngTable As Long
+        Dim trnAppData As System.Data.Common.DbTransaction
         '----------------------------------------------------------------
         'Open a connection to the database
         cnnAppData = New System.Data.OleDb.OleDbConnection(AppSettings.SettingText19)
@@ -149,6 +150,12 @@ Module DbMaintenance
             MsgBox(objException.ToString)
         End Try
         '----------------------------------------------------------------
+        'the old rows are deleted and the new ones added in one transaction
+        SharedState.MainConnection.Open()
+        trnAppData = SharedState.MainConnection.BeginTransaction()
+        daAppData.InsertCommand.Transaction = trnAppData
+        daAppData.DeleteCommand.Transaction = trnAppData
+        '----------------------------------------------------------------
         'initialize the target table to empty state
         If dsAppData.Tables(strTable).Rows.Count > 0 Then
             ' Deleting by position works because Delete on an unchanged row only marks it Deleted.
@@ -157,8 +164,8 @@ Module DbMaintenance
                 dsAppData.Tables(strTable).Rows(lngTable - 1).Delete()
             Next
             Try
-                ' The deletes are committed here, before the XML file is read. The table is
-                ' therefore already empty if the read or the insert below then fails.
+                ' The deletes are sent here, before the XML file is read, and are rolled back
+                ' with the transaction if the read or the insert below then fails.
                 daAppData.Update(dsAppData, strTable)
             Catch objException As System.Exception
                 Helpers.LogExceptionDetails(3, "AppDbMaint", "ImportFromXML", "RESUMABLE", objException.Message.ToString)
@@ -174,6 +181,7 @@ Module DbMaintenance
             dsAppData.ReadXml(strXmlFile, XmlReadMode.Auto)
         Catch objException As System.Exception
             Helpers.LogExceptionDetails(4, "AppDbMaint", "ImportFromXML", "CRITICAL", objException.Message.ToString)
+            trnAppData.Rollback()
             MsgBox("Could not read XML Table Import file: " & strXmlFile)
             MsgBox(AppSettings.SettingText01 & " will now close.")
             End
@@ -187,13 +195,15 @@ Module DbMaintenance
         '----------------------------------------------------------------
         'Update the Type Table
         Try
-            ' A failure here is logged and shown, not undone. The table stays emptied, or partly
-            ' filled.
+            ' A failure here is logged and shown, and the table keeps its old rows.
             daAppData.Update(dsAppData, strTable)
+            trnAppData.Commit()
         Catch objException As System.Exception
             Helpers.LogExceptionDetails(5, "AppDbMaint", "ImportFromXML", "RESUMABLE", objException.Message.ToString)
+            trnAppData.Rollback()
             MsgBox(objException.ToString)
         End Try
+        SharedState.MainConnection.Close()
     End Sub
 
     '---------------------------------------------------------------------------------------

@@ -420,8 +420,19 @@ Public Class OptionsAndMaintenanceTests
 
             Assert.Equal({"Could not read XML Table Import file: Data\TreatmentTypes.xml", "321-Contact.Net will now close."}, Dialogs.Shown)
             Assert.True(IO.File.Exists(file))
-            ' The old rows were removed before the file was read.
-            Assert.Equal("0", install.Scalar("321-ContactMDX.mdb", "SELECT COUNT(*) FROM TreatmentTypes"))
+            Assert.Equal("Old", install.Scalar("321-ContactMDX.mdb", "SELECT group_concat(TreatmentType) FROM TreatmentTypes"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ALookupFileWhoseRowsCannotBeAddedLeavesTheOldRows()
+        Using install As New Install()
+            install.Sql("321-ContactMDX.mdb", "CREATE TABLE TreatmentTypes (TreatmentType_ID INTEGER PRIMARY KEY AUTOINCREMENT, TreatmentType TEXT UNIQUE); INSERT INTO TreatmentTypes (TreatmentType) VALUES ('Old');")
+            WriteLookup(IO.Path.Combine(install.Folder, "Data", "TreatmentTypes.xml"), "TreatmentTypes", {1L, "Massage"}, {2L, "Massage"})
+            Dialogs.StartWatching()
+            install.Start()
+
+            Assert.Equal("Old", install.Scalar("321-ContactMDX.mdb", "SELECT group_concat(TreatmentType) FROM TreatmentTypes"))
         End Using
     End Sub
 
