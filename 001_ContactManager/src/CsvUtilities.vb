@@ -33,26 +33,26 @@ Module CsvUtilities
 
                 If Not strData Is Nothing Then
 
-                    iColumnCount = Helpers.CountOccurrences(strData, ",")
+                    iColumnCount = Helpers.CountOccurrences(strData, strOrgDelimiter)
 
                     If Not blnQuotes Then
                         ' Unless a quote is still open from the previous line, keep appending
-                        ' following lines, joined with a space, until the comma count reaches
-                        ' iMaxColumns or the file ends. Quoted commas count too.
+                        ' following lines, joined with a space, until the delimiter count reaches
+                        ' iMaxColumns or the file ends. Quoted delimiters count too.
                         Do Until iColumnCount >= iMaxColumns
                             strTemp1 = tmpFile.ReadLine
                             If strTemp1 Is Nothing Then Exit Do
                             strData = strData & " " & strTemp1
-                            iColumnCount = Helpers.CountOccurrences(strData, ",")
+                            iColumnCount = Helpers.CountOccurrences(strData, strOrgDelimiter)
                         Loop
 
                         iNextColumnCount = 0
-                        ' Lines with no comma at all are also treated as continuation. The first
-                        ' line that has a comma stays in strTemp1 for the next pass.
+                        ' Lines with no delimiter at all are also treated as continuation. The first
+                        ' line that has one stays in strTemp1 for the next pass.
                         Do While iNextColumnCount = 0
                             strTemp1 = tmpFile.ReadLine
                             If strTemp1 Is Nothing Then Exit Do
-                            iNextColumnCount = Helpers.CountOccurrences(strTemp1, ",")
+                            iNextColumnCount = Helpers.CountOccurrences(strTemp1, strOrgDelimiter)
 
                             If iNextColumnCount = 0 Then strData = strData & " " & strTemp1
                         Loop
@@ -69,7 +69,7 @@ Module CsvUtilities
 
                         ' For a,"b,c" with "|" as the new delimiter and "," as the original, this
                         ' gives a|"b,c". The quote characters are kept.
-                        If Mid(strData, iLoop, 1) = "," Then
+                        If Mid(strData, iLoop, 1) = strOrgDelimiter Then
                             If Not blnQuotes Then
                                 structValues = structValues & strNewDelimiter
                             Else
@@ -80,7 +80,7 @@ Module CsvUtilities
                         End If
                     Next iLoop
 
-                    ' A line with exactly iMaxColumns commas is always written, even if a quote
+                    ' A line with exactly iMaxColumns delimiters is always written, even if a quote
                     ' was left open.
                     If iColumnCount = iMaxColumns Then blnQuotes = False
 
@@ -92,6 +92,8 @@ Module CsvUtilities
                     End If
                 End If
             Loop Until strData Is Nothing
+            ' A quote left open in the last record still leaves that record to be written.
+            If Len(structValues) > 0 Then tmpFileTemp.WriteLine(structValues)
 
             If Not tmpFile Is Nothing Then tmpFile.Close()
             If Not tmpFile Is Nothing Then tmpFileTemp.Close()

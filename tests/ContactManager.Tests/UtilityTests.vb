@@ -18,4 +18,14 @@ Public Class UtilityTests
         IO.Directory.Delete(folder, True)
     End Sub
 
+    <Fact>
+    Public Sub ConvertFileDelimitersSplitsOnTheOriginalDelimiterGiven()
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Dim csv As String = IO.Path.Combine(folder, "book.csv")
+        IO.File.WriteAllLines(csv, {"First;Last;Notes", "Ann;Lee;""Rome; May, 2003"""})
+        CsvUtilities.ConvertFileDelimiters(csv, ";", "|", 2)
+        Assert.Equal({"First|Last|Notes", "Ann|Lee|""Rome; May, 2003"""}, IO.File.ReadAllLines(IO.Path.Combine(folder, "book.tmp")))
+        IO.Directory.Delete(folder, True)
+    End Sub
+
 End Class
