@@ -687,7 +687,7 @@ Module Helpers
             dImageAspectRatio = CDbl(imgImage.Height / imgImage.Width)
             dBoxAspectRatio = CDbl(iHeight / iWidth)
 
-            If dImageAspectRatio >= 0.75 Then
+            If dImageAspectRatio >= dBoxAspectRatio Then
                 iImageX = CInt(iWidth * (dBoxAspectRatio / dImageAspectRatio))
                 iImageY = iHeight
             Else
@@ -755,7 +755,7 @@ Module Helpers
         strmPhoto = New System.IO.MemoryStream
         Call imgImage.Save(strmPhoto, SaveInFormat)
         'Create byte array to hold image
-        ReDim arrbytPhoto(strmPhoto.Length)
+        ReDim arrbytPhoto(strmPhoto.Length - 1)
 
         ' Save leaves the stream positioned at its end, so it is rewound before the bytes are read
         ' back.
@@ -781,8 +781,9 @@ Module Helpers
         If arrbytImageData.Length > 0 Then
             strmImageData = New System.IO.MemoryStream
             strmImageData.Write(arrbytImageData, 0, arrbytImageData.Length)
+            strmImageData.Position = 0
             imgTemp = Drawing.Image.FromStream(strmImageData)
-            strmImageData.Close()
+            ' The stream stays open: the image reads from it for as long as the image lives.
 
             ByteArrayToImage = imgTemp
         End If
@@ -802,8 +803,8 @@ Module Helpers
             strPathAndFileName = Left(strPathAndFileName, strPathAndFileName.Length - 1)
         End If
 
-        '** Count backwards to the first backslash (or slash, as Mono's file dialogs give)
-        Do Until Mid(strPathAndFileName, iLoopCounter, 1) Like "[\/]"
+        '** Count backwards to the first backslash (or slash, as Mono's file dialogs give), if any
+        Do Until iLoopCounter = 0 OrElse Mid(strPathAndFileName, iLoopCounter, 1) Like "[\/]"
             iLoopCounter = iLoopCounter - 1
         Loop
 
@@ -834,8 +835,9 @@ Module Helpers
             strPathAndFileName = Left(strPathAndFileName, strPathAndFileName.Length - 1)
         End If
 
-        '** Count backwards to the first backslash (or slash, as Mono's file dialogs give)
-        Do Until Mid(strPathAndFileName, iLoopCounter, 1) Like "[\/]"
+        '** Count backwards to the first backslash (or slash, as Mono's file dialogs give); a name
+        '** with none has no folder
+        Do Until iLoopCounter <= 1 OrElse Mid(strPathAndFileName, iLoopCounter, 1) Like "[\/]"
             iLoopCounter = iLoopCounter - 1
         Loop
 

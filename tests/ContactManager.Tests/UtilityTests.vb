@@ -28,4 +28,15 @@ Public Class UtilityTests
         IO.Directory.Delete(folder, True)
     End Sub
 
+    <Fact>
+    Public Sub CreateThumbnailFitsASquarePictureIntoATallBox()
+        Assert.Equal(New Size(50, 50), Helpers.CreateThumbnail(New Bitmap(100, 100), 50, 100, True).Size)
+    End Sub
+
+    <Fact>
+    Public Sub AFileNameWithoutAFolderIsTheWholeNameAndHasNoFolder()
+        Assert.Equal("photo.jpg", Helpers.GetFileNameFromPath("photo.jpg", False))
+        Assert.Equal("", Helpers.GetDirectoryFromPath("photo.jpg", False))
+    End Sub
+
 End Class
