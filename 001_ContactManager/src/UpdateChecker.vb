@@ -16,8 +16,9 @@ Friend Module UpdateChecker
         SharedWindowRegistry.GetUpdateWindow().Activate()
         Exit Sub
       ElseIf Not Notifier Is Nothing Then
-        CType(SharedWindowRegistry.GetUpdateWindow(), Form).WindowState = FormWindowState.Normal
-        SharedWindowRegistry.GetUpdateWindow().BringToFront()
+        ' A running download has the progress window it opened, registered or not.
+        progressForm.WindowState = FormWindowState.Normal
+        progressForm.BringToFront()
         Exit Sub
       ElseIf Not SharedWindowRegistry.GetUpdateWindow() Is Nothing Then
         If SharedWindowRegistry.GetUpdateWindow().Visible Then
