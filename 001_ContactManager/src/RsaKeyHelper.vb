@@ -46,6 +46,13 @@ Module RsaKeyHelper
             objPrivateKeyFile.Flush()
             objPrivateKeyFile.Close()
 
+            ' Save the public key to Disk
+            objPrivateKeyFile = New FileStream(iPublicKeyFile, FileMode.Create)
+            sKey = oCrypto.ToXmlString(False)
+            objPrivateKeyFile.Write(System.Text.Encoding.ASCII.GetBytes(sKey), 0, sKey.Length)
+            objPrivateKeyFile.Flush()
+            objPrivateKeyFile.Close()
+
             Return True
         Catch ex As Exception
             If objPrivateKeyFile IsNot Nothing Then
@@ -70,8 +77,9 @@ Module RsaKeyHelper
             ' 1024-bit key the 117-byte limit allows about 58 characters, and longer text throws.
             Dim bCypher As Byte() = oCrypto.Encrypt(System.Text.Encoding.Unicode.GetBytes(iData), False)
 
+            ' The cipher bytes are not text, so they are carried as Base64.
             Dim sCypher As String
-            sCypher = System.Text.Encoding.Unicode.GetString(bCypher)
+            sCypher = Convert.ToBase64String(bCypher)
 
             Return sCypher
         Catch ex As Exception
@@ -90,7 +98,7 @@ Module RsaKeyHelper
 
             oCrypto.FromXmlString(prKey)
             ' iData must come from EncryptText using the public key of this same key pair.
-            Dim bCypher As Byte() = oCrypto.Decrypt(System.Text.Encoding.Unicode.GetBytes(iData), False)
+            Dim bCypher As Byte() = oCrypto.Decrypt(Convert.FromBase64String(iData), False)
 
             Dim sCypher As String
             sCypher = System.Text.Encoding.Unicode.GetString(bCypher)

@@ -8,6 +8,19 @@ Public Class UtilityTests
     End Sub
 
     <Fact>
+    Public Sub RsaKeyHelperDecryptsWithThePrivateKeyWhatThePublicKeyEncrypted()
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        RsaKeyHelper.WriteKeyPair(IO.Path.Combine(folder, "private.xml"), IO.Path.Combine(folder, "public.xml"))
+        Dialogs.StartWatching()
+        ' The padding is random: each try gives other cipher bytes.
+        For i As Integer = 1 To 10
+            Assert.Equal("Ann Lee", RsaKeyHelper.DecryptText(RsaKeyHelper.EncryptText("Ann Lee", IO.Path.Combine(folder, "public.xml")), IO.Path.Combine(folder, "private.xml")))
+        Next
+        Dialogs.Reset()
+        IO.Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
     Public Sub ConvertFileDelimitersKeepsQuotedCommasAndJoinsBrokenLines()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
