@@ -51,6 +51,7 @@ Partial Public Class ContactForm
         ' mode.
         If SharedState.LockTimeout = 0 Then
             SharedState.LockTimeout = 2
+            SharedState.LastBackupTicks = SharedState.ElapsedHours
             ' change Save button to Apply button on form
             ClearFilterButton.Text = "Apply"
             ClearFilterButton.Visible = True
@@ -110,7 +111,8 @@ Partial Public Class ContactForm
         ' currentrowindex property
         PhoneNumberGrid.CurrentCell = New DataGridCell(HitTestInfo.Row, 0)
 
-        ' Keep the previously shown address so CancelAddressEdit can return to it.
+        ' Keep the previously shown address; an add or edit that begins replaces it with the
+        ' address then shown, which CancelAddressEdit returns to.
         If SharedState.ElapsedHours > 0 Then SharedState.LastBackupTicks = SharedState.ElapsedHours
         ' Column 0 is the zero-width Address_ID column set up in ConfigureAddressGrid.
         SharedState.ElapsedHours = PhoneNumberGrid.Item(PhoneNumberGrid.CurrentRowIndex, 0)
@@ -148,9 +150,7 @@ Partial Public Class ContactForm
 
     Private Sub AddNewAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LaunchButton.Click
         If SharedState.LockTimeout = 0 Then
-            If SharedState.ElapsedHours > 0 Then
-                SharedState.LastBackupTicks = SharedState.ElapsedHours
-            End If
+            SharedState.LastBackupTicks = SharedState.ElapsedHours
             SharedState.LockTimeout = 1
             ' Disabled before clearing, and enabled only after the prefills below, so none of
             ' these programmatic changes reach StartEditing.

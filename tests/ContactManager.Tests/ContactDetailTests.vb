@@ -73,6 +73,7 @@ Public Class ContactDetailTests
             Assert.True(form.QuaternaryComboBox.Items.Contains("King St") And form.TimeoutBox.Items.Contains("Canada"))
 
             ' Picked from the grid, edited and cancelled, edited and saved, made the default.
+            ClickRow(form.PhoneNumberGrid, 0)
             ClickRow(form.PhoneNumberGrid, 1)
             Assert.Equal("King St", form.QuaternaryComboBox.Text)
             form.PromptTextBox.Text = "9"
@@ -80,6 +81,8 @@ Public Class ContactDetailTests
             Assert.Equal("Apply", form.ClearFilterButton.Text)
             form.ExportButton.PerformClick()
             Assert.Equal("Editing of Address was Cancelled", form.StatusLine.Text)
+            ' The cancelled address is shown again, not the one picked before it.
+            Assert.Equal("7 King St", form.PromptTextBox.Text & " " & form.QuaternaryComboBox.Text)
             ClickRow(form.PhoneNumberGrid, 1)
             Assert.Equal("7", form.PromptTextBox.Text)
             form.CaptionTextBox.Text = "3"
