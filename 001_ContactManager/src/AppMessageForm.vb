@@ -143,6 +143,7 @@ Public Class AppMessageForm
             If PrintDialogBox.ShowDialog = System.Windows.Forms.DialogResult.Cancel Then
                 Return
             Else
+                MessageDocument.PrinterSettings = PrintDialogBox.PrinterSettings
                 PageSetupDialogBox.PageSettings = MessageDocument.DefaultPageSettings
                 PageSetupDialogBox.PageSettings.Landscape = False
                 MessageDocument.DefaultPageSettings = PageSetupDialogBox.PageSettings
@@ -166,6 +167,8 @@ Public Class AppMessageForm
         ' Only the plain text is printed, so rich-text formatting is lost. HasMorePages is never
         ' set, so output stops after one page.
         e.Graphics.DrawString(MessageTextBox.Text, fntcontent, Brushes.Black, printarea)
+        fntFooter.Dispose()
+        fntcontent.Dispose()
     End Sub
 
 End Class

@@ -408,6 +408,32 @@ Public Class AppMessageTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub APageHelpTextIsPrintedInTheCopiesChosenInThePrintWindow()
+        Using install As New Install()
+            Dialogs.StartWatching()
+            Dim form As ContactForm = install.Start()
+            Dialogs.Answer(Sub(f)
+                               Dim message As AppMessageForm = CType(f, AppMessageForm)
+                               message.BeginInvoke(Sub()
+                                                       message.PrintButton.PerformClick()
+                                                       message.CloseButton.PerformClick()
+                                                   End Sub)
+                           End Sub)
+            Dialogs.Answer(Sub(f)
+                               AllControls(f).OfType(Of NumericUpDown)().Single().Value = 2
+                               AllControls(f).OfType(Of Button)().Single(Function(b) b.Text = "OK").PerformClick()
+                           End Sub)
+            form.MainTabs.SelectedTab = form.HelpTabPage
+            Dim printed As String = PicturesNotesPrintingTests.Printed(Sub() ClickTab(form.MainTabs))
+            Assert.Equal(2, printed.Split(ControlChars.FormFeed).Count(Function(page) page.Contains("Preview or print a report")))
+        End Using
+    End Sub
+
+    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
     ''' <summary>A click on the tab strip, as the TabControl reports it.</summary>
     Private Shared Sub ClickTab(ByVal tabs As TabControl)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tabs, New Object() {EventArgs.Empty})

@@ -38,7 +38,7 @@ Public Class PicturesNotesPrintingTests
     ''' Runs what prints, waits for the PDF that the printer makes of it, and gives its pages'
     ''' text (pdftotext), each page ending in a form feed.
     ''' </summary>
-    Private Shared Function Printed(ByVal print As Action) As String
+    Friend Shared Function Printed(ByVal print As Action) As String
         Dim folder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         IO.Directory.CreateDirectory(folder)
         Dim before As New HashSet(Of String)(IO.Directory.GetFiles(folder))
