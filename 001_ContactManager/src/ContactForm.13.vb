@@ -8,8 +8,8 @@ Partial Public Class ContactForm
         ByVal e As System.EventArgs) _
     Handles ClearButton3.Click
 
-        SharedState.StopTicks = NotesGrid2.Item(NotesGrid2.CurrentRowIndex, 1)
         If SharedState.StopTicks > 0 Then SharedState.PauseTicks = SharedState.StopTicks
+        SharedState.StopTicks = NotesGrid2.Item(NotesGrid2.CurrentRowIndex, 1)
 
         StatusLine.Text = "Loading Contact..."
         LoadContact(SharedState.StopTicks)
@@ -104,9 +104,9 @@ Partial Public Class ContactForm
                 .CurrentCell = New DataGridCell( _
                     myHitTest.Row, _
                     myHitTest.Column)
-                SharedState.StopTicks = SearchContactsGrid.Item(.CurrentRowIndex, 0)
-
                 If SharedState.StopTicks > 0 Then SharedState.PauseTicks = SharedState.StopTicks
+
+                SharedState.StopTicks = SearchContactsGrid.Item(.CurrentRowIndex, 0)
 
                 StatusLine.Text = "Loading Contact..."
                 LoadContact(SharedState.StopTicks)
@@ -635,9 +635,9 @@ Partial Public Class ContactForm
 
 
         SqlSearchContactsString = SqlSearchContactsString & _
-                                  " WHERE LEN([Contacts].FirstName) > 0" & _
+                                  " WHERE (LEN([Contacts].FirstName) > 0" & _
                                   " OR LEN([Contacts].LastName) > 0" & _
-                                  " OR [Contacts].Salutation_ID > 0"
+                                  " OR [Contacts].Salutation_ID > 0)"
 
         If strFilterFor.Length > 0 And strFilterBy.Length > 0 Then
 

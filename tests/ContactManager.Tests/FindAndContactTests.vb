@@ -134,6 +134,9 @@ Public Class FindAndContactTests
             Assert.Equal("4 Contacts found", form.StatusLine.Text)
             ClickRow(form, form.SearchContactsGrid, 3, "OnContactGridMouseDown")
             Assert.Equal("Dora", form.DescriptionInput.Text)
+
+            ' A value and a column given to the load keep only the contacts that match.
+            Assert.Equal(2L, form.LoadContacts("2", "ContactGroup_ID"))
         End Using
     End Sub
 
