@@ -141,9 +141,9 @@ Public NotInheritable Class SelectionGrid
 
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
         MyBase.OnKeyDown(e)
-        ' After arrow or other keys move the current cell, the highlight follows it; an empty list
-        ' has no row to highlight.
-        If Me.ListManager Is Nothing OrElse Me.ListManager.Count = 0 Then Exit Sub
+        ' After arrow or other keys move the current cell, the highlight follows it while
+        ' selection is enabled; an empty list has no row to highlight.
+        If Not SelectionEnabled OrElse Me.ListManager Is Nothing OrElse Me.ListManager.Count = 0 Then Exit Sub
         Me.Select(Me.CurrentCell.RowNumber)
     End Sub
 
@@ -167,7 +167,7 @@ Public NotInheritable Class SelectionGrid
                 If SelectionEnabled Then
                     ' Clears the highlight on the row where the press started, so a drag from one
                     ' row to another leaves only the release row highlighted.
-                    UnSelect(Me.mouseDN_rowInfo.Row)
+                    If Me.mouseDN_rowInfo IsNot Nothing Then UnSelect(Me.mouseDN_rowInfo.Row)
                     Me.Select(rowInfo.Row)
                 End If
             End If
