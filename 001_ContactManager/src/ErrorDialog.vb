@@ -221,6 +221,8 @@ Load_Err:
                 If Len("" & SharedState.SessionDataSet.Tables("Register").Rows(0)("FirstName")) > 0 Then
                     ' A space goes between the names only when a first name is present.
                     sFirstName = sFirstName & " "
+                Else
+                    sFirstName = ""
                 End If
                 sFirstName = sFirstName & SharedState.SessionDataSet.Tables("Register").Rows(0)("LastName")
             End If
@@ -321,7 +323,7 @@ Load_Err:
             searcher.Query = query
             iCtr = 0
             For Each oReturn In searcher.Get()
-                lMbSize = Long.Parse(oReturn.Item("FreePhysicalMemory").ToString())
+                lMbSize = Long.Parse(oReturn.Item("FreePhysicalMemory").ToString()) * 1024
                 sFreeMemInfo = sFreeMemInfo & "Free Memory" & CStr(iCtr + 1) & ": " & SprintfLng(lMbSize) & vbCrLf
                 iCtr = iCtr + 1
             Next
@@ -674,7 +676,7 @@ Load_Err:
         searcher.Query = query
         iCtr = 0
         For Each oReturn In searcher.Get()
-            lMbSize = Long.Parse(oReturn.Item("FreePhysicalMemory").ToString())
+            lMbSize = Long.Parse(oReturn.Item("FreePhysicalMemory").ToString()) * 1024
             nvaCollect.Add("Free Memory" & CStr(iCtr + 1), SprintfLng(lMbSize))
             iCtr = iCtr + 1
         Next
