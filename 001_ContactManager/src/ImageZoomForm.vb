@@ -92,7 +92,7 @@ Public Class ImageZoomForm
     End Sub
 
     Private Sub ImageZoom_Resize(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
-        If Not Me.Height = DefaultFormHeight And Not Me.Width = DefaultFormWidth Then
+        If Not Me.Height = DefaultFormHeight Or Not Me.Width = DefaultFormWidth Then
             DefaultSizeButton.Visible = True
         ElseIf Me.Height = DefaultFormHeight And Me.Width = DefaultFormWidth Then
             DefaultSizeButton.Visible = False
