@@ -63,7 +63,9 @@ Public Class SmtpSettingsForm
     Private Sub SmtpAddressBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SmtpAddressBox.TextChanged
 
         ' The SMTP box starts with "smtp.", so typing an email is enough to show Test. Spaces
-        ' alone count as text here, although Save trims them.
+        ' alone count as text here, although Save trims them. A changed address needs a new test
+        ' before Save shows again.
+        SaveButton.Visible = False
         If Len(SmtpAddressBox.Text) > 0 And Len(EmailAddressBox.Text) > 0 Then
             TestButton.Visible = True
         Else
@@ -74,6 +76,7 @@ Public Class SmtpSettingsForm
 
     Private Sub EmailAddressBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmailAddressBox.TextChanged
 
+        SaveButton.Visible = False
         If Len(EmailAddressBox.Text) > 0 And Len(SmtpAddressBox.Text) > 0 Then
             TestButton.Visible = True
         Else
