@@ -284,11 +284,12 @@ Partial Public Class ContactForm
 		' FilteredRecipientsData must already exist before the first call.
 		FilteredRecipientsData.Clear()
 		' A fill error is shown in a message box rather than raised, and the count below is still
-		' taken.
+		' taken, unless a first fill failed and left no table to count.
 		Try
 			FilteredRecipientsAdapter.Fill(FilteredRecipientsData, "FilteredFindRecipients")
 		Catch ex As Exception
 			MsgBox(ex.ToString)
+			If FilteredRecipientsData.Tables("FilteredFindRecipients") Is Nothing Then Return 0
 		End Try
 
 		If FilteredRecipientsData.Tables("FilteredFindRecipients").Rows.Count = 0 Then
