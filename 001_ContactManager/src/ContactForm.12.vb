@@ -29,6 +29,8 @@ Partial Public Class ContactForm
         ' closes it.
         SharedWindowRegistry.FifthWindow = oForm
         SharedWindowRegistry.FifthWindow.ShowDialog()
+        SharedWindowRegistry.FifthWindow = Nothing
+        oForm.Dispose()
     End Sub
 
     Private Sub DisableEditing(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMainHelpAboutUpdateProduct.Click
@@ -70,14 +72,16 @@ Partial Public Class ContactForm
                 'NOTE: The “UseShellExecute = True” is important for this to work
                 objProcess = Helpers.ShellOpen(objProcessInfo)
             Catch e2 As Exception
-                ' Errors are told apart only by their exact message text. Any other exception ends
-                ' the method with no message.
+                ' Errors are told apart only by their exact message text. Any other exception is
+                ' shown as it is.
                 If e2.Message = "No application is associated with the specified file for this operation" Then
                     MsgBox("The Adobe Acrobat Reader needs to be installed to view the online Manual.")
                     Exit Sub
                 End If
                 If e2.Message = "The system cannot find the file specified" Then
                     MsgBox("MaxiCHART.pdf is missing or corrupted.")
+                Else
+                    MsgBox(e2.Message)
                 End If
             End Try
         End If
