@@ -10,6 +10,8 @@ Partial Public Class ContactForm
         If e.KeyChar = ChrW(Keys.Enter) Then
             ' Marks Enter as handled, so the grid does not also move to the next row.
             e.Handled = True
+            ' A search that matches nothing leaves no row to load.
+            If SearchBusinessesGrid.VisibleRowCount = 0 Then Exit Sub
             SearchBusinessesGrid.Select(SearchBusinessesGrid.CurrentCell.RowNumber)
             ' The previous key moves to PauseTicks before StopTicks is overwritten, but only when
             ' one was set.
@@ -239,7 +241,7 @@ Partial Public Class ContactForm
                 End Try
             Else
                 CatalogDataSet.Tables("WebSites").Clear()
-                SearchWebPagesGrid.DataSource = Nothing
+                SearchWebPagesGrid.DataSource = CatalogDataSet.Tables("WebSites") 'Bind it to the Find Grid
             End If
 
             Me.Cursor = Cursors.Arrow
@@ -368,8 +370,10 @@ SkipIt1:
                     StatusLine.Text = "Found: " & FoundCount.ToString & ", Examining folder: " & strCurrentPath
                 End If
                 ' Pumps the message queue for each file, so the form repaints and an Abort click
-                ' can set SearchAborted mid-scan.
+                ' can set SearchAborted mid-scan. The abort has reloaded the catalog, so no more
+                ' of this folder's files are added to it.
                 System.Windows.Forms.Application.DoEvents()
+                If SearchAborted = True Then Exit For
                 If LCase(Strings.Right(b.Name, 4)) = LCase(fileExtension) Then
                     FoundCount = FoundCount + 1
                     StatusLine.Text = "Found: " & FoundCount.ToString & ", Examining folder: " & strCurrentPath

@@ -29,13 +29,18 @@ Partial Public Class ContactForm
         ' must expose DefaultView, the filtered rows the grid shows.
         If SearchWebPagesGrid.DataSource.DefaultView.Count = 0 Then Exit Sub
 
-        ' Clicks on headers or resize borders only select or resize and must not open a site.
+        ' Clicks on headers or resize borders only select or resize, and a click below the last
+        ' row meets no row: none of them must open a site.
         Select Case hti.Type
             Case DataGrid.HitTestType.RowHeader
                 Exit Sub
             Case DataGrid.HitTestType.ColumnHeader
                 Exit Sub
             Case DataGrid.HitTestType.ColumnResize
+                Exit Sub
+            Case DataGrid.HitTestType.RowResize
+                Exit Sub
+            Case DataGrid.HitTestType.None
                 Exit Sub
         End Select
 
@@ -56,6 +61,8 @@ Partial Public Class ContactForm
         ' default processing.
         If e.KeyChar = vbCr Then
             e.Handled = True
+            ' A search that matches nothing leaves no row to open.
+            If SearchWebPagesGrid.VisibleRowCount = 0 Then Exit Sub
             SearchWebPagesGrid.Select(SearchWebPagesGrid.CurrentCell.RowNumber)
             Dim strTheFile As String = SearchWebPagesGrid.Item(SearchWebPagesGrid.CurrentRowIndex, 3)
             Helpers.ShellOpen(strTheFile)
@@ -70,6 +77,8 @@ Partial Public Class ContactForm
                                    ByVal e As KeyPressEventArgs) Handles SearchWebPagesGrid.KeyPress
         If e.KeyChar = vbCr Then
             e.Handled = True
+            ' A search that matches nothing leaves no row to open.
+            If SearchWebPagesGrid.VisibleRowCount = 0 Then Exit Sub
             SearchWebPagesGrid.Select(SearchWebPagesGrid.CurrentCell.RowNumber)
             Dim strTheFile As String = SearchWebPagesGrid.Item(SearchWebPagesGrid.CurrentRowIndex, 3)
             Helpers.ShellOpen(strTheFile)
@@ -161,6 +170,8 @@ Partial Public Class ContactForm
 
         Dim gleichbedeutend As DialogResult
 
+        ' A search that matches nothing leaves no link to remove.
+        If SearchWebPagesGrid.VisibleRowCount = 0 Then Exit Sub
         gleichbedeutend = MessageBox.Show("Are you sure you want to Remove the selected link?", _
                                            "Remove Link", MessageBoxButtons.YesNo)
 
@@ -220,6 +231,8 @@ Partial Public Class ContactForm
 
         'Put some Data in DataObject 
 
+        ' A search that matches nothing leaves no address to copy.
+        If SearchWebPagesGrid.VisibleRowCount = 0 Then Exit Sub
         Clipboard.SetDataObject(SearchWebPagesGrid.Item( _
                                         SearchWebPagesGrid.CurrentRowIndex, 3))
         StatusLine.Text = "The URL was copied to the Windows ClipBoard."

@@ -248,6 +248,9 @@ Public Class MailAndWebTests
             Dim catalog As String = IO.File.ReadAllText(IO.Path.Combine(install.Folder, "WebSites.xml"))
             Assert.Contains("<IEUrlPath>C:\Documents and Settings\Ann\Favorites\Tools</IEUrlPath>", catalog)
             Assert.Contains("<IEUrlInternetShortCut>http://news.example/</IEUrlInternetShortCut>", catalog)
+            ' A click below the last row opens no site.
+            Dim lastRow As Rectangle = form.SearchWebPagesGrid.GetCellBounds(1, 0)
+            ClickAt(form.SearchWebPagesGrid, lastRow.X + 20, lastRow.Bottom + 40)
 
             form.SortOrderCombo.Text = "Web Address"
             form.SearchTextBox3.Text = "mail"
@@ -255,6 +258,9 @@ Public Class MailAndWebTests
             Assert.Equal("1 Web Site", form.StatusLine.Text)
             form.SortOrderCombo.Text = "In Folder"
             Assert.Equal("No Web Sites found", form.StatusLine.Text)
+            ' Enter or Copy on a search that matches nothing does nothing.
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.SearchTextBox3, {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            form.mnuContextWebSearchUrlCopy.PerformClick()
             form.SortOrderCombo.Text = "Web Address"
             ClickCell(form.SearchWebPagesGrid, 0, 0)
             form.mnuContextWebSearchUrlCopy.PerformClick()
@@ -325,6 +331,31 @@ Public Class MailAndWebTests
             Assert.Equal("Refresh Web Addresses", form.SearchButton.Text)
             Assert.Equal({"News", "Web Mail"}, Titles(form))
             Assert.DoesNotContain("Maps", IO.File.ReadAllText(IO.Path.Combine(install.Folder, "WebSites.xml")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnAbortWhileAFolderIsScannedAddsNoMoreOfItsShortcuts()
+        Using install As New Install()
+            Favorites(install)
+            Dim form As ContactForm = OpenWebPages(install)
+            form.OrientationCombo.Text = "C:"
+            Dialogs.Answer(DialogResult.Yes)
+            form.SearchButton.PerformClick()
+            ' The drive's first folder holds a shortcut now; the abort comes while its files are read.
+            IO.File.WriteAllText(IO.Path.Combine(install.Folder, "C:", "Maps.url"), "[InternetShortcut]" & vbCrLf & "URL=http://maps.example/" & vbCrLf)
+            AddHandler form.LoadProgressBar.VisibleChanged, Sub(sender, e)
+                                                                If Not form.LoadProgressBar.Visible Then Exit Sub
+                                                                form.BeginInvoke(Sub()
+                                                                                     form.ActiveControl = form.SearchButton
+                                                                                     form.SearchButton.PerformClick()
+                                                                                 End Sub)
+                                                            End Sub
+            Dialogs.Answer(DialogResult.Yes, DialogResult.Yes)
+            form.SearchButton.PerformClick()
+
+            Assert.Equal("Web Site search Aborted", form.StatusLine.Text)
+            Assert.Equal({"News", "Web Mail"}, Titles(form))
         End Using
     End Sub
 
