@@ -371,8 +371,9 @@ Partial Public Class ContactForm
 
         ' ClipText holds only the typed digits, without the colon. The first two digits are the
         ' hour and the last two the minutes, so "0930" saves 9 and 30. An hour over 12 forces PM
-        ' but is stored unchanged, so "1430" saves hour 14 with the AM flag False.
-        If StartDateMaskBox.ClipText <> "" And StartDateMaskBox.Tag Then
+        ' but is stored unchanged, so "1430" saves hour 14 with the AM flag False. A change of the
+        ' time or of its AM/PM box writes both.
+        If StartDateMaskBox.ClipText <> "" And (StartDateMaskBox.Tag Or EncodingBox.Tag) Then
             row.Item("CallBetStartHr") = CDbl(Strings.Left(StartDateMaskBox.ClipText, 2))
             row.Item("CallBetStartMin") = CDbl(Strings.Right(StartDateMaskBox.ClipText, 2))
             If CByte(Strings.Left(StartDateMaskBox.ClipText, 2)) > 12 Or EncodingBox.Text = "PM" Then
@@ -384,7 +385,7 @@ Partial Public Class ContactForm
             End If
         End If
 
-        If EndDateMaskBox.ClipText <> "" And EndDateMaskBox.Tag Then
+        If EndDateMaskBox.ClipText <> "" And (EndDateMaskBox.Tag Or ProtocolBox.Tag) Then
             row.Item("CallBetEndHr") = CDbl(Strings.Left(EndDateMaskBox.ClipText, 2))
             row.Item("CallBetEndMin") = CDbl(Strings.Right(EndDateMaskBox.ClipText, 2))
             If CByte(Strings.Left(EndDateMaskBox.ClipText, 2)) > 12 Or ProtocolBox.Text = "PM" Then
@@ -438,10 +439,10 @@ Partial Public Class ContactForm
 
         If SharedState.CompressionLevel = 1 Then
             ' ElapsedSeconds now holds the new id. It becomes the contact's phone number only when
-            ' the contact has none yet (0).
+            ' the contact has none yet (0 or null; prefixing "0" lets null compare as zero).
             contactRow = SharedState.ReportDataSet.Tables("Contacts").Rows.Find(SharedState.StopTicks)
             If Not contactRow Is Nothing Then
-                If contactRow.Item("PhoneNumber_ID") = 0 Then
+                If (0 & contactRow.Item("PhoneNumber_ID")) = 0 Then
                     contactRow.BeginEdit()
                     contactRow.Item("PhoneNumber_ID") = SharedState.ElapsedSeconds
                     contactRow.EndEdit()

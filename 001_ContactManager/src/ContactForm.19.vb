@@ -50,6 +50,11 @@ Partial Public Class ContactForm
             Exit Sub
         End If
 
+        ' A click below the last row meets no number.
+        If myHitTestInfo.Type = DataGrid.HitTestType.None Then
+            Exit Sub
+        End If
+
         ContactPhoneNumbersGrid.CurrentCell = New DataGridCell(myHitTestInfo.Row, 0)
 
         ' Keeps the previously shown number in ElapsedMinutes so that cancelling an edit can go
@@ -326,8 +331,9 @@ Partial Public Class ContactForm
 
         dr = SharedState.ReportDataSet.Tables("Contacts").Rows.Find(SharedState.StopTicks)
         If Not dr Is Nothing Then
-            ' Leaves without asking when the selected number is already the default.
-            If dr.Item("PhoneNumber_ID") = SharedState.ElapsedSeconds Then
+            ' Leaves without asking when the selected number is already the default. Prefixing "0"
+            ' lets a null default compare as no default.
+            If (0 & dr.Item("PhoneNumber_ID")) = SharedState.ElapsedSeconds Then
                 MsgBox(TextSecond.Text & " is already the Default Number.")
                 Exit Sub
             End If

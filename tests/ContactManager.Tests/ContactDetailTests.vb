@@ -158,6 +158,11 @@ Public Class ContactDetailTests
             Assert.Equal("(416) 555-0109|(905) 555-0102", Column(form.ContactPhoneNumbersGrid, "PhoneNumber"))
             ' The search list shows the contact's number as edited.
             Assert.Equal("(416) 555-0109", form.SearchContactsGrid.DataSource.Rows(0)("PhoneNumber"))
+            ' A change of the AM/PM box alone is saved.
+            ClickRow(form.ContactPhoneNumbersGrid, 0)
+            form.EncodingBox.Text = "PM"
+            form.RefreshButton.PerformClick()
+            Assert.Equal("9:00 pm|9:00 am", Column(form.ContactPhoneNumbersGrid, "CallBetStart"))
 
             ' Made the default, then related to the second address picked in the address grid.
             ClickRow(form.ContactPhoneNumbersGrid, 1)
@@ -185,6 +190,31 @@ Public Class ContactDetailTests
             form.SaveButton2.PerformClick()
             Assert.Equal("0|0", install.Scalar(Data, "SELECT COUNT(*) || '|' || (SELECT PhoneNumber_ID FROM Contacts) FROM PhoneNumbers"))
             Assert.False(form.SaveButton2.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ContactsStoredWithoutADefaultNumberGetOne()
+        Using install As New Install()
+            install.Sql(Data, "INSERT INTO Contacts (FirstName, LastName, Address_ID, EmailAddress_ID) VALUES ('Ann', 'Lee', 0, 0), ('Bob', 'Ray', 0, 0);" &
+                "INSERT INTO PhoneNumbers (Contact_ID, Address_ID, PhoneNumber) VALUES (1, 0, '555-0101'), (1, 0, '555-0102');")
+            Dialogs.StartWatching()
+            Dim form As ContactForm = install.Start()
+            form.MainTabs.SelectedTab = form.GeneralPage
+            form.ListTabs.SelectedTab = form.SitesPage
+            Assert.True(form.LoadContact(1))
+            form.NotesTabControl.SelectedTab = form.HistoryPage
+            ClickRow(form.ContactPhoneNumbersGrid, 1)
+            Dialogs.Answer(DialogResult.Yes)
+            form.DeleteButton.PerformClick()
+            Assert.Equal("Changed Default Phone Number to: 555-0102", form.StatusLine.Text)
+
+            ' The first number added to a contact becomes its default.
+            Assert.True(form.LoadContact(2))
+            form.FirstButton.PerformClick()
+            form.TextSecond.Text = "555-0103"
+            form.RefreshButton.PerformClick()
+            Assert.Equal("2|3", install.Scalar(Data, "SELECT group_concat(PhoneNumber_ID, '|') FROM Contacts"))
         End Using
     End Sub
 
