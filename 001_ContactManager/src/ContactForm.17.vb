@@ -334,6 +334,7 @@ Partial Public Class ContactForm
       SettingsMenuItem.Enabled = True
       ToolsMenuItem.Enabled = True
       ViewMenuItem.Enabled = True
+      FindMenuItem.Enabled = True
       btnContactImageInsert.Visible = True
       ' DetailButton is shown only on the Win32NT platform.
       If System.Environment.OSVersion.Platform.ToString = "Win32NT" Then DetailButton.Visible = True
