@@ -141,12 +141,13 @@ Partial Public Class ContactForm
                     ' table.
                     TimeoutBox.Items.Add(TimeoutBox.Text)
                 Catch ex As System.Exception
+                    RemoveHandler SharedState.FilterAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                     MsgBox(ex.Message)
                 End Try
             End If
-        Else
-            ' A blank or unchanged country gives an ID of 0 here, not the ID loaded with the
-            ' address.
+        ElseIf Len(TimeoutBox.Text) = 0 Then
+            ' A blank country gives an ID of 0. An unchanged one keeps the ID loaded with the
+            ' address, which a new province below is filed under.
             SharedState.RowCount = 0
         End If
         '*********Process Province/State_________________________________________*
@@ -164,8 +165,8 @@ Partial Public Class ContactForm
                 provinceRow("DateTimeStamp") = Now
                 provinceRow("Published") = True
                 provinceRow("ProvinceState") = MainComboBox.Text
-                ' Takes the country ID from the step above. That is 0 when the country field was
-                ' blank or untouched.
+                ' Takes the country ID from the step above. That is 0 when the country field is
+                ' blank.
                 provinceRow("Country_ID") = SharedState.RowCount
                 SharedState.ViewDataSet.Tables("ProvinceState").Rows.Add(provinceRow)
 
@@ -176,10 +177,11 @@ Partial Public Class ContactForm
                     RemoveHandler SharedState.ViewAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                     MainComboBox.Items.Add(MainComboBox.Text)
                 Catch ex As System.Exception
+                    RemoveHandler SharedState.ViewAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                     MsgBox(ex.Message)
                 End Try
             End If
-        Else
+        ElseIf Len(MainComboBox.Text) = 0 Then
             SharedState.UsageCounter = 0
         End If
 
@@ -208,10 +210,11 @@ Partial Public Class ContactForm
                     RemoveHandler SharedState.FormAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                     SecondaryComboBox.Items.Add(SecondaryComboBox.Text)
                 Catch ex As System.Exception
+                    RemoveHandler SharedState.FormAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                     MsgBox(ex.Message)
                 End Try
             End If
-        Else
+        ElseIf Len(SecondaryComboBox.Text) = 0 Then
             SharedState.Checksum = 0
         End If
         ' ********District******************************************
@@ -239,10 +242,11 @@ Partial Public Class ContactForm
                     RemoveHandler SharedState.MemoAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                     TertiaryComboBox.Items.Add(TertiaryComboBox.Text)
                 Catch ex As System.Exception
+                    RemoveHandler SharedState.MemoAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                     MsgBox(ex.Message)
                 End Try
             End If
-        Else
+        ElseIf Len(TertiaryComboBox.Text) = 0 Then
             SharedState.SkipCount = 0
         End If
 
@@ -271,6 +275,7 @@ Partial Public Class ContactForm
                     RemoveHandler SharedState.TaskAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                     QuaternaryComboBox.Items.Add(QuaternaryComboBox.Text)
                 Catch ex As System.Exception
+                    RemoveHandler SharedState.TaskAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                     MsgBox(ex.Message)
                 End Try
             End If
@@ -411,6 +416,7 @@ Partial Public Class ContactForm
         UserInput.Tag = False
         PortInput.Tag = False
         EnabledCheckBox.Tag = False
+        FooterTextBox2.Tag = False
     End Sub
 
 End Class

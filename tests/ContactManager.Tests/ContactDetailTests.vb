@@ -71,6 +71,12 @@ Public Class ContactDetailTests
             Assert.Equal("Main St Downtown Toronto Ontario Canada", install.Scalar(Data,
                 "SELECT StreetName || ' ' || District || ' ' || CityTown || ' ' || ProvinceState || ' ' || Country FROM StreetNames JOIN Districts USING (District_ID) JOIN CityTown USING (CityTown_ID) JOIN ProvinceState USING (ProvinceState_ID) JOIN Country USING (Country_ID)"))
             Assert.True(form.QuaternaryComboBox.Items.Contains("King St") And form.TimeoutBox.Items.Contains("Canada"))
+            ' A new province typed for an address whose country stays is filed under that country.
+            ClickRow(form.PhoneNumberGrid, 0)
+            form.MainComboBox.Text = "Quebec"
+            form.FooterTextBox2.Text = "Head office"
+            form.ClearFilterButton.PerformClick()
+            Assert.Equal("Canada", install.Scalar(Data, "SELECT Country FROM ProvinceState JOIN Country USING (Country_ID) WHERE ProvinceState = 'Quebec'"))
 
             ' Picked from the grid, edited and cancelled, edited and saved, made the default.
             ClickRow(form.PhoneNumberGrid, 0)
@@ -89,6 +95,8 @@ Public Class ContactDetailTests
             form.ClearFilterButton.PerformClick()
             Assert.Equal("Changes to Address were Saved", form.StatusLine.Text)
             Assert.Equal("#3-7 King St, Toronto", Column(form.PhoneNumberGrid, "StreetAddress").Split("|"c)(1))
+            ' Only what was edited is written: the location name saved before is not written again.
+            Assert.Equal("1", install.Scalar(Data, "SELECT COUNT(*) FROM Addresses WHERE LocationName IS NULL"))
             ClickRow(form.PhoneNumberGrid, 1)
             Dialogs.Answer(DialogResult.Yes)
             form.ExportButton3.PerformClick()
