@@ -418,7 +418,7 @@ Partial Public Class ContactForm
             If Me.MainTextBox.Text.Length > 0 Then
                 strContactInformation = strContactInformation & Me.MainTextBox.Text
                 strContactInformation = strContactInformation & vbNewLine
-                booAddressExists = True
+                booAddressExists = False
             End If
             If Me.CaptionTextBox.Text.Length > 0 Then
                 ' Unit and number are joined with a dash and then a space before the next part.
@@ -438,6 +438,7 @@ Partial Public Class ContactForm
             End If
             If booAddressExists Then
                 strContactInformation = strContactInformation & vbNewLine
+                booAddressExists = False
             End If
             If Me.TertiaryComboBox.Text.Length > 0 Then strContactInformation = strContactInformation & Me.TertiaryComboBox.Text & vbNewLine
             If Me.SecondaryComboBox.Text.Length > 0 Then
@@ -452,6 +453,7 @@ Partial Public Class ContactForm
             End If
             If booAddressExists Then
                 strContactInformation = strContactInformation & vbNewLine
+                booAddressExists = False
             End If
             If Me.TimeoutBox.Text.Length > 0 Then
                 strContactInformation = strContactInformation & Me.TimeoutBox.Text
@@ -464,6 +466,7 @@ Partial Public Class ContactForm
             End If
             If booAddressExists Then
                 strContactInformation = strContactInformation & vbNewLine
+                booAddressExists = False
             End If
             If Me.NoteTextBox.Text.Length > 0 Or Me.FooterTextBox.Text.Length > 0 Then
                 If Me.NoteTextBox.Text.Length > 0 Then strContactInformation = strContactInformation & "Flr: " & Me.NoteTextBox.Text & " "
