@@ -58,6 +58,7 @@ Partial Public Class ContactForm
                         ' exception jumps past this line to the message box.
                         SelectionComboBox48.Items.Add(SelectionComboBox48.Text) ' Don't requery to add this new type ot the combobox as then the scroll bar must slowly move to the right
                     Catch ex As Exception
+                        RemoveHandler SharedState.CategoryAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         MsgBox(ex.Message)
                     End Try
                 End If
@@ -93,6 +94,7 @@ Partial Public Class ContactForm
                         RemoveHandler SharedState.ProfileAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         ScaleCombo.Items.Add(ScaleCombo.Text)
                     Catch ex As Exception
+                        RemoveHandler SharedState.ProfileAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         MsgBox(ex.Message)
                     End Try
                 End If
@@ -124,6 +126,7 @@ Partial Public Class ContactForm
                         RemoveHandler SharedState.CalendarAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         cboProfileEyeColor.Items.Add(cboProfileEyeColor.Text)
                     Catch ex As Exception
+                        RemoveHandler SharedState.CalendarAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         MsgBox(ex.Message)
                     End Try
                 End If
@@ -156,6 +159,7 @@ Partial Public Class ContactForm
                         RemoveHandler SharedState.AccountAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         cboProfileHairColor.Items.Add(cboProfileHairColor.Text)
                     Catch ex As Exception
+                        RemoveHandler SharedState.AccountAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         MsgBox(ex.Message)
                     End Try
                 End If
@@ -189,6 +193,7 @@ Partial Public Class ContactForm
                         RemoveHandler SharedState.BillingAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         cboProfileMajorInterest.Items.Add(cboProfileMajorInterest.Text)
                     Catch ex As Exception
+                        RemoveHandler SharedState.BillingAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         MsgBox(ex.Message)
                     End Try
                 End If
@@ -222,6 +227,7 @@ Partial Public Class ContactForm
                         RemoveHandler SharedState.ReminderAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         cboProfileFavoriteFood.Items.Add(cboProfileFavoriteFood.Text)
                     Catch ex As Exception
+                        RemoveHandler SharedState.ReminderAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         MsgBox(ex.Message)
                     End Try
                 End If
@@ -254,6 +260,7 @@ Partial Public Class ContactForm
                         RemoveHandler SharedState.ScheduleAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         cboProfileEducation.Items.Add(cboProfileEducation.Text)
                     Catch ex As Exception
+                        RemoveHandler SharedState.ScheduleAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         MsgBox(ex.Message)
                     End Try
                 End If
@@ -286,6 +293,7 @@ Partial Public Class ContactForm
                         RemoveHandler SharedState.InvoiceAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         cboProfileProfession.Items.Add(cboProfileProfession.Text)
                     Catch ex As Exception
+                        RemoveHandler SharedState.InvoiceAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
                         MsgBox(ex.Message)
                     End Try
                 End If
