@@ -360,6 +360,8 @@ Partial Public Class ContactForm
             End If
             If Not (rowNew Is Nothing) Then
                 rowNew.BeginEdit()
+            Else
+                Exit Sub
             End If
         End If
         If SearchTextBox2.Tag Then

@@ -302,7 +302,7 @@ Partial Public Class ContactForm
         If Not Contact Is Nothing Then
             ' Exits when the selected address already is the default, and also when the contact is
             ' not in Contacts.
-            If Contact("EmailAddress_ID") = SharedState.LastRestoreTicks Then
+            If (0 & Contact("EmailAddress_ID")) = SharedState.LastRestoreTicks Then
                 MsgBox(SearchTextBox2.Text & " is already the Default Email Address.")
                 Exit Sub
             End If

@@ -286,6 +286,16 @@ Public Class ContactDetailTests
             Assert.Equal("", form.SearchTextBox.Text)
             Assert.False(form.ApplyFilterButton.Visible)
         End Using
+
+        ' A contact stored without a default (OpenAnn opens contact 1, Bob) is given one.
+        Using install As New Install()
+            install.Sql(Data, "INSERT INTO Contacts (FirstName) VALUES ('Bob'); INSERT INTO EmailAddress (Contact_ID, EmailAddress) VALUES (1, 'bob@lee.test'), (1, 'bob@work.test');")
+            Dim form As ContactForm = OpenAnn(install, Function(f) f.ReportPage)
+            ClickRow(form.DbGrdEmailAddresses, 1)
+            Dialogs.Answer(DialogResult.Yes)
+            form.CommandButton58.PerformClick()
+            Assert.Equal("2", install.Scalar(Data, "SELECT EmailAddress_ID FROM Contacts WHERE Contact_ID = 1"))
+        End Using
     End Sub
 
     <Fact>
