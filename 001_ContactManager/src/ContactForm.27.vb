@@ -9,8 +9,7 @@ Partial Public Class ContactForm
         ' Display the OpenFileDialog when the user presses the Select Contact Image button.
 
         OpenFileDialogGraphics.RestoreDirectory = True
-        OpenFileDialogGraphics.ShowDialog()
-        If OpenFileDialogGraphics.FileName.Length > 0 Then
+        If OpenFileDialogGraphics.ShowDialog() = DialogResult.OK And OpenFileDialogGraphics.FileName.Length > 0 Then
             Dim pathfname As String
             pathfname = OpenFileDialogGraphics.FileName
             ' ImportPath holds the folder and ExportPath the file name. Later code rejoins them as

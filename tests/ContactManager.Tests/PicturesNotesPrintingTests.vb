@@ -23,13 +23,15 @@ Public Class PicturesNotesPrintingTests
     End Function
 
     ''' <summary>
-    ''' Answers the picture file window with the given file. The window opens in the install
-    ''' folder, not in the folder of the file chosen last, where it would make thumbnails.
+    ''' Answers the picture file window with the given file, as its Open button does: Mono's file
+    ''' window counts any other close as Cancel. The window opens in the install folder, not in
+    ''' the folder of the file chosen last, where it would make thumbnails.
     ''' </summary>
     Private Shared Sub Choose(ByVal form As ContactForm, ByVal path As String)
         form.OpenFileDialogGraphics.FileName = ""
         Dialogs.Answer(Sub(f)
                            form.OpenFileDialogGraphics.FileName = path
+                           GetType(FileDialog).GetField("disable_form_closed_event", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form.OpenFileDialogGraphics, True)
                            f.DialogResult = DialogResult.OK
                        End Sub)
     End Sub
@@ -76,6 +78,11 @@ Public Class PicturesNotesPrintingTests
             Assert.Equal("No image yet selected", form.LblContactImageDisplayTitle.Text)
             Assert.Null(form.PicContactImage.Image)
             Assert.Equal("0", install.Scalar(Prefs, "SELECT COUNT(*) FROM ImageGraphics"))
+            ' The file window cancelled after the JPEG was moved away: nothing is loaded.
+            IO.File.Delete(IO.Path.Combine(install.Folder, "Photos", "beach.jpg"))
+            Dialogs.Answer(DialogResult.Cancel)
+            form.btnContactImageInsert.PerformClick()
+            Assert.Equal("No image yet selected", form.LblContactImageDisplayTitle.Text)
 
             ' A PNG saved with a title and a thumbnail.
             Dim png As String = PictureFile(install, "Ann.png", Imaging.ImageFormat.Png)
