@@ -18,13 +18,14 @@ Partial Public Class ContactForm
             Exit Sub
         End If
 
+        ' A new PrinterSettings each time makes the dialog start from the default printer. The
+        ' document gets it before the dialog takes the document, so both share what is chosen.
+        NotesPrintDocument.PrinterSettings = New Printing.PrinterSettings
         PrintOptionsDialog.Document = NotesPrintDocument
         With PrintOptionsDialog
             .AllowPrintToFile = True
             .AllowSelection = False
             .AllowSomePages = False
-            ' A new PrinterSettings each time makes the dialog start from the default printer.
-            .PrinterSettings = New Printing.PrinterSettings
         End With
         If PrintOptionsDialog.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
 
@@ -362,12 +363,12 @@ Partial Public Class ContactForm
             Exit Sub
         End If
 
+        Document.PrinterSettings = New Printing.PrinterSettings
         PrintDialogBox.Document = Document
         With PrintDialogBox
             .AllowPrintToFile = True
             .AllowSelection = False
             .AllowSomePages = False
-            .PrinterSettings = New Printing.PrinterSettings
         End With
         If PrintDialogBox.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
 

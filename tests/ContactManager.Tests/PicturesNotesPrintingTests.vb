@@ -195,6 +195,8 @@ Public Class PicturesNotesPrintingTests
             Dim page As String = Printed(Sub() form.CancelButton3.PerformClick())
             Assert.Contains("Contact Picture", page)
             Assert.Contains(Now.Date.ToLongDateString(), page)
+            ' The picture prints with what was chosen in the print window.
+            Assert.Same(form.PrintOptionsDialog.PrinterSettings, form.NotesPrintDocument.PrinterSettings)
         End Using
     End Sub
 
@@ -260,6 +262,8 @@ Public Class PicturesNotesPrintingTests
             Assert.Contains("Contact Note, ", page)
             Assert.Contains("Ann Lee", page)
             Assert.Contains("Likes tea. Tea at four, tea at six.", page)
+            ' The note prints with what was chosen in the print window.
+            Assert.Same(form.PrintDialogBox.PrinterSettings, form.Document.PrinterSettings)
         End Using
     End Sub
 
