@@ -494,8 +494,9 @@ Partial Public Class ContactForm
 
         ClickPoint = New System.Drawing.Point(e.X, e.Y)
         Clickinfo = DbGrdContactNotes.HitTest(ClickPoint)
-        ' DataSource is used as a DataTable; an empty table has no row to select.
-        If DbGrdContactNotes.DataSource.Rows.Count = 0 Then Exit Sub
+        ' DataSource is used as a DataTable; an empty or wholly filtered-out table has no row to
+        ' select.
+        If DbGrdContactNotes.DataSource.DefaultView.Count = 0 Then Exit Sub
         If Clickinfo.Type = DataGrid.HitTestType.RowHeader Then
             ' clicking on the row header
             DbGrdContactNotes.CurrentCell = New DataGridCell(Clickinfo.Row, 0)
@@ -578,6 +579,8 @@ Partial Public Class ContactForm
             ' Signal event was handled
 
             e.Handled = True
+            ' With no note shown there is none to open.
+            If DbGrdContactNotes.DataSource.DefaultView.Count = 0 Then Exit Sub
             DbGrdContactNotes.Select(DbGrdContactNotes.CurrentCell.RowNumber)
             SharedState.ReportLineCount = DbGrdContactNotes(DbGrdContactNotes.CurrentRowIndex, 0)
 
@@ -595,6 +598,7 @@ Partial Public Class ContactForm
         If e.KeyChar = Chr(Keys.Enter) Then
             ' Signal event was handled
             e.Handled = True
+            If DbGrdContactNotes.DataSource.DefaultView.Count = 0 Then Exit Sub
 
             DbGrdContactNotes.Select(DbGrdContactNotes.CurrentCell.RowNumber)
 

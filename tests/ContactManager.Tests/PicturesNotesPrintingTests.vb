@@ -255,6 +255,16 @@ Public Class PicturesNotesPrintingTests
             Assert.Equal({11, 24, 6}, starts)
             Assert.Equal(3, form.txtContactNote.SelectionLength)
 
+            ' Enter in the search box or the list, or a click in the list, with no note found leaves
+            ' the note shown.
+            form.txtContactNotesSearchFor.Text = "coffee"
+            Assert.Equal("No Contact Notes found", form.StatusLine.Text)
+            Dim onKeyPress As Reflection.MethodInfo = GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            onKeyPress.Invoke(form.txtContactNotesSearchFor, {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            onKeyPress.Invoke(form.DbGrdContactNotes, {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            ClickAt(form.DbGrdContactNotes, form.DbGrdContactNotes.Width \ 2, form.DbGrdContactNotes.Height \ 2)
+            Assert.Equal("Likes tea. Tea at four, tea at six.", form.txtContactNote.Text)
+
             form.txtContactNotesSearchFor.Text = ""
             Assert.Equal("2 Contact Notes found", form.StatusLine.Text)
 
