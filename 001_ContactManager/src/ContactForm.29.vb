@@ -31,7 +31,7 @@ Partial Public Class ContactForm
         ElseIf hti.Type = DataGrid.HitTestType.ColumnResize Then
             Exit Sub
 
-        Else
+        ElseIf hti.Type = DataGrid.HitTestType.Cell Then
             FindRecipientsGrid.CurrentCell = New DataGridCell(hti.Row, 0)
 
             ' Concatenating with "" forces each cell to a String. Columns 0 to 3 are read as first
@@ -173,7 +173,7 @@ Partial Public Class ContactForm
         ElseIf hti.Type = DataGrid.HitTestType.ColumnResize Then
             Exit Sub
 
-        Else
+        ElseIf hti.Type = DataGrid.HitTestType.Cell Then
             CcRecipientsGrid.CurrentCell = New DataGridCell(hti.Row, 0)
             ' Column 1 is EmailAddress, the table key, so the clicked row is deleted by its
             ' address.
@@ -217,7 +217,7 @@ Partial Public Class ContactForm
         ElseIf hti.Type = DataGrid.HitTestType.ColumnResize Then
             Exit Sub
 
-        Else
+        ElseIf hti.Type = DataGrid.HitTestType.Cell Then
             BccRecipientsGrid.CurrentCell = New DataGridCell(hti.Row, 0)
             Helpers.DeleteRowByKey(BccDataSet, "EmailBccRecipients", BccRecipientsGrid.Item(BccRecipientsGrid.CurrentRowIndex, 1))
             ' Mirrors the Cc rule: send stays enabled while the other list has rows.
@@ -344,11 +344,11 @@ Partial Public Class ContactForm
                         strBcc = strBcc + ","
                     End If
                 Next d
-                strBcc = Microsoft.VisualBasic.Left(strBcc, strBcc.Length - 1)
+                If strBcc <> "&BCC=" Then strBcc = Microsoft.VisualBasic.Left(strBcc, strBcc.Length - 1)
             End If
         End If
-        ' With an empty Bcc list, this drops the bare parameter so the message carries no empty
-        ' Bcc field.
+        ' With an empty Bcc list, or one whose only row was promoted, this drops the bare parameter
+        ' so the message carries no empty Bcc field.
         If strBcc = "&BCC=" Then strBcc = ""
 
         ' Assemble the fields for the System MAPI client

@@ -126,6 +126,24 @@ Public Class MailAndWebTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AClickBelowTheRowsOfAGridAddsAndRemovesNoRecipient()
+        Using install As New Install()
+            Dim form As ContactForm = OpenGroupEmail(install)
+            Dim find As DataGrid = form.FindRecipientsGrid
+            ClickCell(find, RowOf(find, "FirstName", "Bob"), 1)
+            form.ComposeTabs.SelectedTab = form.AttachmentsTab
+            ClickCell(find, RowOf(find, "FirstName", "Cy"), 1)
+            ' The arrow keys move to Di without adding her.
+            find.CurrentRowIndex = RowOf(find, "FirstName", "Di")
+            For Each grid As DataGrid In {find, form.CcRecipientsGrid, form.BccRecipientsGrid}
+                ClickAt(grid, grid.Width \ 2, grid.Height - 10)
+            Next
+            Assert.Equal({"bob@acme.example"}, CType(form.CcRecipientsGrid.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("EmailAddress"))))
+            Assert.Equal({"cy@example.net"}, CType(form.BccRecipientsGrid.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("EmailAddress"))))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' What the SMTP server on 127.0.0.1:25 received while the program sent: the server .ci/run
     ''' starts (its output is the file SMTP_LOG names), or else one started for the test.
