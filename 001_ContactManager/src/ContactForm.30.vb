@@ -204,8 +204,8 @@ GoNext:
         ContactsTable = ContactsData.Tables("Contacts")
 
         ' The False result makes the preview handler show its "no contacts" message instead of
-        ' opening an empty report.
-        If ContactsTable.Rows.Count <= 0 Then Return False
+        ' opening an empty report. A failed fill leaves no table.
+        If ContactsTable Is Nothing OrElse ContactsTable.Rows.Count <= 0 Then Return False
 
         Return True
 
