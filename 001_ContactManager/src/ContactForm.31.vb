@@ -124,13 +124,13 @@ Partial Public Class ContactForm
 
             Try
                 SharedState.ContactAdapter.Update(SharedState.ContactDataSet, "Users")  'update the database from the data table
+                result = True       'Return Value
             Catch dbEx As DBConcurrencyException
                 MsgBox("Users Update Failed:" & vbCrLf & dbEx.Message)
             End Try
 
             Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.ContactAdapter, SharedState.ContactCommandBuilder, SharedState.ContactDataSet, "Users", "", Nothing, "User_ID", True)
 
-            result = True       'Return Value
             Return result
         End If
     End Function

@@ -285,6 +285,7 @@ Partial Public Class ContactForm
             dsXMLDoc.ReadXml(sXMLFile)
         Catch ex As Exception
             MsgBox("Could not read XML Table: " & sXMLFile)
+            Exit Sub
         End Try
 
         'ok, the file is there, read the ForeColor/BackColor

@@ -149,11 +149,11 @@ Partial Public Class ContactForm
         ProgressFirst.Value = 2
         LabelTwelfth.Text = "Compacting/Repairing " & AppSettings.SettingText25 & " ..."
         System.Windows.Forms.Application.DoEvents()
-        If Helpers.CompactAndRepairDatabase(AppSettings.SettingText24, AppSettings.SettingText25, RepairConnectionSuffix, RepairConnectionOptions) And succeeded Then succeeded = True
+        If Not Helpers.CompactAndRepairDatabase(AppSettings.SettingText24, AppSettings.SettingText25, RepairConnectionSuffix, RepairConnectionOptions) Then succeeded = False
         ProgressFirst.Value = 3
         LabelTwelfth.Text = "Compacting/Repairing " & AppSettings.SettingText27 & " ..."
         System.Windows.Forms.Application.DoEvents()
-        If Helpers.CompactAndRepairDatabase(AppSettings.SettingText26, AppSettings.SettingText27, BackupConnectionSuffix, BackupConnectionOptions) And succeeded Then succeeded = True
+        If Not Helpers.CompactAndRepairDatabase(AppSettings.SettingText26, AppSettings.SettingText27, BackupConnectionSuffix, BackupConnectionOptions) Then succeeded = False
         Cursor = Cursors.Arrow
         LabelTwelfth.Visible = False
         ProgressFirst.Visible = False
