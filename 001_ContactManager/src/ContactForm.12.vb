@@ -488,6 +488,7 @@ Partial Public Class ContactForm
         ' row.
         If e.KeyChar = vbCr Then
             e.Handled = True
+            If NotesGrid2.DataSource.DefaultView.Count = 0 Then Exit Sub
             NotesGrid2.Select(NotesGrid2.CurrentCell.RowNumber)
         ElseIf e.KeyChar = Chr(27) Then
             SearchTextBox4.Text = String.Empty
@@ -498,6 +499,7 @@ Partial Public Class ContactForm
 
         If e.KeyChar = vbCr Then
             e.Handled = True
+            If NotesGrid2.DataSource.DefaultView.Count = 0 Then Exit Sub
             NotesGrid2.Select(NotesGrid2.CurrentCell.RowNumber)
         ElseIf e.KeyChar = Chr(27) Then
             SearchTextBox4.Text = String.Empty

@@ -133,6 +133,8 @@ Partial Public Class ContactForm
             ' Mark the event as handled, so the beep
             ' doesn't sound.
             e.Handled = True
+            ' A search that matches nothing leaves no row to load.
+            If SearchContactsGrid.DataSource.DefaultView.Count = 0 Then Exit Sub
 
             ' Ensure the cell is selected.
             SearchContactsGrid.Select( _
@@ -171,6 +173,8 @@ Partial Public Class ContactForm
             ' Mark the event as handled, so the beep
             ' doesn't sound.
             e.Handled = True
+            ' A search that matches nothing leaves no row to load.
+            If SearchContactsGrid.DataSource.DefaultView.Count = 0 Then Exit Sub
 
             ' Ensure the cell is selected.
             SearchContactsGrid.Select( _
@@ -438,6 +442,8 @@ Partial Public Class ContactForm
             ' Mark the event as handled, so the beep
             ' doesn't sound.
             e.Handled = True
+            ' A search that matches nothing leaves no row to load.
+            If SearchBusinessesGrid.DataSource.DefaultView.Count = 0 Then Exit Sub
 
             ' Ensure the cell is selected.
             SearchBusinessesGrid.Select( _

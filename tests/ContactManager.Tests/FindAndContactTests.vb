@@ -79,6 +79,10 @@ Public Class FindAndContactTests
             Next
             Application.DoEvents()
             Assert.Equal("No Contacts found", form.StatusLine.Text)
+            ' Enter in the search box or the grid opens nothing either.
+            PressKey(form, "OnContactGridKeyPress", form.UrlInput, Keys.Return)
+            PressKey(form, "OnContactGridKeyPressRepeat", form.SearchContactsGrid, Keys.Return)
+            Assert.Equal("No Contacts found", form.StatusLine.Text)
 
             form.UrlInput.Text = "L"
             Assert.Equal("2 Contacts found", form.StatusLine.Text)
@@ -157,6 +161,11 @@ Public Class FindAndContactTests
             Assert.Same(form.SitesPage, form.ListTabs.SelectedTab)
 
             form.MainTabs.SelectedTab = form.SitesTab
+            ' Enter on a search that matches nothing opens no business.
+            form.NameInput.Text = "zz"
+            PressKey(form, "OnBusinessGridKeyPress", form.NameInput, Keys.Return)
+            PressKey(form, "SearchBoxKeyPress", form.SearchBusinessesGrid, Keys.Return)
+            Assert.Equal("Zenith Labs", form.FilterTextBox.Text)
             form.NameInput.Text = ""
             Assert.Equal("2 Businesses found", form.StatusLine.Text)
             form.CategoryBox.SelectedItem = "Phone Number"
@@ -226,6 +235,8 @@ Public Class FindAndContactTests
             Assert.Equal("2 Notes found", form.StatusLine.Text)
             TypeText(form.SearchTextBox4, "Bob")
             Assert.Equal("No Notes found", form.StatusLine.Text)
+            PressKey(form, "GridKeyPress2", form.SearchTextBox4, Keys.Return)
+            PressKey(form, "SearchBoxKeyPress3", form.NotesGrid2, Keys.Return)
             TypeText(form.SearchTextBox4, "acme")
             Assert.Equal("1 Note found", form.StatusLine.Text)
             TypeText(form.SearchTextBox4, "ann l")
