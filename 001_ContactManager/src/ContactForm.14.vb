@@ -11,7 +11,7 @@ Partial Public Class ContactForm
             ' Marks Enter as handled, so the grid does not also move to the next row.
             e.Handled = True
             ' A search that matches nothing leaves no row to load.
-            If SearchBusinessesGrid.VisibleRowCount = 0 Then Exit Sub
+            If SearchBusinessesGrid.DataSource.DefaultView.Count = 0 Then Exit Sub
             SearchBusinessesGrid.Select(SearchBusinessesGrid.CurrentCell.RowNumber)
             ' The previous key moves to PauseTicks before StopTicks is overwritten, but only when
             ' one was set.

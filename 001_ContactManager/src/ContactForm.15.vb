@@ -62,7 +62,7 @@ Partial Public Class ContactForm
         If e.KeyChar = vbCr Then
             e.Handled = True
             ' A search that matches nothing leaves no row to open.
-            If SearchWebPagesGrid.VisibleRowCount = 0 Then Exit Sub
+            If SearchWebPagesGrid.DataSource.DefaultView.Count = 0 Then Exit Sub
             SearchWebPagesGrid.Select(SearchWebPagesGrid.CurrentCell.RowNumber)
             Dim strTheFile As String = SearchWebPagesGrid.Item(SearchWebPagesGrid.CurrentRowIndex, 3)
             Helpers.ShellOpen(strTheFile)
@@ -78,7 +78,7 @@ Partial Public Class ContactForm
         If e.KeyChar = vbCr Then
             e.Handled = True
             ' A search that matches nothing leaves no row to open.
-            If SearchWebPagesGrid.VisibleRowCount = 0 Then Exit Sub
+            If SearchWebPagesGrid.DataSource.DefaultView.Count = 0 Then Exit Sub
             SearchWebPagesGrid.Select(SearchWebPagesGrid.CurrentCell.RowNumber)
             Dim strTheFile As String = SearchWebPagesGrid.Item(SearchWebPagesGrid.CurrentRowIndex, 3)
             Helpers.ShellOpen(strTheFile)
