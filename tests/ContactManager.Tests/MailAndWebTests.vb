@@ -328,6 +328,8 @@ Public Class MailAndWebTests
             Dialogs.Answer(DialogResult.Yes)
             form.SearchButton.PerformClick()
             IO.File.WriteAllText(IO.Path.Combine(folder, "Maps.url"), "[InternetShortcut]" & vbCrLf & "URL=http://maps.example/" & vbCrLf)
+            ' One in the drive's first folder too: the abort comes while that folder's files are read.
+            IO.File.WriteAllText(IO.Path.Combine(install.Folder, "C:", "Maps.url"), "[InternetShortcut]" & vbCrLf & "URL=http://maps.example/" & vbCrLf)
 
             ' The user clicks again as soon as the scan has begun.
             Dim captionWhileScanning As String = ""
@@ -349,31 +351,6 @@ Public Class MailAndWebTests
             Assert.Equal("Refresh Web Addresses", form.SearchButton.Text)
             Assert.Equal({"News", "Web Mail"}, Titles(form))
             Assert.DoesNotContain("Maps", IO.File.ReadAllText(IO.Path.Combine(install.Folder, "WebSites.xml")))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub AnAbortWhileAFolderIsScannedAddsNoMoreOfItsShortcuts()
-        Using install As New Install()
-            Favorites(install)
-            Dim form As ContactForm = OpenWebPages(install)
-            form.OrientationCombo.Text = "C:"
-            Dialogs.Answer(DialogResult.Yes)
-            form.SearchButton.PerformClick()
-            ' The drive's first folder holds a shortcut now; the abort comes while its files are read.
-            IO.File.WriteAllText(IO.Path.Combine(install.Folder, "C:", "Maps.url"), "[InternetShortcut]" & vbCrLf & "URL=http://maps.example/" & vbCrLf)
-            AddHandler form.LoadProgressBar.VisibleChanged, Sub(sender, e)
-                                                                If Not form.LoadProgressBar.Visible Then Exit Sub
-                                                                form.BeginInvoke(Sub()
-                                                                                     form.ActiveControl = form.SearchButton
-                                                                                     form.SearchButton.PerformClick()
-                                                                                 End Sub)
-                                                            End Sub
-            Dialogs.Answer(DialogResult.Yes, DialogResult.Yes)
-            form.SearchButton.PerformClick()
-
-            Assert.Equal("Web Site search Aborted", form.StatusLine.Text)
-            Assert.Equal({"News", "Web Mail"}, Titles(form))
         End Using
     End Sub
 

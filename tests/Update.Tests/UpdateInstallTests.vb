@@ -24,6 +24,30 @@ Public Class UpdateInstallTests
         Return IO.Path.Combine(Root, build & ".msi")
     End Function
 
+    ' Runs the updater on the folder until it ends, on a display of its own with a window manager
+    ' (it starts its work when its window is activated), and gives what it printed.
+    Private Shared Function Update(ByVal folder As String) As String
+        Dim xvfb As Process = Run(Root, "", "Xvfb", "-displayfd 1 -nolisten tcp")
+        Dim display As String = ":" & xvfb.StandardOutput.ReadLine()
+        Dim wm As Process = Run(Root, display, "openbox", "")
+        Dim updater As Process = Nothing
+        Try
+            Dim ready As Process
+            Do
+                ready = Run(Root, display, "xdotool", "get_num_desktops")
+                ready.WaitForExit()
+            Loop Until ready.ExitCode = 0 OrElse wm.HasExited
+            updater = Run(folder, display, "mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Update.exe") & " " & folder)
+            Dim output As String = updater.StandardOutput.ReadToEnd()
+            Assert.True(updater.WaitForExit(30000))
+            Return output
+        Finally
+            If updater IsNot Nothing AndAlso Not updater.HasExited Then updater.Kill()
+            wm.Kill()
+            xvfb.Kill()
+        End Try
+    End Function
+
     <Fact>
     Public Sub TheUpdaterReplacesTheInstalledProgramWithThePackageAndRestartsIt()
         Dim folder As String = IO.Path.Combine(Root, "app")
@@ -31,18 +55,8 @@ Public Class UpdateInstallTests
         IO.File.WriteAllText(IO.Path.Combine(folder, "mine.txt"), "")
         IO.Directory.CreateDirectory(IO.Path.Combine(folder, "Updates"))
         IO.File.Move(Package("new"), IO.Path.Combine(folder, "Updates", "321Setup.msi"))
-        ' The updater starts its work when its window is activated: a display with a window manager.
-        Dim xvfb As Process = Run(Root, "", "Xvfb", "-displayfd 1 -nolisten tcp")
-        Dim display As String = ":" & xvfb.StandardOutput.ReadLine()
-        Dim wm As Process = Run(Root, display, "openbox", "")
         Try
-            Dim ready As Process
-            Do
-                ready = Run(Root, display, "xdotool", "get_num_desktops")
-                ready.WaitForExit()
-            Loop Until ready.ExitCode = 0 OrElse wm.HasExited
-            Dim updater As Process = Run(folder, display, "mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Update.exe") & " " & folder)
-            Assert.True(updater.WaitForExit(30000))
+            Update(folder)
             Assert.False(IO.File.Exists(IO.Path.Combine(folder, "old.txt")))
             Assert.True(IO.File.Exists(IO.Path.Combine(folder, "new.txt")))
             Assert.True(IO.File.Exists(IO.Path.Combine(folder, "mine.txt")))
@@ -55,8 +69,6 @@ Public Class UpdateInstallTests
             Next
             Assert.Equal(folder, IO.File.ReadAllText(started).Trim())
         Finally
-            wm.Kill()
-            xvfb.Kill()
             IO.Directory.Delete(Root, True)
         End Try
     End Sub
@@ -66,24 +78,10 @@ Public Class UpdateInstallTests
         Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(Root, "app", "Updates")).Parent.FullName
         IO.File.WriteAllText(IO.Path.Combine(folder, "321-Contact.Net.exe"), "#!/bin/sh" & vbLf & "pwd > started.txt" & vbLf)
         Run(folder, "", "chmod", "+x 321-Contact.Net.exe").WaitForExit()
-        Dim xvfb As Process = Run(Root, "", "Xvfb", "-displayfd 1 -nolisten tcp")
-        Dim display As String = ":" & xvfb.StandardOutput.ReadLine()
-        Dim wm As Process = Run(Root, display, "openbox", "")
-        Dim updater As Process = Nothing
         Try
-            Dim ready As Process
-            Do
-                ready = Run(Root, display, "xdotool", "get_num_desktops")
-                ready.WaitForExit()
-            Loop Until ready.ExitCode = 0 OrElse wm.HasExited
-            updater = Run(folder, display, "mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Update.exe") & " " & folder)
             ' Mono prints an exception that leaves the updater's handler; Windows would show it.
-            Assert.DoesNotContain("Exception", updater.StandardOutput.ReadToEnd())
-            Assert.True(updater.WaitForExit(30000))
+            Assert.DoesNotContain("Exception", Update(folder))
         Finally
-            If updater IsNot Nothing AndAlso Not updater.HasExited Then updater.Kill()
-            wm.Kill()
-            xvfb.Kill()
             IO.Directory.Delete(Root, True)
         End Try
     End Sub
