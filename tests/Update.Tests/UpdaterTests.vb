@@ -1,3 +1,6 @@
+' Mono's runtime crashed now and then when two of these tests started processes at once, so they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class UpdaterTests
 
     Private Shared Function Tool(ByVal name As String, ByVal args As String) As String
