@@ -249,7 +249,7 @@ Public Class AboutTests
     End Sub
 
     ''' <summary>Clicks the button with this caption somewhere in the window.</summary>
-    Private Shared Function Pressed(ByVal parent As Control, ByVal caption As String) As Boolean
+    Friend Shared Function Pressed(ByVal parent As Control, ByVal caption As String) As Boolean
         For Each c As Control In parent.Controls
             If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = caption Then
                 CType(c, Button).PerformClick()
@@ -422,7 +422,7 @@ Public Class AppMessageTests
                            End Sub)
             Dialogs.Answer(Sub(f)
                                AllControls(f).OfType(Of NumericUpDown)().Single().Value = 2
-                               AllControls(f).OfType(Of Button)().Single(Function(b) b.Text = "OK").PerformClick()
+                               Assert.True(AboutTests.Pressed(f, "OK"))
                            End Sub)
             form.MainTabs.SelectedTab = form.HelpTabPage
             Dim printed As String = PicturesNotesPrintingTests.Printed(Sub() ClickTab(form.MainTabs))

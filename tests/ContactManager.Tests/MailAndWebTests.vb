@@ -277,7 +277,7 @@ Public Class MailAndWebTests
             form.SortOrderCombo.Text = "In Folder"
             Assert.Equal("No Web Sites found", form.StatusLine.Text)
             ' Enter or Copy on a search that matches nothing does nothing.
-            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.SearchTextBox3, {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            TypeKey(form.SearchTextBox3, Keys.Enter)
             form.mnuContextWebSearchUrlCopy.PerformClick()
             form.SortOrderCombo.Text = "Web Address"
             ClickCell(form.SearchWebPagesGrid, 0, 0)

@@ -259,9 +259,8 @@ Public Class PicturesNotesPrintingTests
             ' the note shown.
             form.txtContactNotesSearchFor.Text = "coffee"
             Assert.Equal("No Contact Notes found", form.StatusLine.Text)
-            Dim onKeyPress As Reflection.MethodInfo = GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            onKeyPress.Invoke(form.txtContactNotesSearchFor, {New KeyPressEventArgs(ChrW(Keys.Enter))})
-            onKeyPress.Invoke(form.DbGrdContactNotes, {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            TypeKey(form.txtContactNotesSearchFor, Keys.Enter)
+            TypeKey(form.DbGrdContactNotes, Keys.Enter)
             ClickAt(form.DbGrdContactNotes, form.DbGrdContactNotes.Width \ 2, form.DbGrdContactNotes.Height \ 2)
             Assert.Equal("Likes tea. Tea at four, tea at six.", form.txtContactNote.Text)
 

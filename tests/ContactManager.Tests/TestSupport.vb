@@ -258,6 +258,12 @@ Public Module MainWindowSteps
         onMouseDown.Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
     End Sub
 
+    ''' <summary>A key typed into a control, as the control and its KeyPress handlers receive it.</summary>
+    Public Sub TypeKey(ByVal control As Control, ByVal key As Keys)
+        Dim onKeyPress = GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        onKeyPress.Invoke(control, New Object() {New KeyPressEventArgs(ChrW(key))})
+    End Sub
+
     ''' <summary>
     ''' A click on a cell, where the grid's hit test finds it; Mono's DataGrid does not always
     ''' place a cell where its GetCellBounds says, which is then only the fallback.
