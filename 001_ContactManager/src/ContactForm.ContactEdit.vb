@@ -84,7 +84,7 @@ Partial Public Class ContactForm
       If (SharedState.ProgressStep = 0) Then
         Helpers.OpenWindow(2)
       End If
-      SharedWindowRegistry.PrimaryBrowser.Activate()
+      SharedWindowRegistry.MainWindow.Activate()
       Me.NotesTabControl.SelectedTab = HistoryPage
       Helpers.CheckMenuItem(3, 8, RecentMenuItem, HelpMenuItem)
       ' Keeps the current contact id so CancelEdit can reload it if the add is cancelled. With no

@@ -353,7 +353,7 @@ Partial Public Class ContactForm
 					Return
 				Else
 					SharedState.IsStopped = False
-					SharedWindowRegistry.PrimaryBrowser.Activate()
+					SharedWindowRegistry.MainWindow.Activate()
 					.ActiveControl = UrlInput
 				End If
 			End If
@@ -366,7 +366,7 @@ Partial Public Class ContactForm
 					MainTabs.SelectedTab = GeneralPage
 					BeginAddContact(sender, e)
 				Else
-					SharedWindowRegistry.PrimaryBrowser.Activate()
+					SharedWindowRegistry.MainWindow.Activate()
 					.ActiveControl = UrlInput
 				End If
 			Else
@@ -379,8 +379,8 @@ Partial Public Class ContactForm
 				SharedState.IsRepairRunning = False
 				.Hide()
 			Else
-				SharedWindowRegistry.PrimaryBrowser.Show()
-				SharedWindowRegistry.PrimaryBrowser.WindowState = System.Windows.Forms.FormWindowState.Normal
+				SharedWindowRegistry.MainWindow.Show()
+				SharedWindowRegistry.MainWindow.WindowState = System.Windows.Forms.FormWindowState.Normal
 			End If
 		End With
 	End Sub

@@ -80,7 +80,7 @@ Partial Public Class ContactForm
         If TryAutoLogin = False Then
 
             Dim dlgLogin As New LoginDialog
-            SharedWindowRegistry.ImageCacheWindow = dlgLogin
+            SharedWindowRegistry.LoginWindow = dlgLogin
             dlgLogin.Show()
             ' Pumping messages keeps the modeless dialog responsive. The method does not
             ' continue until the dialog is hidden.

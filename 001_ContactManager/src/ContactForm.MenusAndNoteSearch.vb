@@ -25,11 +25,11 @@ Partial Public Class ContactForm
     Private Sub OpenNewContactDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMainMenuHelpAbout.Click
         Dim oForm As New AboutForm
 
-        ' The About form is kept in FifthWindow while it is open. ShowDialog blocks until the user
+        ' The About form is kept in AboutWindow while it is open. ShowDialog blocks until the user
         ' closes it.
-        SharedWindowRegistry.FifthWindow = oForm
-        SharedWindowRegistry.FifthWindow.ShowDialog()
-        SharedWindowRegistry.FifthWindow = Nothing
+        SharedWindowRegistry.AboutWindow = oForm
+        SharedWindowRegistry.AboutWindow.ShowDialog()
+        SharedWindowRegistry.AboutWindow = Nothing
         oForm.Dispose()
     End Sub
 

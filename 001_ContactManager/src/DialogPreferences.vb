@@ -28,7 +28,7 @@ Module DialogPreferences
         If booTimerRunning Then
             strTitle = strTitle & " - Call Duration " & Format(SharedState.Elapsed.Hours, "00") & ":" & Format(SharedState.Elapsed.Minutes, "00")
         End If
-        SharedWindowRegistry.PrimaryBrowser.Text = strTitle
+        SharedWindowRegistry.MainWindow.Text = strTitle
     End Sub
 
     ''' <summary>

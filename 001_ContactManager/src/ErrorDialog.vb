@@ -255,7 +255,7 @@ Load_Err:
             If Len(AppSettings.SettingText32) = 0 Or Len(AppSettings.SettingText33) = 0 Then
                 MsgBox("You have not specified your ISP's SMTP Server and your Email Address," & vbCrLf & "Go to the Options->Preferences tab and configure this option the next time you start " & AppSettings.SettingText01)
                 If Not SharedState.IsBackupRunning Then
-                    SharedWindowRegistry.PrimaryBrowser().TrayIcon.Icon = Nothing
+                    SharedWindowRegistry.MainWindow().TrayIcon.Icon = Nothing
                     End
                 Else
                     Me.Cursor = Cursors.Arrow
@@ -411,7 +411,7 @@ Load_Err:
             ' Whether the send worked or failed, the process ends here unless a backup is
             ' running. The code below this point runs only in that case.
             If Not SharedState.IsBackupRunning Then
-                SharedWindowRegistry.PrimaryBrowser().TrayIcon.Icon = Nothing
+                SharedWindowRegistry.MainWindow().TrayIcon.Icon = Nothing
                 End
             End If
 
@@ -463,7 +463,7 @@ Load_Err:
     ''' End stops the process at once, without the usual form closing events.
     ''' </summary>
     Private Sub cmdQuitProgram_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdQuitProgram.Click
-        SharedWindowRegistry.PrimaryBrowser().TrayIcon.Icon = Nothing
+        SharedWindowRegistry.MainWindow().TrayIcon.Icon = Nothing
         End
     End Sub
 

@@ -160,13 +160,13 @@ Module Helpers
                 Kill(pstrCompacted)
                 FileCopy(strDatabasePath & "\Backup_" & strDatabaseName, pstrOriginal)
                 MsgBox("Last good copy of the database was restored." & vbNewLine & "You need to re-start " & AppSettings.SettingText01)
-                SharedWindowRegistry.PrimaryBrowser.TrayIcon.Icon = Nothing
+                SharedWindowRegistry.MainWindow.TrayIcon.Icon = Nothing
                 End
 
             Catch ex2 As Exception
                 MsgBox("Compact and Repair Roll-back failed!")
                 MsgBox(AppSettings.SettingText01 & " will now shut down.")
-                SharedWindowRegistry.PrimaryBrowser.TrayIcon.Icon = Nothing
+                SharedWindowRegistry.MainWindow.TrayIcon.Icon = Nothing
                 End
             End Try
         End Try
@@ -901,10 +901,10 @@ Module Helpers
         If drMessage Is Nothing Then Exit Sub
         If drMessage("Disposed") Then Exit Sub
 
-        SharedWindowRegistry.ThirdWindow = New AppMessageForm
-        SharedWindowRegistry.ThirdWindow.MessageRow = drMessage
-        SharedWindowRegistry.ThirdWindow.ShowDialog()
-        SharedWindowRegistry.ThirdWindow = Nothing
+        SharedWindowRegistry.AppMessageWindow = New AppMessageForm
+        SharedWindowRegistry.AppMessageWindow.MessageRow = drMessage
+        SharedWindowRegistry.AppMessageWindow.ShowDialog()
+        SharedWindowRegistry.AppMessageWindow = Nothing
     End Sub
 
     '** The help texts, notices and prompts below are AppMessage rows too.

@@ -192,8 +192,8 @@ Public Class ImageZoomForm
     End Sub
 
     Private Sub LoadContactButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        SharedWindowRegistry.PrimaryBrowser.LoadContact(CLng(Me.Tag))
-        SharedWindowRegistry.PrimaryBrowser.Activate()
+        SharedWindowRegistry.MainWindow.LoadContact(CLng(Me.Tag))
+        SharedWindowRegistry.MainWindow.Activate()
     End Sub
 
 End Class

@@ -91,7 +91,7 @@ Public Class LoginDialog
     End Sub
     Private Sub btnUserLoginCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         AppSettings.SettingFlag02 = False
-        SharedWindowRegistry.PrimaryBrowser.TrayIcon.Icon = Nothing
+        SharedWindowRegistry.MainWindow.TrayIcon.Icon = Nothing
         Me.Close()
     End Sub
     Private Sub frmUserAppLogin_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

@@ -8,7 +8,7 @@ Module MainInit
         If LicenseManager.IsAlreadyRunning() Then End
         AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf DisposeWindows
         AppInitialize()
-        Application.Run(SharedWindowRegistry.PrimaryBrowser)
+        Application.Run(SharedWindowRegistry.MainWindow)
     End Sub
 
     ''' <summary>
@@ -18,7 +18,7 @@ Module MainInit
     ''' hang or crash the exit over X, so they are disposed here.
     ''' </summary>
     Private Sub DisposeWindows(ByVal sender As Object, ByVal e As EventArgs)
-        If SharedWindowRegistry.PrimaryBrowser IsNot Nothing Then SharedWindowRegistry.PrimaryBrowser.TrayIcon.Dispose()
+        If SharedWindowRegistry.MainWindow IsNot Nothing Then SharedWindowRegistry.MainWindow.TrayIcon.Dispose()
         For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
             Application.OpenForms(i).Dispose()
         Next
@@ -39,15 +39,15 @@ Module MainInit
         SharedState.IsDirty = Len(AppSettings.SettingText32) = 0
 
         AddHandler Application.ThreadException, AddressOf ShowUnhandledError
-        SharedWindowRegistry.PrimaryBrowser = New ContactForm
+        SharedWindowRegistry.MainWindow = New ContactForm
 
         UpdateChecker.IsCheckEnabled = DialogPreferences.IsAskEnabled("CHECK_FOR_UPDATES_ON_STARTUP")
         If UpdateChecker.IsCheckEnabled Then UpdateChecker.CheckForUpdates(True)
     End Sub
 
     Private Sub ShowUnhandledError(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
-        SharedWindowRegistry.ContactCacheWindow = New ErrorDialog
-        SharedWindowRegistry.ContactCacheWindow.ShowError(e.Exception, 0)
+        SharedWindowRegistry.ErrorWindow = New ErrorDialog
+        SharedWindowRegistry.ErrorWindow.ShowError(e.Exception, 0)
     End Sub
 
 End Module

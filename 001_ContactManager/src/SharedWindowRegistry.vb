@@ -4,28 +4,28 @@ Imports System.Drawing.Printing
 
 Public Class SharedWindowRegistry
 
-    Public Shared Property PrimaryBrowser As ContactForm
-    Public Shared Property ImageCacheWindow As LoginDialog
-    Public Shared Property ContactCacheWindow As ErrorDialog
+    Public Shared Property MainWindow As ContactForm
+    Public Shared Property LoginWindow As LoginDialog
+    Public Shared Property ErrorWindow As ErrorDialog
     Public Shared Property SecondaryBrowser As SecondaryBrowserForm
-    Public Shared Property ThirdWindow As AppMessageForm
-    Public Shared Property FourthWindow As ProgressDialog
+    Public Shared Property AppMessageWindow As AppMessageForm
+    Public Shared Property UpdateProgressWindow As ProgressDialog
     Public Shared Property ImageZoomWindow As ImageZoomForm
-    Public Shared Property FifthWindow As AboutForm
+    Public Shared Property AboutWindow As AboutForm
 
     ''' <summary>
     ''' The progress window of a running update download, or Nothing.
     ''' </summary>
     Public Shared Function GetUpdateWindow() As ProgressDialog
-        Return FourthWindow
+        Return UpdateProgressWindow
     End Function
 
     ''' <summary>
     ''' The main window is no MDI container, so this is Nothing unless it becomes one.
     ''' </summary>
     Public Shared Function GetActiveMDIChild() As Form
-        If PrimaryBrowser Is Nothing Then Return Nothing
-        Return PrimaryBrowser.ActiveMdiChild
+        If MainWindow Is Nothing Then Return Nothing
+        Return MainWindow.ActiveMdiChild
     End Function
 End Class
 

@@ -143,8 +143,8 @@ Public Class SmtpSettingsForm
             ' it and the label refresh succeed.
             Call LicenseManager.LoadSystemParameters()
 
-            SharedWindowRegistry.PrimaryBrowser().TextFourth.Text = AppSettings.SettingText32
-            SharedWindowRegistry.PrimaryBrowser().TextThird.Text = AppSettings.SettingText33
+            SharedWindowRegistry.MainWindow().TextFourth.Text = AppSettings.SettingText32
+            SharedWindowRegistry.MainWindow().TextThird.Text = AppSettings.SettingText33
 
             Me.Close()
         Catch ex As Exception

@@ -95,16 +95,16 @@ Friend Module UpdateChecker
     downloadFolder = Application.StartupPath & "\Updates"
     System.IO.Directory.CreateDirectory(downloadFolder)
     localFileName = downloadFolder & "\321Setup.msi"
-    SharedWindowRegistry.FourthWindow = New ProgressDialog
-    progressForm = SharedWindowRegistry.FourthWindow
-    SharedWindowRegistry.FourthWindow.MessageLabel.Text = "Downloading " & remoteVersion & " from " & updateUrl
-    SharedWindowRegistry.FourthWindow.Progress.Visible = True
-    SharedWindowRegistry.FourthWindow.Show()
+    SharedWindowRegistry.UpdateProgressWindow = New ProgressDialog
+    progressForm = SharedWindowRegistry.UpdateProgressWindow
+    SharedWindowRegistry.UpdateProgressWindow.MessageLabel.Text = "Downloading " & remoteVersion & " from " & updateUrl
+    SharedWindowRegistry.UpdateProgressWindow.Progress.Visible = True
+    SharedWindowRegistry.UpdateProgressWindow.Show()
     Notifier = New FileDownloader
     Notifier.Download(updateUrl & "321Setup.msi", localFileName)
     Do While Not Notifier Is Nothing
-      If SharedWindowRegistry.FourthWindow._cancelRequested Then
-        SharedWindowRegistry.FourthWindow._cancelRequested = False
+      If SharedWindowRegistry.UpdateProgressWindow._cancelRequested Then
+        SharedWindowRegistry.UpdateProgressWindow._cancelRequested = False
         Notifier.Cancel()
       End If
       Application.DoEvents()
@@ -114,7 +114,7 @@ Friend Module UpdateChecker
 
   Private Sub Notifier_ProgressChanged(ByVal BytesReceived As Long, ByVal TotalBytes As Long) Handles Notifier.ProgressChanged
     fileSize = TotalBytes
-    If TotalBytes > 0 Then SharedWindowRegistry.FourthWindow.Progress.Value = CInt(BytesReceived * 100 \ TotalBytes)
+    If TotalBytes > 0 Then SharedWindowRegistry.UpdateProgressWindow.Progress.Value = CInt(BytesReceived * 100 \ TotalBytes)
   End Sub
 
   ''' <summary>
@@ -123,8 +123,8 @@ Friend Module UpdateChecker
   ''' </summary>
   Private Sub Notifier_DownloadCompleted(ByVal Cancelled As Boolean, ByVal ErrorMessage As String) Handles Notifier.DownloadCompleted
     Notifier = Nothing
-    SharedWindowRegistry.FourthWindow.Close()
-    SharedWindowRegistry.FourthWindow = Nothing
+    SharedWindowRegistry.UpdateProgressWindow.Close()
+    SharedWindowRegistry.UpdateProgressWindow = Nothing
     If Cancelled Then
       MsgBox("The update download was cancelled.")
     ElseIf ErrorMessage.Length > 0 Then
@@ -132,7 +132,7 @@ Friend Module UpdateChecker
     Else
       MsgBox("The update was downloaded, " & AppSettings.SettingText01 & " will now close to install it.")
       Process.Start(Application.StartupPath & "\Update.exe", Application.StartupPath)
-      SharedWindowRegistry.PrimaryBrowser.TrayIcon.Icon = Nothing
+      SharedWindowRegistry.MainWindow.TrayIcon.Icon = Nothing
       End
     End If
   End Sub

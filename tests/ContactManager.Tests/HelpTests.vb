@@ -21,7 +21,7 @@ Public Class UpdateTests
                           "Update: The update is downloaded when you close this message." & vbNewLine & "The progress window shows how far the download got; its Cancel button stops it. ",
                           "The update was downloaded, 321-Contact.Net will now close to install it."}, Dialogs.Shown)
             Assert.Equal(IO.File.ReadAllBytes(site.Package), IO.File.ReadAllBytes(UpdateSite.Downloaded))
-            Assert.Null(SharedWindowRegistry.FourthWindow)
+            Assert.Null(SharedWindowRegistry.UpdateProgressWindow)
         End Using
     End Sub
 
@@ -46,9 +46,9 @@ Public Class UpdateTests
             ' The package is large enough for Cancel in the progress window to come first.
             Dim clicker As New Timer With {.Interval = 50}
             AddHandler clicker.Tick, Sub()
-                                         If SharedWindowRegistry.FourthWindow IsNot Nothing AndAlso SharedWindowRegistry.FourthWindow.Progress.Visible Then
+                                         If SharedWindowRegistry.UpdateProgressWindow IsNot Nothing AndAlso SharedWindowRegistry.UpdateProgressWindow.Progress.Visible Then
                                              clicker.Stop()
-                                             SharedWindowRegistry.FourthWindow.CancelButton.PerformClick()
+                                             SharedWindowRegistry.UpdateProgressWindow.CancelButton.PerformClick()
                                          End If
                                      End Sub
             clicker.Start()
@@ -57,7 +57,7 @@ Public Class UpdateTests
             Dialogs.StopProgram()
             form.mnuMainHelpAboutUpdateProduct.PerformClick()
             Assert.Equal({"Are you sure you want to Cancel the current process?", "The update download was cancelled."}, Dialogs.Shown.Skip(5))
-            Assert.Null(SharedWindowRegistry.FourthWindow)
+            Assert.Null(SharedWindowRegistry.UpdateProgressWindow)
         End Using
     End Sub
 

@@ -11,7 +11,7 @@ Public Class MainWindowTests
         Dim ticker As New Timer With {.Interval = 50}
         Dim n As Integer = 0
         AddHandler ticker.Tick, Sub()
-                                    Dim login As LoginDialog = TryCast(SharedWindowRegistry.ImageCacheWindow, LoginDialog)
+                                    Dim login As LoginDialog = TryCast(SharedWindowRegistry.LoginWindow, LoginDialog)
                                     If login Is Nothing OrElse Not login.Visible Then Exit Sub
                                     ticker.Stop()
                                     login.UserNameBox.Text = attempts(n)
@@ -67,14 +67,14 @@ Public Class MainWindowTests
             ' The Load handler's sign-in, called as Load calls it: an exception that leaves Load stays
             ' in Mono's window procedure and never reaches the test.
             MainInit.AppInitialize()
-            Dim form As ContactForm = SharedWindowRegistry.PrimaryBrowser
+            Dim form As ContactForm = SharedWindowRegistry.MainWindow
             Invoke(form, "LoadTables")
             Dialogs.Answer(DialogResult.OK, DialogResult.OK)
             Dialogs.StopProgram()
             SignIn("default", "Secret!", "default", "guess", "default", "again")
             Dim stopped As Exception = Assert.ThrowsAny(Of Exception)(Sub() Invoke(form, "TryAutoLogin"))
             Assert.IsType(Of StopProgramException)(stopped.InnerException)
-            SharedWindowRegistry.ImageCacheWindow.Dispose()
+            SharedWindowRegistry.LoginWindow.Dispose()
             Assert.Equal({"Please check the spelling of your Password and try again",
                           "Please check the spelling of your Password and try again",
                           "User Login failed after three attempts, " & vbNewLine & "321-Contact.Net will now close."}, Dialogs.Shown)

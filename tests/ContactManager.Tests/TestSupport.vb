@@ -73,16 +73,16 @@ Public Class Install
     ''' <summary>Sub Main's start, without its message loop: the window is created and loaded.</summary>
     Public Function Start() As ContactForm
         MainInit.AppInitialize()
-        SharedWindowRegistry.PrimaryBrowser.Show()
+        SharedWindowRegistry.MainWindow.Show()
         Application.DoEvents()
-        Return SharedWindowRegistry.PrimaryBrowser
+        Return SharedWindowRegistry.MainWindow
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If SharedWindowRegistry.PrimaryBrowser IsNot Nothing Then
-            SharedWindowRegistry.PrimaryBrowser.TrayIcon.Dispose()
-            SharedWindowRegistry.PrimaryBrowser.Dispose()
-            SharedWindowRegistry.PrimaryBrowser = Nothing
+        If SharedWindowRegistry.MainWindow IsNot Nothing Then
+            SharedWindowRegistry.MainWindow.TrayIcon.Dispose()
+            SharedWindowRegistry.MainWindow.Dispose()
+            SharedWindowRegistry.MainWindow = Nothing
         End If
         ' The program's end closes every window it left open, whose clocks would tick on.
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
