@@ -77,7 +77,7 @@ Partial Public Class ContactForm
         sender.Tag = True
     End Sub
 
-    Private Sub HandleGridMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
+    Private Sub AddressGridMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
     Handles PhoneNumberGrid.MouseDown
 
         Dim HitTestInfo As System.Windows.Forms.DataGrid.HitTestInfo
@@ -136,13 +136,13 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub ApplyHighlightStyle(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub ApplyAddressHighlightStyle(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles PortInput.Enter, UserInput.Enter, TimeoutBox.Enter, MainComboBox.Enter, SecondaryComboBox.Enter, TertiaryComboBox.Enter, MainTextBox.Enter, QuaternaryComboBox.Enter, FooterTextBox.Enter, NoteTextBox.Enter, CaptionTextBox.Enter, PromptTextBox.Enter, FooterTextBox2.Enter, ComboFirst.Enter
         sender.ForeColor = Color.DarkBlue
         sender.BackColor = Color.White
     End Sub
 
-    Private Sub ApplyDefaultStyle2(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub ApplyAddressDefaultStyle(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles PortInput.Leave, UserInput.Leave, TimeoutBox.Leave, MainComboBox.Leave, SecondaryComboBox.Leave, TertiaryComboBox.Leave, MainTextBox.Leave, QuaternaryComboBox.Leave, FooterTextBox.Leave, NoteTextBox.Leave, CaptionTextBox.Leave, PromptTextBox.Leave, FooterTextBox2.Leave, ComboFirst.Leave
         sender.ForeColor = AppSettings.DefaultTextColor
         sender.BackColor = AppSettings.DefaultBackgroundColor
@@ -456,7 +456,7 @@ Partial Public Class ContactForm
         ' initializa DataGridTextBoxColumn
         tcBookXContacts_ID = New DataGridTextBoxColumn()
         tcBookXContacts_ID.MappingName = "Address_ID"
-        ' Width 0 hides the ID but keeps it as column 0, which HandleGridMouseDown reads to load
+        ' Width 0 hides the ID but keeps it as column 0, which AddressGridMouseDown reads to load
         ' an address.
         tcBookXContacts_ID.Width = 0
         tcBookXContacts_ID.HeaderText = ""

@@ -5,7 +5,7 @@ Imports System.Object
 Partial Public Class ContactForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub SearchBoxKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SearchBusinessesGrid.KeyPress
+    Private Sub OnSearchBusinessesGridKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SearchBusinessesGrid.KeyPress
 
         If e.KeyChar = ChrW(Keys.Enter) Then
             ' Marks Enter as handled, so the grid does not also move to the next row.
@@ -130,7 +130,7 @@ Partial Public Class ContactForm
         End If
     End Sub
 
-    Private Sub OpenBusinessTab(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchBusinessesButton.Click
+    Private Sub AddBusinessClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchBusinessesButton.Click
         Dim a As System.Windows.Forms.Form
         MainTabs.SelectedTab = GeneralPage
         BeginAddContact(sender, e)
@@ -467,7 +467,7 @@ SkipIt1:
     End Function
 
 
-    Private Sub ConfigureGridStyle()
+    Private Sub ConfigureWebPagesGridStyle()
         Dim a As New DataGridTableStyle
         Dim b As DataGridTextBoxColumn
         Dim c As DataGridTextBoxColumn

@@ -18,7 +18,7 @@ Partial Public Class ContactForm
       ModeBox.Items.Add(dtrGroup_Rows("ContactSubGroup"))
     Next i
   End Sub
-  Private Sub OnFieldChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DescriptionInput.TextChanged, FolderBox.TextChanged, FolderInput.TextChanged, ModeBox.TextChanged, LanguageBox.TextChanged, SearchTextBox.TextChanged, FilterTextBox.TextChanged
+  Private Sub OnContactFieldChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DescriptionInput.TextChanged, FolderBox.TextChanged, FolderInput.TextChanged, ModeBox.TextChanged, LanguageBox.TextChanged, SearchTextBox.TextChanged, FilterTextBox.TextChanged
     ' Programmatic fills are done while the control is disabled, so this early exit keeps them
     ' from marking the form as changed or switching it into edit mode.
     If sender.Enabled = False Then Exit Sub
@@ -87,7 +87,7 @@ Partial Public Class ContactForm
       SharedWindowRegistry.MainWindow.Activate()
       Me.NotesTabControl.SelectedTab = HistoryPage
       Helpers.CheckMenuItem(3, 8, RecentMenuItem, HelpMenuItem)
-      ' Keeps the current contact id so CancelEdit can reload it if the add is cancelled. With no
+      ' Keeps the current contact id so CancelContactEdit can reload it if the add is cancelled. With no
       ' contact loaded, PauseTicks is left as it was.
       If SharedState.StopTicks > 0 Then SharedState.PauseTicks = SharedState.StopTicks
       SharedState.RetryDelay = 1
@@ -97,17 +97,17 @@ Partial Public Class ContactForm
       ' handlers exit early and the new contact starts unmarked. They are re-enabled only after
       ' the defaults are in place.
       DisableContactFields()
-      DisableEditControls()
+      DisablePhoneNumberInputs()
       DisableAddressInputs()
-      DisableEditing()
-      DisableFields()
-      DisableContactControls()
+      DisableEmailFields()
+      DisableInternetFields()
+      DisableProfileInputs()
       ClearContactFields()
-      ClearEditControls()
+      ClearPhoneNumberInputs()
       ClearAddressInputs()
       ClearEmailFields()
-      ClearFields()
-      ClearContactControls()
+      ClearInternetFields()
+      ClearProfileInputs()
       ContactPhoneNumbersSet.Clear()
       RelatedDataSetTwo.Clear()
       EmailAddressData.Clear()
@@ -238,11 +238,11 @@ Partial Public Class ContactForm
       ViewMenuItem.Enabled = False
       FindMenuItem.Enabled = False
       EnableContactFields()
-      EnableEditControls()
+      EnablePhoneNumberInputs()
       EnableAddressInputs()
-      EnableEditing()
-      EnableContactControls()
-      EnableFields()
+      EnableEmailFields()
+      EnableProfileInputs()
+      EnableInternetFields()
       With Me
         .ActiveControl = FolderBox
       End With
@@ -279,16 +279,16 @@ Partial Public Class ContactForm
       End If
       If SharedState.UseFileLock = True Then
         SavePhoneNumber()
-        EnableEditControls()
+        EnablePhoneNumberInputs()
         SharedState.ProgressMax = LoadContactPhoneNumbers(SharedState.StopTicks)
         If SharedState.ProgressMax > 0 Then
           SaveButton2.Visible = True
           If SharedState.ProgressMax > 1 Then DeleteButton.Visible = True
         End If
       Else
-        DisableEditControls()
-        ClearEditControls()
-        EnableEditControls()
+        DisablePhoneNumberInputs()
+        ClearPhoneNumberInputs()
+        EnablePhoneNumberInputs()
         LoadContactPhoneNumbers(SharedState.StopTicks)
       End If
       If SharedState.LastRestoreTicks > 0 Then
@@ -375,15 +375,15 @@ Partial Public Class ContactForm
   ''' Discards unsaved input. A cancelled add reloads the contact that was open before it, a
   ''' cancelled edit reloads the current contact, and if neither applies the menus stay disabled.
   ''' </summary>
-  Private Sub CancelEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
+  Private Sub CancelContactEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
     DisableContactFields()
-    DisableEditControls()
+    DisablePhoneNumberInputs()
     DisableAddressInputs()
-    DisableContactControls()
+    DisableProfileInputs()
     ClearContactFields()
-    ClearEditControls()
+    ClearPhoneNumberInputs()
     ClearAddressInputs()
-    ClearContactControls()
+    ClearProfileInputs()
     Dim lngContact_ID As Long
     If SharedState.RetryDelay = 1 Then 'Add
       If SharedState.PauseTicks > 0 Then
@@ -449,7 +449,7 @@ Partial Public Class ContactForm
       SharedState.RetryDelay = 0
       StatusLine.Text = "Changes to Contact were Cancelled"
     End If
-    ' Restores the caption that OnFieldChanged set to "Apply" when editing began.
+    ' Restores the caption that OnContactFieldChanged set to "Apply" when editing began.
     HelpButton.Text = "Save"
     HelpButton.Visible = False
     CloseButton.Visible = False

@@ -538,12 +538,12 @@ Partial Public Class ContactForm
         SharedState.ShowTotals = True
     End Sub
 #End Region
-#Region "ImageCheckChanged"
+#Region "OnStoreThumbnailChanged"
     ''' <summary>
     ''' The preview option is offered only while thumbnail saving is checked. Unchecking it also
     ''' unchecks the preview and redraws at full box size.
     ''' </summary>
-    Private Sub ImageCheckChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkContactImageStoreThumbNail.CheckedChanged
+    Private Sub OnStoreThumbnailChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkContactImageStoreThumbNail.CheckedChanged
         If chkContactImageStoreThumbNail.CheckState = CheckState.Checked Then
             chkContactImagePreviewThumbNail.Visible = True
         ElseIf chkContactImageStoreThumbNail.CheckState = CheckState.Unchecked Then
@@ -586,13 +586,13 @@ Partial Public Class ContactForm
         End If
     End Sub
 #End Region
-#Region "ThumbnailPreviewClick"
+#Region "OnPreserveAspectRatioChanged"
 
     ''' <summary>
     ''' The Checked state goes in as the last CreateThumbnail argument, where the other calls pass
     ''' True.
     ''' </summary>
-    Private Sub ThumbnailPreviewClick(ByVal sender As Object, ByVal e As EventArgs) Handles ChkContactImagePreserveAspectRatio.CheckedChanged
+    Private Sub OnPreserveAspectRatioChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ChkContactImagePreserveAspectRatio.CheckedChanged
 
         PicContactImage.Image = Helpers.CreateThumbnail(Helpers.ImageFromFile(SharedState.ImportPath & "\" & SharedState.ExportPath), 64, 48, ChkContactImagePreserveAspectRatio.Checked)
 

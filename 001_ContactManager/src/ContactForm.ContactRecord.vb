@@ -255,7 +255,7 @@ Partial Public Class ContactForm
             If LoadEmailAddress(SharedState.LastRestoreTicks) = True Then
             End If
 
-            LoadContactDetails(SharedState.StopTicks)
+            LoadInternetDetails(SharedState.StopTicks)
 
             SharedState.CompletedFiles = CInt(FillContactNotes(SharedState.StopTicks))
             SharedState.ReportLineCount = 0

@@ -54,8 +54,8 @@ Partial Public Class ContactForm
         ExportButton3.Visible = False
         RefreshButton2.Visible = False
 
-        DisableEditControls()
-        ClearEditControls()
+        DisablePhoneNumberInputs()
+        ClearPhoneNumberInputs()
 
         strSql = "DELETE * FROM [PhoneNumbers] WHERE ([Contact_ID] = ?)"
         cmd = New OleDbCommand(strSql, SharedState.MainConnection)
@@ -68,7 +68,7 @@ Partial Public Class ContactForm
         SaveButton2.Visible = False
         DeleteButton.Visible = False
 
-        DisableEditing()
+        DisableEmailFields()
         ClearEmailFields()
 
         strSql = "DELETE * FROM [EmailAddress] WHERE ([Contact_ID] = ?)"
@@ -81,8 +81,8 @@ Partial Public Class ContactForm
         CommandButton58.Visible = False
         CommandButton59.Visible = False
 
-        DisableFields()
-        ClearFields()
+        DisableInternetFields()
+        ClearInternetFields()
 
         strSql = "DELETE * FROM [ICQ] WHERE ([Contact_ID] = ?)"
         cmd = New OleDbCommand(strSql, SharedState.MainConnection)
@@ -110,8 +110,8 @@ Partial Public Class ContactForm
         OkButton.Visible = False
         ResetButton2.Visible = False
 
-        DisableContactControls()
-        ClearContactControls()
+        DisableProfileInputs()
+        ClearProfileInputs()
         strSql = "DELETE * FROM [ContactProfile] WHERE ([Contact_ID] = ?)"
         cmd = New OleDbCommand(strSql, SharedState.MainConnection)
         cmd.Parameters.Add("@Contact_ID", OleDbType.Integer).Value = SharedState.StopTicks
@@ -281,8 +281,8 @@ Partial Public Class ContactForm
     Private Function LoadPhoneNumber(ByVal lngContactPhoneNumber_ID As Long) As Boolean
         'returns true if data row found, False if not found or if invalid phone number id is given
 
-        DisableEditControls()
-        ClearEditControls()
+        DisablePhoneNumberInputs()
+        ClearPhoneNumberInputs()
 
         ' A zero id returns False and leaves the controls disabled and empty.
         If lngContactPhoneNumber_ID = 0 Then Exit Function
@@ -333,7 +333,7 @@ Partial Public Class ContactForm
             ComboFourth.Text = "" & SharedState.BatchRow.Item("PhoneNumberDesc")
 
             LoadPhoneNumber = True
-            EnableEditControls()
+            EnablePhoneNumberInputs()
         End If
     End Function
 
@@ -487,7 +487,7 @@ Partial Public Class ContactForm
     End Sub
 
 
-    Private Sub EnterEditMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+    Private Sub OnPhoneNumberFieldChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         EncodingBox.TextChanged, ProtocolBox.TextChanged, StartDateMaskBox.Change, EndDateMaskBox.Change, PathInput.TextChanged, _
         TextSecond.TextChanged, ComboFourth.TextChanged
 

@@ -122,7 +122,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub OnContactGridKeyPress( _
+    Private Sub OnContactSearchTextKeyPress( _
         ByVal sender As Object, _
         ByVal e As System.Windows.Forms.KeyPressEventArgs) _
     Handles UrlInput.KeyPress
@@ -162,7 +162,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub OnContactGridKeyPressRepeat( _
+    Private Sub OnSearchContactsGridKeyPress( _
         ByVal sender As Object, _
         ByVal e As System.Windows.Forms.KeyPressEventArgs) _
     Handles SearchContactsGrid.KeyPress
@@ -431,7 +431,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub OnBusinessGridKeyPress( _
+    Private Sub OnBusinessSearchTextKeyPress( _
         ByVal sender As Object, _
         ByVal e As System.Windows.Forms.KeyPressEventArgs) _
     Handles NameInput.KeyPress

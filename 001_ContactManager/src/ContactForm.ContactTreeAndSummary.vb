@@ -281,7 +281,7 @@ Partial Public Class ContactForm
     End Sub
 
     'Load contact when enter key pressed
-    Public Sub OnTreeKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles FilterTextBox2.KeyPress
+    Public Sub OnTreeSearchTextKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles FilterTextBox2.KeyPress
         ' This handles the filter box, so Enter loads the node that the incremental search
         ' selected. Handled stops the key from reaching the text box.
         If e.KeyChar = ChrW(Keys.Enter) Then
@@ -299,7 +299,7 @@ Partial Public Class ContactForm
     End Sub
 
     'Load contact when enter key pressed
-    Public Sub OnTreeKeyPressSecondary(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SettingsTree.KeyPress
+    Public Sub OnContactTreeKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SettingsTree.KeyPress
         If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
             If Me.SettingsTree.SelectedNode Is Nothing Then Exit Sub
@@ -313,7 +313,7 @@ Partial Public Class ContactForm
     End Sub
 
     'Finds the requested name
-    Public Sub OnSearchClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilterTextBox2.TextChanged
+    Public Sub OnTreeSearchTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilterTextBox2.TextChanged
         ' Every edit to the search text clears the current contact. Clearing the box leaves the
         ' tree selection as it is.
         Me.CurrentContactId = 0
@@ -526,24 +526,24 @@ Partial Public Class ContactForm
     End Sub
 
     'Prepare print information
-    Private Sub OnSummaryOptionOneChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckOptionFourth.CheckedChanged
+    Private Sub OnSummaryShowContactGroupsChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckOptionFourth.CheckedChanged
         ' Every change to a summary option rebuilds the summary, so the copied or printed text
         ' follows the current options.
         Call ShowContactSummary(SharedState.StopTicks)
     End Sub
 
     'Prepare print information
-    Private Sub OnSummaryOptionTwoChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckOptionThird.CheckedChanged
+    Private Sub OnSummaryShowDefaultAddressChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckOptionThird.CheckedChanged
         Call ShowContactSummary(SharedState.StopTicks)
     End Sub
 
     'Prepare print information
-    Private Sub OnSummaryOptionThreeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckOptionFirst.CheckedChanged
+    Private Sub OnSummaryShowEmailAddressesChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckOptionFirst.CheckedChanged
         Call ShowContactSummary(SharedState.StopTicks)
     End Sub
 
     'Prepare print information
-    Private Sub OnSummaryOptionFourChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckOptionSecond.CheckedChanged
+    Private Sub OnSummaryShowPhoneNumbersChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckOptionSecond.CheckedChanged
         Call ShowContactSummary(SharedState.StopTicks)
     End Sub
 
@@ -556,7 +556,7 @@ Partial Public Class ContactForm
     End Sub
 
     'Print Contact Summary
-    Private Sub OnPrintClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnContactSummaryPrint.Click
+    Private Sub OnPrintSummaryClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnContactSummaryPrint.Click
         ' With no printers installed, this stops with a message before the print dialog is shown.
         If System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
             MsgBox("You need to install at least one printer before you can Print.")
@@ -580,7 +580,7 @@ Partial Public Class ContactForm
     End Sub
 
     'Setup print information
-    Private Sub OnPrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SecondReportDocument.PrintPage
+    Private Sub PrintSummaryPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SecondReportDocument.PrintPage
         Dim i As Object
         Dim r1 As Integer
         Dim r2 As Integer

@@ -117,7 +117,7 @@ GoNext:
 
 #Region " Contact Report "
 
-    Public Function LoadContacts()
+    Public Function LoadContactsReportData()
 
         Dim drwContactGroup As DataRow
         Dim drwContactSubGroup As DataRow
@@ -173,7 +173,7 @@ GoNext:
                 If drwInfo.Length > 0 Then drwContactSubGroup = drwInfo(0)
                 If Not drwContactSubGroup Is Nothing Then
                     ' Appended with AND, so this extends the WHERE added for the group.
-                    ' ContactGroupChanged sets this combo to "All Contact Sub-Groups" whenever all
+                    ' OnReportContactGroupChanged sets this combo to "All Contact Sub-Groups" whenever all
                     ' groups are chosen, and that skips this branch.
                     strSelect = strSelect & " AND ContactSubGroup_ID = " & CStr(drwContactSubGroup("ContactSubGroup_ID"))
                 End If
@@ -452,7 +452,7 @@ GoNext:
 
     End Sub
 
-    Private Sub PrintPreviewClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddTagButton.Click
+    Private Sub PreviewContactsReportClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddTagButton.Click
 
         ' Preview needs an installed printer, because PrintDocument takes its page settings from
         ' one.
@@ -461,7 +461,7 @@ GoNext:
             MsgBox("You need to install at least one printer before you can Print.")
             Exit Sub
 
-        ElseIf Not LoadContacts() Then
+        ElseIf Not LoadContactsReportData() Then
 
             MsgBox("No Contacts exist that match your criteria." & vbNewLine & _
             "Create at least one Contact before running this report.")
@@ -484,9 +484,9 @@ GoNext:
     End Sub
 
     ''' <summary>
-    ''' Loads ContactsTable with LoadContacts for the chosen group and columns, and prints it.
+    ''' Loads ContactsTable with LoadContactsReportData for the chosen group and columns, and prints it.
     ''' </summary>
-    Private Sub PrintClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveTagButton.Click
+    Private Sub PrintContactsReportClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveTagButton.Click
 
         ReportPrintDialog.AllowPrintToFile = False
         ReportPrintDialog.AllowSelection = True
@@ -506,7 +506,7 @@ GoNext:
             ' Mono's preview leaves its own print controller on the document: the printer's goes back.
             ReportPrintDocument.PrintController = New Printing.StandardPrintController
 
-            LoadContacts()
+            LoadContactsReportData()
             ReportPrintDocument.Print()
         Catch OE As Exception
             MsgBox(OE.Message)
@@ -518,7 +518,7 @@ GoNext:
 
 #Region " Group/Sub-Group, Transactions "
 
-    Private Sub ContactGroupChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportSelectCombo.SelectedIndexChanged
+    Private Sub OnReportContactGroupChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportSelectCombo.SelectedIndexChanged
 
         Dim drwContactGroup As DataRow
         Dim drwInfo(0) As DataRow

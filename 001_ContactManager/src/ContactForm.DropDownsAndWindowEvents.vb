@@ -421,7 +421,7 @@ Partial Public Class ContactForm
 		End If
 	End Sub
 
-	Private Sub OnUnusedEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Resize
+	Private Sub OnFormResize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Resize
 	End Sub
 
 	''' <summary>
@@ -447,7 +447,7 @@ Partial Public Class ContactForm
 	End Sub
 
 	'button backcolor
-	Private Sub OnControlEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnButtonMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 		' The control's Tag supplies the status-line hint. A missing Tag gives an empty string.
 		Dim CONTROL_Sender As Control
 		CONTROL_Sender = CType(sender, Control)
@@ -457,7 +457,7 @@ Partial Public Class ContactForm
 		CONTROL_Sender = Nothing
 	End Sub
 
-	Private Sub OnControlLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnButtonMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
 		Dim CONTROL_Sender As Control
 		CONTROL_Sender = CType(sender, Control)
 		' Text is read late-bound, which needs Option Strict Off. The leave colour depends on the

@@ -5,7 +5,7 @@ Partial Public Class ContactForm
 
 
 
-    Private Sub OnSaveClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton57.Click
+    Private Sub OnSaveEmailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton57.Click
 
         If SharedState.AccessLevel = 1 Then
 
@@ -15,7 +15,7 @@ Partial Public Class ContactForm
             Else
                 ' With AccessLevel 1 but IsHidden False nothing is saved; the fields are only
                 ' locked and cleared.
-                DisableEditing()
+                DisableEmailFields()
                 ClearEmailFields()
             End If
 
@@ -23,7 +23,7 @@ Partial Public Class ContactForm
             'We are making a change in Email Address Info.
             If SharedState.IsHidden = True Then
                 SaveEmailAddress()
-                EnableEditing()
+                EnableEmailFields()
                 StatusLine.Text = "Changes to Email Address Saved"
             End If
         End If
@@ -98,9 +98,9 @@ Partial Public Class ContactForm
         ' An empty grid gets no current cell: .NET ignores it, Mono's DataGrid throws.
         If SharedState.RetryCount > 0 Then DbGrdEmailAddresses.CurrentCell = New DataGridCell(0, 0)
     End Sub
-    Private Sub OnCancelClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton56.Click
+    Private Sub OnCancelEmailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton56.Click
 
-        DisableEditing()
+        DisableEmailFields()
 
         ' After clearing, the address shown comes from LastRepairTicks when it is positive, else
         ' from TargetSize.
@@ -145,7 +145,7 @@ Partial Public Class ContactForm
         DbGrdEmailAddresses.Focus()
 
     End Sub
-    Private Sub OnRemoveClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton59.Click
+    Private Sub OnRemoveEmailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton59.Click
 
         Dim Resp As System.Windows.Forms.DialogResult
         Dim TheEmailAddress As String
@@ -162,9 +162,9 @@ Partial Public Class ContactForm
         End If
 
         'Set Email_Addresses, Email Description box to blank and clear
-        DisableEditing()
+        DisableEmailFields()
         ClearEmailFields()
-        EnableEditing()
+        EnableEmailFields()
 
 
         ' The delete runs before the reload, so the count and the default check below see the list
@@ -293,7 +293,7 @@ Partial Public Class ContactForm
 
 
     End Sub
-    Private Sub OnSetDefaultClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton58.Click
+    Private Sub OnSetDefaultEmailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton58.Click
 
         'First see if that is already the current one
         Dim Contact As DataRow
@@ -369,14 +369,14 @@ Partial Public Class ContactForm
 
 
     End Sub
-    Private Sub DisableEditing()
+    Private Sub DisableEmailFields()
 
 
         SearchTextBox2.Enabled = False
         ComboThird.Enabled = False
 
     End Sub
-    Private Sub EnableEditing()
+    Private Sub EnableEmailFields()
         SearchTextBox2.Enabled = True
         ComboThird.Enabled = True
 
@@ -518,14 +518,14 @@ Partial Public Class ContactForm
         Return EmailAddressData.Tables("EmailAddress").Rows.Count
 
     End Function
-    Private Function LoadContactDetails(ByVal lngContact_ID As Long) As Boolean
+    Private Function LoadInternetDetails(ByVal lngContact_ID As Long) As Boolean
 
-        DisableFields()
-        ClearFields()
+        DisableInternetFields()
+        ClearInternetFields()
 
 
         ' With no contact the function returns False, leaving the fields cleared and disabled.
-        ' EnableFields is only reached for a real contact.
+        ' EnableInternetFields is only reached for a real contact.
         If lngContact_ID = 0 Then
             Exit Function
         End If
@@ -623,8 +623,8 @@ Partial Public Class ContactForm
         End If
 
         '
-        LoadContactDetails = True '
-        Call EnableFields()
+        LoadInternetDetails = True '
+        Call EnableInternetFields()
 
     End Function
 

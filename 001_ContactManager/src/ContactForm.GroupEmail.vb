@@ -116,7 +116,7 @@ Partial Public Class ContactForm
     ''' EmailAddress is the primary key, so Rows.Find looks up by address. The column order sets the
     ''' parameter order for row adds and the grid column index used for deletes.
     ''' </summary>
-    Public Function CreateFindRecipientsTable(ByVal tblName As String) As DataTable
+    Public Function CreateBccRecipientsTable(ByVal tblName As String) As DataTable
 
         Dim tblMultiEmailRecipients As New Data.DataTable(tblName)
 
@@ -135,7 +135,7 @@ Partial Public Class ContactForm
 
     End Function
 
-    Public Function CreateRecipientsTable(ByVal tblName As String) As DataTable
+    Public Function CreateCcRecipientsTable(ByVal tblName As String) As DataTable
 
         Dim tblMultiEmailRecipients As New Data.DataTable(tblName)
 
@@ -496,7 +496,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub ContactSearchKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles FindRecipientsGrid.KeyPress
+    Private Sub FindRecipientsGridKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles FindRecipientsGrid.KeyPress
         If e.KeyChar.ToString() = vbCr Then
             e.Handled = True
         ElseIf e.KeyChar = Chr(System.Windows.Forms.Keys.Escape) Then

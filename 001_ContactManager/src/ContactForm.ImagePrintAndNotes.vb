@@ -10,7 +10,7 @@ Imports System.Data.OleDb, System.Data.OleDb.OleDbDataReader, System.Data.OleDb.
 Partial Public Class ContactForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub PrintButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton3.Click
+    Private Sub PrintContactImageClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton3.Click
 
         ' Stops before any dialog opens when no printer is installed.
         If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
@@ -37,7 +37,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub PrintContactPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles NotesPrintDocument.PrintPage
+    Private Sub PrintContactImagePage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles NotesPrintDocument.PrintPage
 
         Dim font10Bold As Font = New Font("Verdana", 10, FontStyle.Bold)
         Dim font10 As Font = New Font("Verdana", 10, GraphicsUnit.Point)
@@ -67,7 +67,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub OnPlaceholderClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton3.Click
+    Private Sub OnImagePrintOptionsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton3.Click
     End Sub
 
     Private Sub ShowPictureForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFifth.Click
@@ -76,15 +76,15 @@ Partial Public Class ContactForm
         SharedWindowRegistry.ImageZoomWindow.Show()
     End Sub
 
-    Private Sub ForwardFirstHandler(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemFirst.Click
+    Private Sub OnPasteImageMenuClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemFirst.Click
         PasteClipboardImageClick(sender, New System.EventArgs)
     End Sub
 
-    Private Sub ForwardSecondHandler(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemFourth.Click
+    Private Sub OnCopyImageMenuClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemFourth.Click
         CopyImageClick(sender, New System.EventArgs)
     End Sub
 
-    Private Sub UpdateClipboardButtons(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContextMenuMain.Popup
+    Private Sub OnImageContextMenuPopup(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContextMenuMain.Popup
 
         Dim objData As IDataObject
         objData = Clipboard.GetDataObject
@@ -277,7 +277,7 @@ Partial Public Class ContactForm
                 MsgBox(ex.ToString)
             End Try
 
-            ' CompletedFiles tracks the number of notes; CancelEdit2 uses it to decide whether
+            ' CompletedFiles tracks the number of notes; CancelNoteEdit uses it to decide whether
             ' Print and Delete come back.
             SharedState.CompletedFiles += 1
             Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.ChargeAdapter, SharedState.ChargeCommandBuilder, SharedState.ChargeDataSet, "ContactNotes", "", Nothing, "ContactNote_ID", True)
@@ -332,7 +332,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub CancelEdit2(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandButton65.Click
+    Private Sub CancelNoteEdit(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandButton65.Click
 
         If SharedState.CompletedFiles > 0 Then
             BtnNotesPrint.Visible = True
@@ -487,7 +487,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub GridMouseDown3(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DbGrdContactNotes.MouseDown
+    Private Sub ContactNotesGridMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DbGrdContactNotes.MouseDown
 
         Dim Clickinfo As System.Windows.Forms.DataGrid.HitTestInfo
         Dim ClickPoint As System.Drawing.Point
@@ -573,7 +573,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub GridKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtContactNotesSearchFor.KeyPress
+    Private Sub ContactNotesSearchTextKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtContactNotesSearchFor.KeyPress
 
         If e.KeyChar = Chr(Keys.Enter) Then
             ' Signal event was handled
@@ -593,7 +593,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub SearchBoxKeyPress2(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DbGrdContactNotes.KeyPress
+    Private Sub ContactNotesGridKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DbGrdContactNotes.KeyPress
 
         If e.KeyChar = Chr(Keys.Enter) Then
             ' Signal event was handled

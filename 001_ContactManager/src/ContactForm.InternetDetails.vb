@@ -2,10 +2,10 @@ Partial Public Class ContactForm
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Writes only the fields whose Tag was set True by OnFieldChanged2, one detail table at a
+    ''' Writes only the fields whose Tag was set True by OnInternetFieldChanged, one detail table at a
     ''' time, then links the new or existing keys to the contact row.
     ''' </summary>
-    Private Sub SaveContactDetails()
+    Private Sub SaveInternetDetails()
         ' Validate If Any Change Made In Current Record.
 
         If Me.StartDateMask.Tag = False And _
@@ -27,7 +27,7 @@ Partial Public Class ContactForm
         Dim myWebAddressRow As DataRow
         Dim myIPAddressRow As DataRow
 
-        ' DisplayOrder 2 is the edit mode entered by the first change in OnFieldChanged2; in any
+        ' DisplayOrder 2 is the edit mode entered by the first change in OnInternetFieldChanged; in any
         ' other mode no table is written.
         If SharedState.DisplayOrder = 2 Then
             If Me.StartDateMask.Tag Or Me.HeaderTextBox.Tag Then
@@ -351,7 +351,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub OnFieldChanged2(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles txtInternetWebAddress1.TextChanged, MarginTextBox.TextChanged, HeaderTextBox.TextChanged, StartDateMask.Change, EndDateMask.Change, FilterTextBox4.TextChanged, ComboSecond.TextChanged, TextFirst.TextChanged
+    Private Sub OnInternetFieldChanged(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles txtInternetWebAddress1.TextChanged, MarginTextBox.TextChanged, HeaderTextBox.TextChanged, StartDateMask.Change, EndDateMask.Change, FilterTextBox4.TextChanged, ComboSecond.TextChanged, TextFirst.TextChanged
         ' Avoid When The Form Is In Construction Period.
         If Sender.Enabled = False Then
             Return
@@ -425,15 +425,15 @@ Partial Public Class ContactForm
         Me.StatusLine.Text = "Web-Site Loaded"
     End Sub
 
-    Private Sub ShowUnderDevelopmentMessage1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInternetIPAddressPing.Click
+    Private Sub OnPingIpAddressClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInternetIPAddressPing.Click
         MsgBox("This feature still under Development.")
     End Sub
 
-    Private Sub ShowUnderDevelopmentMessage2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IPAddressCopy.Click
+    Private Sub OnCopyIpAddressClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IPAddressCopy.Click
         MsgBox("This feature still under Development.")
     End Sub
 
-    Private Sub ShowUnderDevelopmentMessage3(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IPAddressMap.Click
+    Private Sub OnMapIpAddressClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IPAddressMap.Click
         MsgBox("This feature still under Development.")
     End Sub
 
@@ -441,13 +441,13 @@ Partial Public Class ContactForm
     ''' Saves only when in edit mode with a change pending; in every case the buttons are hidden and
     ''' both flags reset, so a click with nothing changed just leaves edit mode.
     ''' </summary>
-    Private Sub OnApplyClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClearButton2.Click
+    Private Sub OnSaveInternetClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClearButton2.Click
         ' Only Operate if there is changed data & in Edit Mode.
         If SharedState.DisplayOrder = 2 And SharedState.IsPinned Then
             ' User is clicking Save After Edit or New data.
-            SaveContactDetails()
+            SaveInternetDetails()
             ' Reset Current Mode.
-            Call EnableFields()
+            Call EnableInternetFields()
             Me.StatusLine.Text = "Changes to Misc. Internet Saved"
         End If
 
@@ -467,14 +467,14 @@ Partial Public Class ContactForm
         Me.ActiveControl = Me.HeaderGroup
     End Sub
 
-    Private Sub OnCancelClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectAllButton.Click
+    Private Sub OnCancelInternetClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectAllButton.Click
 
         ' Resrore Back into Original Value.
-        Call DisableFields()
-        Call ClearFields()
+        Call DisableInternetFields()
+        Call ClearInternetFields()
         ' The fields are reloaded from the stored record of the current contact, dropping every
         ' unsaved edit.
-        Call LoadContactDetails(SharedState.StopTicks)
+        Call LoadInternetDetails(SharedState.StopTicks)
 
         ' Set Header Back To Normal Status.
         Me.StatusLine.Text = "Aborted changes to Misc. Internet"
@@ -493,10 +493,10 @@ Partial Public Class ContactForm
     End Sub
 
     ''' <summary>
-    ''' The disabled state is what OnFieldChanged2 checks to tell changes made in code from user
+    ''' The disabled state is what OnInternetFieldChanged checks to tell changes made in code from user
     ''' edits.
     ''' </summary>
-    Private Sub DisableFields()
+    Private Sub DisableInternetFields()
         ' Disable All Controls.
         Me.StartDateMask.Enabled = False
         Me.HeaderTextBox.Enabled = False
@@ -508,7 +508,7 @@ Partial Public Class ContactForm
         Me.ComboSecond.Enabled = False
     End Sub
 
-    Private Sub EnableFields()
+    Private Sub EnableInternetFields()
         ' Enable All Controls.
         Me.StartDateMask.Enabled = True
         Me.HeaderTextBox.Enabled = True
@@ -520,7 +520,7 @@ Partial Public Class ContactForm
         Me.ComboSecond.Enabled = True
     End Sub
 
-    Private Sub ClearFields()
+    Private Sub ClearInternetFields()
         ' Clear All Information from Fields.
         Me.StartDateMask.CtlText = "_________"
         Me.HeaderTextBox.Text = ""

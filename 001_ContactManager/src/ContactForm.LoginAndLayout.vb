@@ -101,8 +101,8 @@ Partial Public Class ContactForm
         For Each child In ctl.Controls
             If TypeOf child Is Button Then
 
-                AddHandler child.MouseEnter, AddressOf OnControlEnter
-                AddHandler child.MouseLeave, AddressOf OnControlLeave
+                AddHandler child.MouseEnter, AddressOf OnButtonMouseEnter
+                AddHandler child.MouseLeave, AddressOf OnButtonMouseLeave
             End If
         Next child
     End Sub

@@ -22,7 +22,7 @@ Partial Public Class ContactForm
         ActiveControl = txtContactNote
     End Sub
 
-    Private Sub OpenNewContactDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMainMenuHelpAbout.Click
+    Private Sub ShowAboutDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMainMenuHelpAbout.Click
         Dim oForm As New AboutForm
 
         ' The About form is kept in AboutWindow while it is open. ShowDialog blocks until the user
@@ -33,7 +33,7 @@ Partial Public Class ContactForm
         oForm.Dispose()
     End Sub
 
-    Private Sub DisableEditing(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMainHelpAboutUpdateProduct.Click
+    Private Sub OnCheckForUpdatesClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMainHelpAboutUpdateProduct.Click
         UpdateChecker.CheckForUpdates(False)
     End Sub
 
@@ -164,12 +164,12 @@ Partial Public Class ContactForm
         ActiveControl = CheckOptionFourth
     End Sub
 
-    Private Sub HandleTabChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FindMenuItem.Click
-        OnPrintClick(sender, e)
+    Private Sub OnPrintContactSummaryMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FindMenuItem.Click
+        OnPrintSummaryClick(sender, e)
     End Sub
 
-    Private Sub HandleSubTabChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReplaceMenuItem.Click
-        PrintButtonClick(sender, e)
+    Private Sub OnPrintContactImageMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReplaceMenuItem.Click
+        PrintContactImageClick(sender, e)
     End Sub
 
     Private Sub CheckPrintersAndShowPrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteMenuItem.Click
@@ -482,7 +482,7 @@ Partial Public Class ContactForm
         End If
     End Sub
 
-    Private Sub GridKeyPress2(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SearchTextBox4.KeyPress
+    Private Sub NoteSearchTextKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SearchTextBox4.KeyPress
 
         ' Enter is marked handled so the text box does not act on it; it only selects the current
         ' row.
@@ -495,7 +495,7 @@ Partial Public Class ContactForm
         End If
     End Sub
 
-    Private Sub SearchBoxKeyPress3(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NotesGrid2.KeyPress
+    Private Sub NoteSearchGridKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NotesGrid2.KeyPress
 
         If e.KeyChar = vbCr Then
             e.Handled = True

@@ -77,7 +77,7 @@ Partial Public Class ContactForm
         End With
 
         ComboBox9.Text = _contactRecord.Reference
-        ' Setting ComboBox9.Text can select a matching item and raise ContactGroupChanged2, which
+        ' Setting ComboBox9.Text can select a matching item and raise OnPreferencesContactGroupChanged, which
         ' blanks ComboBox10. The sub-group must therefore be set after the group.
         cboOptionsPreferencesContactSubGroup.Text = _contactRecord.Category
         cboOptionsPreferencesCountry.Text = _contactRecord.Location
@@ -136,7 +136,7 @@ Partial Public Class ContactForm
         SharedState.IsDebugMode = True
     End Sub
 
-    Private Sub ContactGroupChanged2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.SelectedIndexChanged
+    Private Sub OnPreferencesContactGroupChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.SelectedIndexChanged
         Dim lContactGroup_ID As Long
         Dim RowArray(0) As DataRow
         Dim rowContactGroup As DataRow
@@ -168,7 +168,7 @@ Partial Public Class ContactForm
 #End Region
 
 #Region "SMTP Test"
-    Private Sub UpdatePreviewVisibility(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextFourth.TextChanged
+    Private Sub OnSmtpServerTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextFourth.TextChanged
         ' Both text handlers apply the same rule: the send button shows only when the server and
         ' the address are both filled.
         If Len(TextFourth.Text) > 0 And Len(TextThird.Text) > 0 Then
@@ -178,7 +178,7 @@ Partial Public Class ContactForm
         End If
     End Sub
 
-    Private Sub UpdatePreviewVisibilityReversed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextThird.TextChanged
+    Private Sub OnSmtpEmailAddressTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextThird.TextChanged
         If Len(TextThird.Text) > 0 And Len(TextFourth.Text) > 0 Then
             ButtonSixth.Visible = True
         Else
@@ -699,7 +699,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub ChooseBackupFolderLocation(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonThirteenth.Click
+    Private Sub ChooseRestoreFolder(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonThirteenth.Click
         FolderDialog.ShowDialog()
         If FolderDialog.SelectedPath.Length > 0 Then
             TextSixth.Text = FolderDialog.SelectedPath

@@ -23,7 +23,7 @@ Partial Public Class ContactForm
 
 #Region " Phone Number Tab Event Procedures     (PNumber) "
 
-    Private Sub GridMouseDown2(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ContactPhoneNumbersGrid.MouseDown
+    Private Sub PhoneNumbersGridMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ContactPhoneNumbersGrid.MouseDown
 
         Dim myHitTestInfo As DataGrid.HitTestInfo
         Dim pt As New Point(e.X, e.Y)
@@ -64,7 +64,7 @@ Partial Public Class ContactForm
         End If
 
         ' Column 0 is the hidden PhoneNumber_ID column, so it must stay first in
-        ' BuildGridTableStyle.
+        ' BuildPhoneNumbersGridStyle.
         SharedState.ElapsedSeconds = ContactPhoneNumbersGrid(ContactPhoneNumbersGrid.CurrentRowIndex, 0)
         LoadPhoneNumber(SharedState.ElapsedSeconds)
 
@@ -100,8 +100,8 @@ Partial Public Class ContactForm
                 SharedState.ElapsedMinutes = SharedState.ElapsedSeconds
             End If
             SharedState.CompressionLevel = 1
-            DisableEditControls()
-            ClearEditControls()
+            DisablePhoneNumberInputs()
+            ClearPhoneNumberInputs()
             SharedState.ElapsedSeconds = 0
             ' Starts the number with the label in brackets, for example "(Home) ".
             If Len(_contactRecord.Label) > 0 Then
@@ -141,7 +141,7 @@ Partial Public Class ContactForm
             DeleteButton.Visible = False
             SaveButton2.Visible = False
             ButtonEighth.Visible = False
-            EnableEditControls()
+            EnablePhoneNumberInputs()
             StatusLine.Text = "Add new Phone Number"
             Me.ActiveControl = TextSecond
         ElseIf SharedState.CompressionLevel = 1 Or SharedState.CompressionLevel = 2 Then
@@ -158,13 +158,13 @@ Partial Public Class ContactForm
                 SavePhoneNumber()
                 StatusLine.Text = "New Phone Number Saved"
             Else
-                DisableEditControls()
-                ClearEditControls()
+                DisablePhoneNumberInputs()
+                ClearPhoneNumberInputs()
             End If
         ElseIf SharedState.CompressionLevel = 2 Then
             If SharedState.UseFileLock = True Then
                 SavePhoneNumber()
-                EnableEditControls()
+                EnablePhoneNumberInputs()
                 StatusLine.Text = "Changes to Phone Number Saved"
             End If
         End If
@@ -201,8 +201,8 @@ Partial Public Class ContactForm
 
     Private Sub CancelPhoneNumberEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
 
-        DisableEditControls()
-        ClearEditControls()
+        DisablePhoneNumberInputs()
+        ClearPhoneNumberInputs()
 
         ' Goes back to the number shown before the add or edit began. It falls back to the current
         ' one when there was none.
@@ -254,9 +254,9 @@ Partial Public Class ContactForm
             Exit Sub
         End If
 
-        DisableEditControls()
-        ClearEditControls()
-        EnableEditControls()
+        DisablePhoneNumberInputs()
+        ClearPhoneNumberInputs()
+        EnablePhoneNumberInputs()
         DeletePhoneNumber(SharedState.ElapsedSeconds)
         SharedState.ProgressMax = LoadContactPhoneNumbers(SharedState.StopTicks)
         ' The set-default button needs at least two numbers. Remove and assign need at least one.
@@ -408,7 +408,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub DisableEditControls()
+    Private Sub DisablePhoneNumberInputs()
 
         TextSecond.Enabled = False
         PathInput.Enabled = False
@@ -420,7 +420,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub EnableEditControls()
+    Private Sub EnablePhoneNumberInputs()
 
         TextSecond.Enabled = True
         PathInput.Enabled = True
@@ -432,7 +432,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub ClearEditControls()
+    Private Sub ClearPhoneNumberInputs()
 
         TextSecond.Text = ""
         PathInput.Text = ""
@@ -451,7 +451,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub BuildGridTableStyle()
+    Private Sub BuildPhoneNumbersGridStyle()
 
         Dim tsEmails As New DataGridTableStyle
         ' This must match the table name used in Fill and DataSource, or the style is not applied.

@@ -5,14 +5,14 @@ Partial Public Class ContactForm
 
     Private Function LoadContactProfile(ByVal lngContactProfile_ID As Long) As Boolean
         ' Fields stay disabled while being filled and are re-enabled on every return path.
-        DisableContactControls()
+        DisableProfileInputs()
         ' Clearing first means a lookup that misses leaves its box blank rather than showing the
         ' previous contact's value.
-        ClearContactControls()
+        ClearProfileInputs()
 
         ' An ID of 0 means there is no profile, so nothing is looked up.
         If lngContactProfile_ID = 0 Then
-            EnableContactControls()
+            EnableProfileInputs()
             Return False
         End If
 
@@ -89,7 +89,7 @@ Partial Public Class ContactForm
         Else
             LoadContactProfile = False
         End If
-        EnableContactControls()
+        EnableProfileInputs()
     End Function
 
 #End Region

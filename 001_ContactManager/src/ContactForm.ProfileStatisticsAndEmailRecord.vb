@@ -28,7 +28,7 @@ Partial Public Class ContactForm
             MsgBox("Update Failed:" & vbNewLine & excpt.Message)
         End Try
     End Sub
-    Private Sub MarkControlChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.TextChanged, PathTextBox.TextChanged, txtProfileHeight.TextChanged, txtProfileWeight.TextChanged, cboProfileEyeColor.TextChanged, cboProfileHairColor.TextChanged, cboProfileEducation.TextChanged, cboProfileMajorInterest.TextChanged, cboProfileFavoriteFood.TextChanged, cboProfileGender.TextChanged, txtProfilePseudonym.TextChanged, mskProfileDOBInception.Change, cboProfileProfession.TextChanged, CopiesNumeric.TextChanged, CopiesNumeric.ValueChanged, PaperSizeCombo.TextChanged, ScaleCombo.TextChanged
+    Private Sub OnProfileFieldChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.TextChanged, PathTextBox.TextChanged, txtProfileHeight.TextChanged, txtProfileWeight.TextChanged, cboProfileEyeColor.TextChanged, cboProfileHairColor.TextChanged, cboProfileEducation.TextChanged, cboProfileMajorInterest.TextChanged, cboProfileFavoriteFood.TextChanged, cboProfileGender.TextChanged, txtProfilePseudonym.TextChanged, mskProfileDOBInception.Change, cboProfileProfession.TextChanged, CopiesNumeric.TextChanged, CopiesNumeric.ValueChanged, PaperSizeCombo.TextChanged, ScaleCombo.TextChanged
         ' Programmatic fills happen while controls are disabled; only user typing in an enabled
         ' control starts editing.
         If Not sender.Enabled Then Exit Sub
@@ -61,7 +61,7 @@ Partial Public Class ContactForm
         sender.ForeColor = AppSettings.DefaultTextColor
         sender.BackColor = AppSettings.DefaultBackgroundColor
     End Sub
-    Private Sub CompleteEditing(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandButton47.Click
+    Private Sub SaveProfileClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandButton47.Click
         ' A save happens only in edit mode and only after a change; otherwise Apply just leaves
         ' edit mode.
         If SharedState.Precision = 2 Then
@@ -77,11 +77,11 @@ Partial Public Class ContactForm
         Me.ActiveControl = StatusLine
     End Sub
 
-    Private Sub CancelEditing(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandButton46.Click
+    Private Sub CancelProfileEditClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandButton46.Click
         ' Controls are disabled before they are cleared and reloaded, so the TextChanged events
         ' this raises do not put the form back into edit mode.
-        DisableContactControls()
-        ClearContactControls()
+        DisableProfileInputs()
+        ClearProfileInputs()
         ' The stored record is reloaded so any unsaved edits are discarded.
         LoadContactProfile(SharedState.ColumnCount)
         If SharedState.Precision = 2 Then
@@ -90,7 +90,7 @@ Partial Public Class ContactForm
         SharedState.Precision = 0
         SharedState.IsLoggingEnabled = False
 
-        ' The button label goes back to "Save"; MarkControlChanged sets it to "Apply" again on the
+        ' The button label goes back to "Save"; OnProfileFieldChanged sets it to "Apply" again on the
         ' next edit.
         CommandButton47.Text = "Save"
 
@@ -119,7 +119,7 @@ Partial Public Class ContactForm
             PathTextBox.Text = Trim(varLastContactID.ToString)
         End If
     End Sub
-    Private Sub DisableContactControls()
+    Private Sub DisableProfileInputs()
         ' Disable Web Contact Statistic Controls
         txtProfilePseudonym.Enabled = False
         PathTextBox.Enabled = False
@@ -139,7 +139,7 @@ Partial Public Class ContactForm
         ScaleCombo.Enabled = False
     End Sub
 
-    Private Sub EnableContactControls()
+    Private Sub EnableProfileInputs()
         ' Enable Web Contact Statistic Controls
         txtProfilePseudonym.Enabled = True
         PathTextBox.Enabled = True
@@ -159,7 +159,7 @@ Partial Public Class ContactForm
         ScaleCombo.Enabled = True
     End Sub
 
-    Private Sub ClearContactControls()
+    Private Sub ClearProfileInputs()
         ' Initialise Web Contact Statistic Controls
         txtProfilePseudonym.Text = ""
         PathTextBox.Text = ""
@@ -311,7 +311,7 @@ Partial Public Class ContactForm
 
         ' Editing is disabled while the fields are cleared and filled, so BeginEmailEditing
         ' ignores these changes.
-        DisableEditing()
+        DisableEmailFields()
         ClearEmailFields()
         ' An ID of 0 returns False with the fields empty and editing left disabled.
         If lngEmailAddress_ID = 0 Then
@@ -330,7 +330,7 @@ Partial Public Class ContactForm
             ' Prefixing "" turns a null description into an empty string.
             ComboThird.Text = "" & SharedState.QueueRow.Item("EmailAddressDesc")
         End If
-        EnableEditing()
+        EnableEmailFields()
         Return booSuccess
     End Function
     Private Sub SaveEmailAddress()
@@ -523,7 +523,7 @@ SkipAddingInfoID:
                 SharedState.LastRepairTicks = SharedState.LastRestoreTicks
             End If
             SharedState.AccessLevel = 1
-            DisableEditing()
+            DisableEmailFields()
             ClearEmailFields()
             ' While adding, no grid row counts as selected.
             SharedState.LastRestoreTicks = 0
@@ -533,7 +533,7 @@ SkipAddingInfoID:
             CommandButton58.Visible = False
             CommandButton59.Visible = False
             CommandButton55.Visible = False
-            EnableEditing()
+            EnableEmailFields()
             StatusLine.Text = "Add new Email Address"
             Me.ActiveControl = SearchTextBox2  ' Email Address
         ElseIf SharedState.AccessLevel = 1 Or SharedState.AccessLevel = 2 Then

@@ -27,7 +27,7 @@ Partial Public Class ContactForm
 
         End If
     End Sub
-    Private Sub SetDefaultTextColors(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FromPageTextBox.Enter, ToPageTextBox.Enter, CopiesTextBox.Enter
+    Private Sub HighlightUserFieldOnEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FromPageTextBox.Enter, ToPageTextBox.Enter, CopiesTextBox.Enter
 
         ' set the screen control colours
         sender.ForeColor = System.Drawing.Color.DarkBlue
@@ -35,7 +35,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub ApplyStoredTextColors(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FromPageTextBox.Leave, ToPageTextBox.Leave, CopiesTextBox.Leave
+    Private Sub RestoreUserFieldColorsOnLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FromPageTextBox.Leave, ToPageTextBox.Leave, CopiesTextBox.Leave
 
 
         ' set the screen control colours
@@ -149,12 +149,12 @@ Partial Public Class ContactForm
         SharedState.ShowAdvancedOptions = True
 
     End Sub
-    Private Sub SetDefaultInputColors(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.Enter, cboOptionsPreferencesContactSubGroup.Enter, cboOptionsPreferencesCountry.Enter, cboOptionsPreferencesProvinceState.Enter, cboOptionsPreferencesCityTown.Enter, mskOptionsPreferencesCTEnd.Enter, MaskedDateBox.Enter, FirstRecipientCombo.Enter, SecondRecipientCombo.Enter, ThirdRecipientCombo.Enter, FourthRecipientCombo.Enter, SecondMaskedDateBox.Enter
+    Private Sub HighlightPreferenceFieldOnEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.Enter, cboOptionsPreferencesContactSubGroup.Enter, cboOptionsPreferencesCountry.Enter, cboOptionsPreferencesProvinceState.Enter, cboOptionsPreferencesCityTown.Enter, mskOptionsPreferencesCTEnd.Enter, MaskedDateBox.Enter, FirstRecipientCombo.Enter, SecondRecipientCombo.Enter, ThirdRecipientCombo.Enter, FourthRecipientCombo.Enter, SecondMaskedDateBox.Enter
         ' set the screen control colours
         sender.ForeColor = System.Drawing.Color.DarkBlue
         sender.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub ApplyStoredInputColors(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.Leave, cboOptionsPreferencesContactSubGroup.Leave, cboOptionsPreferencesCountry.Leave, cboOptionsPreferencesProvinceState.Leave, cboOptionsPreferencesCityTown.Leave, mskOptionsPreferencesCTEnd.Leave, MaskedDateBox.Leave, FirstRecipientCombo.Leave, SecondRecipientCombo.Leave, ThirdRecipientCombo.Leave, FourthRecipientCombo.Leave, SecondMaskedDateBox.Leave
+    Private Sub RestorePreferenceFieldColorsOnLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.Leave, cboOptionsPreferencesContactSubGroup.Leave, cboOptionsPreferencesCountry.Leave, cboOptionsPreferencesProvinceState.Leave, cboOptionsPreferencesCityTown.Leave, mskOptionsPreferencesCTEnd.Leave, MaskedDateBox.Leave, FirstRecipientCombo.Leave, SecondRecipientCombo.Leave, ThirdRecipientCombo.Leave, FourthRecipientCombo.Leave, SecondMaskedDateBox.Leave
 
 
         ' set the screen control colours

@@ -55,7 +55,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub GridSearchKeyPress(ByVal sender As Object, _
+    Private Sub WebSearchTextKeyPress(ByVal sender As Object, _
                                    ByVal e As KeyPressEventArgs) Handles SearchTextBox3.KeyPress
         ' Enter opens the current row's address. Handled stops the key from reaching the control's
         ' default processing.
@@ -73,7 +73,7 @@ Partial Public Class ContactForm
         End If
     End Sub
 
-    Private Sub SearchTextKeyPress(ByVal sender As Object, _
+    Private Sub WebPagesGridKeyPress(ByVal sender As Object, _
                                    ByVal e As KeyPressEventArgs) Handles SearchWebPagesGrid.KeyPress
         If e.KeyChar = vbCr Then
             e.Handled = True

@@ -80,8 +80,8 @@ Public Class FindAndContactTests
             Application.DoEvents()
             Assert.Equal("No Contacts found", form.StatusLine.Text)
             ' Enter in the search box or the grid opens nothing either.
-            PressKey(form, "OnContactGridKeyPress", form.UrlInput, Keys.Return)
-            PressKey(form, "OnContactGridKeyPressRepeat", form.SearchContactsGrid, Keys.Return)
+            PressKey(form, "OnContactSearchTextKeyPress", form.UrlInput, Keys.Return)
+            PressKey(form, "OnSearchContactsGridKeyPress", form.SearchContactsGrid, Keys.Return)
             Assert.Equal("No Contacts found", form.StatusLine.Text)
 
             form.UrlInput.Text = "L"
@@ -116,7 +116,7 @@ Public Class FindAndContactTests
             form.SiteSelector.SelectedItem = "Contact Group"
             TypeText(form.UrlInput, "Work")
             Assert.Equal("2 Contacts found", form.StatusLine.Text)
-            PressKey(form, "OnContactGridKeyPress", form.UrlInput, Keys.Escape)
+            PressKey(form, "OnContactSearchTextKeyPress", form.UrlInput, Keys.Escape)
             Assert.Equal("4 Contacts found", form.StatusLine.Text)
             TypeText(form.UrlInput, "Nobody")
             Assert.Equal("No Contacts found", form.StatusLine.Text)
@@ -126,7 +126,7 @@ Public Class FindAndContactTests
 
             ' Enter opens the contact on its details page, even when the tree page was showing.
             form.ListTabs.SelectedTab = form.LogPage
-            PressKey(form, "OnContactGridKeyPress", form.UrlInput, Keys.Return)
+            PressKey(form, "OnContactSearchTextKeyPress", form.UrlInput, Keys.Return)
             Assert.Equal("Day", form.FolderInput.Text)
             Assert.Same(form.SitesPage, form.ListTabs.SelectedTab)
             Assert.Equal({"&0 Cy Day"}, MenuTexts(form.FileMenuOpenItem))
@@ -155,7 +155,7 @@ Public Class FindAndContactTests
             form.NameInput.Text = "Ze"
             Assert.Equal("1 Contact found", form.StatusLine.Text)
             form.ListTabs.SelectedTab = form.LogPage
-            PressKey(form, "SearchBoxKeyPress", form.SearchBusinessesGrid, Keys.Return)
+            PressKey(form, "OnSearchBusinessesGridKeyPress", form.SearchBusinessesGrid, Keys.Return)
             Assert.Equal("Zenith Labs", form.FilterTextBox.Text)
             Assert.Equal("Cy", form.DescriptionInput.Text)
             Assert.Same(form.SitesPage, form.ListTabs.SelectedTab)
@@ -163,8 +163,8 @@ Public Class FindAndContactTests
             form.MainTabs.SelectedTab = form.SitesTab
             ' Enter on a search that matches nothing opens no business.
             form.NameInput.Text = "zz"
-            PressKey(form, "OnBusinessGridKeyPress", form.NameInput, Keys.Return)
-            PressKey(form, "SearchBoxKeyPress", form.SearchBusinessesGrid, Keys.Return)
+            PressKey(form, "OnBusinessSearchTextKeyPress", form.NameInput, Keys.Return)
+            PressKey(form, "OnSearchBusinessesGridKeyPress", form.SearchBusinessesGrid, Keys.Return)
             Assert.Equal("Zenith Labs", form.FilterTextBox.Text)
             form.NameInput.Text = ""
             Assert.Equal("2 Businesses found", form.StatusLine.Text)
@@ -235,8 +235,8 @@ Public Class FindAndContactTests
             Assert.Equal("2 Notes found", form.StatusLine.Text)
             TypeText(form.SearchTextBox4, "Bob")
             Assert.Equal("No Notes found", form.StatusLine.Text)
-            PressKey(form, "GridKeyPress2", form.SearchTextBox4, Keys.Return)
-            PressKey(form, "SearchBoxKeyPress3", form.NotesGrid2, Keys.Return)
+            PressKey(form, "NoteSearchTextKeyPress", form.SearchTextBox4, Keys.Return)
+            PressKey(form, "NoteSearchGridKeyPress", form.NotesGrid2, Keys.Return)
             TypeText(form.SearchTextBox4, "acme")
             Assert.Equal("1 Note found", form.StatusLine.Text)
             TypeText(form.SearchTextBox4, "ann l")
@@ -254,7 +254,7 @@ Public Class FindAndContactTests
             For Each name As String In names
                 ShowContactSearch(form)
                 TypeText(form.UrlInput, name)
-                PressKey(form, "OnContactGridKeyPress", form.UrlInput, Keys.Return)
+                PressKey(form, "OnContactSearchTextKeyPress", form.UrlInput, Keys.Return)
             Next
             Assert.Equal({"&0 Dora Lane", "&1 Cy Day", "&2 Bob Ray", "&3 Ann Lee", "&4 Kim Seven", "&5 Jo Six", "&6 Ivy Five", "&7 Hal Four", "&8 Gus Three", "&9 Flo Two"}, MenuTexts(form.FileMenuOpenItem))
 
@@ -309,7 +309,7 @@ Public Class FindAndContactTests
             TypeText(form.FilterTextBox2, "zz")
             Assert.Equal("Cy Day", tree.SelectedNode.Text)
             TypeText(form.FilterTextBox2, "b")
-            PressKey(form, "OnTreeKeyPress", form.FilterTextBox2, Keys.Return)
+            PressKey(form, "OnTreeSearchTextKeyPress", form.FilterTextBox2, Keys.Return)
             Assert.Equal("Bob", form.DescriptionInput.Text)
             Assert.Same(form.SitesPage, form.ListTabs.SelectedTab)
 
