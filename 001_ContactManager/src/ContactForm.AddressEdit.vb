@@ -44,13 +44,13 @@ Partial Public Class ContactForm
         ' keeps those changes from starting edit mode. That is why every caller disables the
         ' inputs before clearing them.
         If Not sender.Enabled Then Exit Sub
-        ' Any change made while enabled sets IsReadOnly; SaveAddressChanges only calls SaveAddress
+        ' Any change made while enabled sets IsAddressChanged; SaveAddressChanges only calls SaveAddress
         ' when it is True.
-        SharedState.IsReadOnly = True
-        ' LockTimeout 0 is idle, 1 adding, 2 editing. A first change while idle switches to edit
+        SharedState.IsAddressChanged = True
+        ' AddressEditMode 0 is idle, 1 adding, 2 editing. A first change while idle switches to edit
         ' mode.
-        If SharedState.LockTimeout = 0 Then
-            SharedState.LockTimeout = 2
+        If SharedState.AddressEditMode = 0 Then
+            SharedState.AddressEditMode = 2
             SharedState.LastBackupTicks = SharedState.ElapsedHours
             ' change Save button to Apply button on form
             ClearFilterButton.Text = "Apply"
@@ -60,7 +60,7 @@ Partial Public Class ContactForm
             ExportButton3.Visible = False
             RefreshButton2.Visible = False
             StatusLine.Text = "Editing Address"
-        ElseIf SharedState.LockTimeout = 1 Then
+        ElseIf SharedState.AddressEditMode = 1 Then
             QuaternaryComboBox.Tag = True
             TertiaryComboBox.Tag = True
             SecondaryComboBox.Tag = True
@@ -149,9 +149,9 @@ Partial Public Class ContactForm
     End Sub
 
     Private Sub AddNewAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LaunchButton.Click
-        If SharedState.LockTimeout = 0 Then
+        If SharedState.AddressEditMode = 0 Then
             SharedState.LastBackupTicks = SharedState.ElapsedHours
-            SharedState.LockTimeout = 1
+            SharedState.AddressEditMode = 1
             ' Disabled before clearing, and enabled only after the prefills below, so none of
             ' these programmatic changes reach StartEditing.
             DisableAddressInputs()
@@ -182,34 +182,34 @@ Partial Public Class ContactForm
     Private Sub SaveAddressChanges(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearFilterButton.Click
 
         Me.Cursor = Cursors.WaitCursor
-        ' IsReadOnly is the change flag set in StartEditing. In add mode without a change the form
+        ' IsAddressChanged is the change flag set in StartEditing. In add mode without a change the form
         ' is only cleared; in edit mode without a change nothing is saved.
-        If SharedState.LockTimeout = 1 Then
-            If SharedState.IsReadOnly Then
+        If SharedState.AddressEditMode = 1 Then
+            If SharedState.IsAddressChanged Then
                 SaveAddress()
                 StatusLine.Text = "New Address was Added"
             Else
                 DisableAddressInputs()
                 ClearAddressInputs()
             End If
-        ElseIf SharedState.LockTimeout = 2 Then
-            If SharedState.IsReadOnly Then
+        ElseIf SharedState.AddressEditMode = 2 Then
+            If SharedState.IsAddressChanged Then
                 SaveAddress()
                 StatusLine.Text = "Changes to Address were Saved"
             End If
         End If
 
-        SharedState.IsReadOnly = False
-        SharedState.LockTimeout = 0
+        SharedState.IsAddressChanged = False
+        SharedState.AddressEditMode = 0
         ClearFilterButton.Visible = False
         ExportButton.Visible = False
         LaunchButton.Visible = True
         ' StopTicks is the contact's ID. The returned count drives the buttons: removing needs at
         ' least one address, changing the default at least two.
-        SharedState.TotalFiles = CInt(LoadContactAddresses(SharedState.StopTicks))
-        If SharedState.TotalFiles > 0 Then
+        SharedState.AddressCount = CInt(LoadContactAddresses(SharedState.StopTicks))
+        If SharedState.AddressCount > 0 Then
             RefreshButton2.Visible = True
-            If SharedState.TotalFiles > 1 Then ExportButton3.Visible = True
+            If SharedState.AddressCount > 1 Then ExportButton3.Visible = True
         End If
         Me.Cursor = Cursors.Arrow
         PhoneNumberGrid.Focus()
@@ -228,21 +228,21 @@ Partial Public Class ContactForm
         Else
             LoadAddress(SharedState.ElapsedHours)
         End If
-        If SharedState.LockTimeout = 1 Then
+        If SharedState.AddressEditMode = 1 Then
             StatusLine.Text = "Address Add was Cancelled"
-        ElseIf SharedState.LockTimeout = 2 Then
+        ElseIf SharedState.AddressEditMode = 2 Then
             StatusLine.Text = "Editing of Address was Cancelled"
         End If
         PhoneNumberGrid.Focus()
-        SharedState.LockTimeout = 0
-        SharedState.IsReadOnly = False
+        SharedState.AddressEditMode = 0
+        SharedState.IsAddressChanged = False
         ClearFilterButton.Text = "Save"
         ClearFilterButton.Visible = False
         ExportButton.Visible = False
         LaunchButton.Visible = True
-        If SharedState.TotalFiles > 0 Then
+        If SharedState.AddressCount > 0 Then
             RefreshButton2.Visible = True
-            If SharedState.TotalFiles > 1 Then ExportButton3.Visible = True
+            If SharedState.AddressCount > 1 Then ExportButton3.Visible = True
         End If
         Me.ActiveControl = StatusLine
     End Sub
@@ -263,11 +263,11 @@ Partial Public Class ContactForm
         ' Delete first and then reload, so the Addresses table checked below holds only the
         ' remaining addresses.
         DeleteAddress(SharedState.ElapsedHours)
-        SharedState.TotalFiles = CInt(LoadContactAddresses(SharedState.StopTicks))
+        SharedState.AddressCount = CInt(LoadContactAddresses(SharedState.StopTicks))
 
-        If SharedState.TotalFiles < 2 Then
+        If SharedState.AddressCount < 2 Then
             ExportButton3.Visible = False
-            If SharedState.TotalFiles = 0 Then
+            If SharedState.AddressCount = 0 Then
                 ExportButton3.Visible = False
                 RefreshButton2.Visible = False
             End If
@@ -327,7 +327,7 @@ Partial Public Class ContactForm
         StatusLine.Text = "Removed Address: " & strDesc
         PhoneNumberGrid.Focus()
         ' An empty grid gets no current cell: .NET ignores it, Mono's DataGrid throws.
-        If SharedState.TotalFiles > 0 Then PhoneNumberGrid.CurrentCell = New DataGridCell(0, 0)
+        If SharedState.AddressCount > 0 Then PhoneNumberGrid.CurrentCell = New DataGridCell(0, 0)
 
 
     End Sub

@@ -285,13 +285,13 @@ Partial Public Class ContactForm
         ' update Addresses table
         Dim ab As DataRow
         ' Only 1 (new) and 2 (edit) are handled.
-        If SharedState.LockTimeout = 1 Then
+        If SharedState.AddressEditMode = 1 Then
             ab = SharedState.JobDataSet.Tables("Addresses").NewRow
             ab("User_ID") = SharedState.BytesCopied
             ab("UserGroup_ID") = SharedState.BytesTotal
             ab("DateTimeStamp") = Now
             ab("Published") = True
-        ElseIf SharedState.LockTimeout = 2 Then
+        ElseIf SharedState.AddressEditMode = 2 Then
             ' Edits the row loaded by LoadAddress, whose ID was kept in ElapsedHours.
             ab = SharedState.JobDataSet.Tables("Addresses").Rows.Find(SharedState.ElapsedHours)
             ab.BeginEdit()
@@ -349,7 +349,7 @@ Partial Public Class ContactForm
         ' The address is always tied to the current contact, on edits as well as inserts.
         ab("Contact_ID") = SharedState.StopTicks
         ' ******* save the data ***************************************************'
-        If SharedState.LockTimeout = 1 Then ' new
+        If SharedState.AddressEditMode = 1 Then ' new
             SharedState.JobDataSet.Tables("Addresses").Rows.Add(ab)
             Try
                 AddHandler SharedState.JobAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
@@ -364,7 +364,7 @@ Partial Public Class ContactForm
             ' insert.
             Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.JobAdapter, SharedState.JobCommandBuilder, SharedState.JobDataSet, "Addresses", "", Nothing, "Address_ID", True)
 
-        ElseIf SharedState.LockTimeout = 2 Then ' edit
+        ElseIf SharedState.AddressEditMode = 2 Then ' edit
             ab.EndEdit()
             Try
 
@@ -374,7 +374,7 @@ Partial Public Class ContactForm
                 MsgBox("Update Failed:" & Chr(13) & Chr(10) & ex.Message)
             End Try
         End If
-        If SharedState.LockTimeout = 1 Then
+        If SharedState.AddressEditMode = 1 Then
             Dim br As DataRow
             ' Jan 13, 2005 parent contact table row with the new address id
             br = SharedState.ReportDataSet.Tables("Contacts").Rows.Find(SharedState.StopTicks)

@@ -22,11 +22,11 @@ Partial Public Class ContactForm
     ' Programmatic fills are done while the control is disabled, so this early exit keeps them
     ' from marking the form as changed or switching it into edit mode.
     If sender.Enabled = False Then Exit Sub
-    SharedState.IsCompressed = True
-    ' RetryDelay 0 is browse mode, so the first change switches to edit mode (2). Add mode (1) is
+    SharedState.IsContactChanged = True
+    ' ContactEditMode 0 is browse mode, so the first change switches to edit mode (2). Add mode (1) is
     ' set only by BeginAddContact.
-    If SharedState.RetryDelay = 0 Then
-      SharedState.RetryDelay = 2
+    If SharedState.ContactEditMode = 0 Then
+      SharedState.ContactEditMode = 2
       HelpButton.Text = "Apply"
       HelpButton.Visible = True
       CloseButton.Visible = True
@@ -35,7 +35,7 @@ Partial Public Class ContactForm
       btnCallTimerStartStop.Visible = False
       ApplyFilterButton.Visible = False
       StatusLine.Text = "Editing Contact"
-    ElseIf SharedState.RetryDelay = 1 Then
+    ElseIf SharedState.ContactEditMode = 1 Then
       ' In add mode, the group and subgroup are flagged as changed on any edit. Their values came
       ' from defaults rather than typing, so they would not otherwise be marked.
       LanguageBox.Tag = True
@@ -80,7 +80,7 @@ Partial Public Class ContactForm
     End If
 
     ' Clicking while an add or edit is already in progress does nothing.
-    If SharedState.RetryDelay = 0 Then
+    If SharedState.ContactEditMode = 0 Then
       If (SharedState.ProgressStep = 0) Then
         Helpers.OpenWindow(2)
       End If
@@ -90,9 +90,9 @@ Partial Public Class ContactForm
       ' Keeps the current contact id so CancelContactEdit can reload it if the add is cancelled. With no
       ' contact loaded, PauseTicks is left as it was.
       If SharedState.StopTicks > 0 Then SharedState.PauseTicks = SharedState.StopTicks
-      SharedState.RetryDelay = 1
-      SharedState.CompressionLevel = 1
-      SharedState.LockTimeout = 1
+      SharedState.ContactEditMode = 1
+      SharedState.PhoneNumberEditMode = 1
+      SharedState.AddressEditMode = 1
       ' Fields are disabled before being cleared and filled with defaults, so their change
       ' handlers exit early and the new contact starts unmarked. They are re-enabled only after
       ' the defaults are in place.
@@ -118,10 +118,10 @@ Partial Public Class ContactForm
       NotesTabControl.TabPages.Remove(TabPgPicture)
       NotesTabControl.TabPages.Remove(DetailsTabPage2)
       NotesTabControl.TabPages.Remove(SecondTabPage)
-      SharedState.ProgressMax = 0
-      SharedState.RetryCount = 0
-      SharedState.TotalFiles = 0
-      SharedState.CompletedFiles = 0
+      SharedState.PhoneNumberCount = 0
+      SharedState.EmailAddressCount = 0
+      SharedState.AddressCount = 0
+      SharedState.NoteCount = 0
       SharedState.StopTicks = 0
       SharedState.CopySize = 0
       SharedState.CopyPosition = 0
@@ -250,8 +250,8 @@ Partial Public Class ContactForm
   End Sub
   Private Sub SaveContact(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpButton.Click
     Me.Cursor = Cursors.WaitCursor
-    If SharedState.RetryDelay = 1 Then 'Add
-      If SharedState.IsCompressed = True Then
+    If SharedState.ContactEditMode = 1 Then 'Add
+      If SharedState.IsContactChanged = True Then
         ' Later steps use StopTicks as the contact id to link the address, phone number and e-mail
         ' row, so the contact is saved first.
         SaveContact()
@@ -262,28 +262,28 @@ Partial Public Class ContactForm
         DisableContactFields()
         ClearContactFields()
       End If
-      If SharedState.IsReadOnly = True Then
+      If SharedState.IsAddressChanged = True Then
         SaveAddress()
         EnableAddressInputs()
-        SharedState.TotalFiles = LoadContactAddresses(SharedState.StopTicks)
+        SharedState.AddressCount = LoadContactAddresses(SharedState.StopTicks)
         ' One record shows one button. A second button appears only when there are at least two
         ' records.
-        If SharedState.TotalFiles > 0 Then
+        If SharedState.AddressCount > 0 Then
           RefreshButton2.Visible = True
-          If SharedState.TotalFiles > 1 Then ExportButton3.Visible = True
+          If SharedState.AddressCount > 1 Then ExportButton3.Visible = True
         End If
       Else
         DisableAddressInputs()
         ClearAddressInputs()
         EnableAddressInputs()
       End If
-      If SharedState.UseFileLock = True Then
+      If SharedState.IsPhoneNumberChanged = True Then
         SavePhoneNumber()
         EnablePhoneNumberInputs()
-        SharedState.ProgressMax = LoadContactPhoneNumbers(SharedState.StopTicks)
-        If SharedState.ProgressMax > 0 Then
+        SharedState.PhoneNumberCount = LoadContactPhoneNumbers(SharedState.StopTicks)
+        If SharedState.PhoneNumberCount > 0 Then
           SaveButton2.Visible = True
-          If SharedState.ProgressMax > 1 Then DeleteButton.Visible = True
+          If SharedState.PhoneNumberCount > 1 Then DeleteButton.Visible = True
         End If
       Else
         DisablePhoneNumberInputs()
@@ -308,14 +308,14 @@ Partial Public Class ContactForm
         End If
       End If
       ' All add-mode flags go back to browse mode, so the next field change starts a fresh edit.
-      SharedState.IsCompressed = False
-      SharedState.UseFileLock = False
-      SharedState.IsReadOnly = False
-      SharedState.IsLoggingEnabled = False
-      SharedState.RetryDelay = 0
-      SharedState.CompressionLevel = 0
-      SharedState.LockTimeout = 0
-      SharedState.Precision = 0
+      SharedState.IsContactChanged = False
+      SharedState.IsPhoneNumberChanged = False
+      SharedState.IsAddressChanged = False
+      SharedState.IsProfileChanged = False
+      SharedState.ContactEditMode = 0
+      SharedState.PhoneNumberEditMode = 0
+      SharedState.AddressEditMode = 0
+      SharedState.ProfileEditMode = 0
       ListTabs.TabPages.Add(LogPage)
       NotesTabControl.TabPages.Add(ReportPage)
       NotesTabControl.TabPages.Add(AdvancedPage)
@@ -339,22 +339,22 @@ Partial Public Class ContactForm
       ' DetailButton is shown only on the Win32NT platform.
       If System.Environment.OSVersion.Platform.ToString = "Win32NT" Then DetailButton.Visible = True
       StatusLine.Text = "New Contact was Added"
-    ElseIf SharedState.RetryDelay = 2 Then 'Edit
-      If SharedState.IsCompressed = True Then
+    ElseIf SharedState.ContactEditMode = 2 Then 'Edit
+      If SharedState.IsContactChanged = True Then
         SaveContact()
         ModifyContactTree(LanguageBox.Text, ModeBox.Text, DescriptionInput.Text & " " & FolderInput.Text, SharedState.StopTicks, 2)
       End If
-      SharedState.IsCompressed = False
-      SharedState.RetryDelay = 0
+      SharedState.IsContactChanged = False
+      SharedState.ContactEditMode = 0
       StatusLine.Text = "Changes to Contact were Saved"
     End If
     ' This runs after both add and edit. Its count decides which e-mail buttons are shown.
-    SharedState.RetryCount = LoadEmailAddresses(SharedState.StopTicks)
-    If SharedState.RetryCount > 0 Then
+    SharedState.EmailAddressCount = LoadEmailAddresses(SharedState.StopTicks)
+    If SharedState.EmailAddressCount > 0 Then
       ApplyFilterButton.Visible = True
       CommandButton59.Visible = True
       CommandButton55.Visible = True
-      If SharedState.RetryCount > 1 Then CommandButton58.Visible = True
+      If SharedState.EmailAddressCount > 1 Then CommandButton58.Visible = True
     End If
     HelpButton.Visible = False
     CloseButton.Visible = False
@@ -385,12 +385,12 @@ Partial Public Class ContactForm
     ClearAddressInputs()
     ClearProfileInputs()
     Dim lngContact_ID As Long
-    If SharedState.RetryDelay = 1 Then 'Add
+    If SharedState.ContactEditMode = 1 Then 'Add
       If SharedState.PauseTicks > 0 Then
         StatusLine.Text = "Re-loading previous Contact..."
         lngContact_ID = SharedState.PauseTicks
       End If
-    ElseIf SharedState.RetryDelay = 2 Then 'Edit
+    ElseIf SharedState.ContactEditMode = 2 Then 'Edit
       lngContact_ID = SharedState.StopTicks
     End If
     If lngContact_ID > 0 Then
@@ -398,9 +398,9 @@ Partial Public Class ContactForm
       LoadContact(lngContact_ID)
       EnableContactFields()
       BrowseButton4.Visible = True
-      ' RetryDelay still holds the mode here because it is reset further down; moving that reset
+      ' ContactEditMode still holds the mode here because it is reset further down; moving that reset
       ' above this check would stop the previous contact's details from reloading.
-      If SharedState.RetryDelay = 1 Then
+      If SharedState.ContactEditMode = 1 Then
         If SharedState.ElapsedHours > 0 Then
           DisableAddressInputs()
           LoadAddress(SharedState.ElapsedHours)
@@ -434,19 +434,19 @@ Partial Public Class ContactForm
       ViewMenuItem.Enabled = False
       FindMenuItem.Enabled = False
     End If
-    If SharedState.RetryDelay = 1 Then
-      SharedState.IsCompressed = False
-      SharedState.UseFileLock = False
-      SharedState.IsReadOnly = False
-      SharedState.IsLoggingEnabled = False
-      SharedState.RetryDelay = 0
-      SharedState.CompressionLevel = 0
-      SharedState.LockTimeout = 0
-      SharedState.Precision = 0
+    If SharedState.ContactEditMode = 1 Then
+      SharedState.IsContactChanged = False
+      SharedState.IsPhoneNumberChanged = False
+      SharedState.IsAddressChanged = False
+      SharedState.IsProfileChanged = False
+      SharedState.ContactEditMode = 0
+      SharedState.PhoneNumberEditMode = 0
+      SharedState.AddressEditMode = 0
+      SharedState.ProfileEditMode = 0
       StatusLine.Text = "New Contact Add was Cancelled"
-    ElseIf SharedState.RetryDelay = 2 Then
-      SharedState.IsCompressed = False
-      SharedState.RetryDelay = 0
+    ElseIf SharedState.ContactEditMode = 2 Then
+      SharedState.IsContactChanged = False
+      SharedState.ContactEditMode = 0
       StatusLine.Text = "Changes to Contact were Cancelled"
     End If
     ' Restores the caption that OnContactFieldChanged set to "Apply" when editing began.

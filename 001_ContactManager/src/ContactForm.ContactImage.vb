@@ -453,9 +453,9 @@ Partial Public Class ContactForm
 #End Region
 #Region "SizeModeChanged"
     Private Sub SizeModeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboContactImageSizeAdjust.SelectedIndexChanged
-        ' While ShowTotals is False a load is in progress. Combo text other than the three listed
+        ' While IsImageLoaded is False a load is in progress. Combo text other than the three listed
         ' leaves the mode unchanged.
-        If SharedState.ShowTotals = False Then Exit Sub
+        If SharedState.IsImageLoaded = False Then Exit Sub
         Select Case cboContactImageSizeAdjust.Text
             Case "Normal"
                 PicContactImage.SizeMode = PictureBoxSizeMode.Normal
@@ -472,12 +472,12 @@ Partial Public Class ContactForm
 #Region "LoadContactImage"
     ''' <summary>
     ''' The stored PathName is tried first, then the SettingText28 folder, and then an error label
-    ''' is shown. ShowTotals stays False throughout so SizeModeChanged ignores changes made while
+    ''' is shown. IsImageLoaded stays False throughout so SizeModeChanged ignores changes made while
     ''' loading.
     ''' </summary>
     Private Sub LoadContactImage(ByVal lngContactImage_ID As Long)
 
-        SharedState.ShowTotals = False
+        SharedState.IsImageLoaded = False
         SharedState.FeeRow = SharedState.FeeDataSet.Tables("ImageGraphics").Rows.Find(lngContactImage_ID)
         If SharedState.FeeRow IsNot Nothing Then
             SharedState.ReportPageCount = SharedState.FeeRow("ImageGraphic_ID") ' The Table Primary Key.
@@ -535,7 +535,7 @@ Partial Public Class ContactForm
             End If
         End If
 
-        SharedState.ShowTotals = True
+        SharedState.IsImageLoaded = True
     End Sub
 #End Region
 #Region "OnStoreThumbnailChanged"

@@ -39,10 +39,10 @@ Partial Public Class ContactForm
         DisableContactFields()
         ClearContactFields()
 
-        SharedState.ProgressMax = 0
-        SharedState.RetryCount = 0
-        SharedState.TotalFiles = 0
-        SharedState.CompletedFiles = 0
+        SharedState.PhoneNumberCount = 0
+        SharedState.EmailAddressCount = 0
+        SharedState.AddressCount = 0
+        SharedState.NoteCount = 0
 
         If lngContact_ID = 0 Then
             Me.Cursor = Cursors.Arrow
@@ -210,24 +210,24 @@ Partial Public Class ContactForm
             LoadPhoneNumber(SharedState.ElapsedSeconds)
 
             ''Phone Numbers
-            SharedState.ProgressMax = CInt(LoadContactPhoneNumbers(SharedState.StopTicks))
+            SharedState.PhoneNumberCount = CInt(LoadContactPhoneNumbers(SharedState.StopTicks))
 
-            ' ProgressMax is the phone-number count. One or more shows SaveButton2 and
+            ' One or more phone numbers show SaveButton2 and
             ' ButtonEighth; two or more also shows DeleteButton.
             DeleteButton.Visible = False
-            If SharedState.ProgressMax > 0 Then
+            If SharedState.PhoneNumberCount > 0 Then
                 SaveButton2.Visible = True
                 ButtonEighth.Visible = True
-                If SharedState.ProgressMax > 1 Then DeleteButton.Visible = True
+                If SharedState.PhoneNumberCount > 1 Then DeleteButton.Visible = True
             End If
 
             ' ButtonEighth shows when there is at least one phone number or one address.
             ' ExportButton3 needs two or more addresses.
-            SharedState.TotalFiles = CInt(LoadContactAddresses(SharedState.StopTicks))
-            If SharedState.TotalFiles > 0 Then
+            SharedState.AddressCount = CInt(LoadContactAddresses(SharedState.StopTicks))
+            If SharedState.AddressCount > 0 Then
                 ButtonEighth.Visible = True
             End If
-            If SharedState.TotalFiles > 1 Then
+            If SharedState.AddressCount > 1 Then
                 ExportButton3.Visible = True
             End If
             If LoadContactProfile(SharedState.ColumnCount) = True Then
@@ -237,13 +237,13 @@ Partial Public Class ContactForm
             End If
 
             Button4.Visible = True
-            ' RetryCount is the email count. One or more shows CommandButton59 and
+            ' One or more e-mail addresses show CommandButton59 and
             ' CommandButton55; two or more also shows CommandButton58.
-            SharedState.RetryCount = CInt(LoadEmailAddresses(SharedState.StopTicks))
-            If SharedState.RetryCount > 0 Then
+            SharedState.EmailAddressCount = CInt(LoadEmailAddresses(SharedState.StopTicks))
+            If SharedState.EmailAddressCount > 0 Then
                 CommandButton59.Visible = True
                 CommandButton55.Visible = True
-                If SharedState.RetryCount > 1 Then
+                If SharedState.EmailAddressCount > 1 Then
                     CommandButton58.Visible = True
                 End If
             Else
@@ -257,9 +257,9 @@ Partial Public Class ContactForm
 
             LoadInternetDetails(SharedState.StopTicks)
 
-            SharedState.CompletedFiles = CInt(FillContactNotes(SharedState.StopTicks))
+            SharedState.NoteCount = CInt(FillContactNotes(SharedState.StopTicks))
             SharedState.ReportLineCount = 0
-            If SharedState.CompletedFiles > 0 Then
+            If SharedState.NoteCount > 0 Then
                 Try
                     ' The first note in the grid is loaded. A failure here is ignored, so the rest
                     ' of the contact still loads.
@@ -268,13 +268,13 @@ Partial Public Class ContactForm
                 Catch
                 End Try
             Else
-                ' ShowHeaders is False only while the note boxes are cleared and is True again
+                ' TrackNoteChanges is False only while the note boxes are cleared and is True again
                 ' afterwards.
-                SharedState.ShowHeaders = False
+                SharedState.TrackNoteChanges = False
                 txtContactNote.Text = ""
                 lblContactNotesDateTimeModified.Text = ""
                 txtContactNote.Enabled = False
-                SharedState.ShowHeaders = True
+                SharedState.TrackNoteChanges = True
                 CommandButton64.Visible = True
                 BtnNotesPrint.Visible = False
                 CommandButton63.Visible = False
@@ -305,7 +305,7 @@ Partial Public Class ContactForm
     End Function
 	
 	''' <summary>
-	''' Writes the form to the Contacts table. RetryDelay 1 inserts a new row and RetryDelay 2 edits
+	''' Writes the form to the Contacts table. ContactEditMode 1 inserts a new row and ContactEditMode 2 edits
 	''' the row for StopTicks. Salutation, group and subgroup names not yet stored are inserted
 	''' first, so their IDs exist before the contact row uses them.
 	''' </summary>
@@ -313,14 +313,14 @@ Partial Public Class ContactForm
 		'Note this function needs components from the other buttons to work
         Dim dr(0) As DataRow
         Dim drContact As DataRow
-        If SharedState.RetryDelay = 1 Then													'Adding
+        If SharedState.ContactEditMode = 1 Then													'Adding
             drContact = SharedState.ReportDataSet.Tables("Contacts").NewRow()
             drContact("User_ID") = SharedState.BytesCopied
             drContact("UserGroup_ID") = SharedState.BytesTotal
             drContact("DateTimeStamp") = DateTime.Now
             drContact("Published") = True
 
-        ElseIf SharedState.RetryDelay = 2 Then													'Saving
+        ElseIf SharedState.ContactEditMode = 2 Then													'Saving
             drContact = SharedState.ReportDataSet.Tables("Contacts").Rows.Find(SharedState.StopTicks)
             drContact.BeginEdit()
         End If
@@ -530,7 +530,7 @@ Partial Public Class ContactForm
         drContact("PhoneNumber_ID") = SharedState.ElapsedSeconds
         drContact("Address_ID") = SharedState.ElapsedHours
 
-        If SharedState.RetryDelay = 1 Then
+        If SharedState.ContactEditMode = 1 Then
             ' On add, the new row joins the Contacts table only here, after every lookup ID has
             ' been resolved. On save, the found row was opened with BeginEdit and is closed by
             ' EndEdit below.
@@ -561,7 +561,7 @@ Partial Public Class ContactForm
 
             End If
 
-        ElseIf SharedState.RetryDelay = 2 Then
+        ElseIf SharedState.ContactEditMode = 2 Then
             drContact.EndEdit()
 
             Try

@@ -48,7 +48,7 @@ Partial Public Class ContactForm
         cmd = New OleDbCommand(strSql, SharedState.MainConnection)
         cmd.Parameters.Add("@Contact_ID", OleDbType.Integer).Value = SharedState.StopTicks
         cmd.ExecuteNonQuery()
-        SharedState.TotalFiles = LoadContactAddresses(SharedState.StopTicks)
+        SharedState.AddressCount = LoadContactAddresses(SharedState.StopTicks)
 
         LaunchButton.Visible = False
         ExportButton3.Visible = False
@@ -62,7 +62,7 @@ Partial Public Class ContactForm
         cmd.Parameters.Add("@Contact_ID", OleDbType.Integer).Value = SharedState.StopTicks
         cmd.ExecuteNonQuery()
 
-        SharedState.ProgressMax = LoadContactPhoneNumbers(SharedState.StopTicks)
+        SharedState.PhoneNumberCount = LoadContactPhoneNumbers(SharedState.StopTicks)
 
         FirstButton.Visible = False
         SaveButton2.Visible = False
@@ -75,7 +75,7 @@ Partial Public Class ContactForm
         cmd = New OleDbCommand(strSql, SharedState.MainConnection)
         cmd.Parameters.Add("@Contact_ID", OleDbType.Integer).Value = SharedState.StopTicks
         cmd.ExecuteNonQuery()
-        SharedState.RetryCount = LoadEmailAddresses(SharedState.StopTicks)
+        SharedState.EmailAddressCount = LoadEmailAddresses(SharedState.StopTicks)
         Button4.Visible = False
         CommandButton55.Visible = False
         CommandButton58.Visible = False
@@ -151,7 +151,7 @@ Partial Public Class ContactForm
         cmd.Parameters.Add("@Contact_ID", OleDbType.Integer).Value = SharedState.StopTicks
         cmd.ExecuteNonQuery()
 
-        SharedState.CompletedFiles = FillContactNotes(SharedState.StopTicks)
+        SharedState.NoteCount = FillContactNotes(SharedState.StopTicks)
         CommandButton64.Visible = False
         CommandButton65.Visible = False
         BtnNotesPrint.Visible = False
@@ -348,14 +348,14 @@ Partial Public Class ContactForm
 
         ' Mode 1 builds a new row. Mode 2 edits the row whose id LoadPhoneNumber stored in
         ' ElapsedSeconds.
-        If SharedState.CompressionLevel = 1 Then
+        If SharedState.PhoneNumberEditMode = 1 Then
             row = SharedState.BatchDataSet.Tables("PhoneNumbers").NewRow
             row.Item("User_ID") = SharedState.BytesCopied
             row.Item("UserGroup_ID") = SharedState.BytesTotal
             row.Item("DateTimeStamp") = Date.Now
             row.Item("Published") = True
 
-        ElseIf SharedState.CompressionLevel = 2 Then
+        ElseIf SharedState.PhoneNumberEditMode = 2 Then
             row = SharedState.BatchDataSet.Tables("PhoneNumbers").Rows.Find(SharedState.ElapsedSeconds)
             row.BeginEdit()
         End If
@@ -407,7 +407,7 @@ Partial Public Class ContactForm
         row.Item("Address_ID") = SharedState.ElapsedHours
         row.Item("Contact_ID") = SharedState.StopTicks
 
-        If SharedState.CompressionLevel = 1 Then
+        If SharedState.PhoneNumberEditMode = 1 Then
             SharedState.BatchDataSet.Tables("PhoneNumbers").Rows.Add(row)
             Try
                 ' The handler is attached only for this insert, so the new identity value reaches
@@ -424,7 +424,7 @@ Partial Public Class ContactForm
             ' This runs after the insert whether or not the update succeeded.
             Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.BatchAdapter, SharedState.BatchCommandBuilder, SharedState.BatchDataSet, "PhoneNumbers", "", Nothing, "PhoneNumber_ID", True)
 
-        ElseIf SharedState.CompressionLevel = 2 Then
+        ElseIf SharedState.PhoneNumberEditMode = 2 Then
             row.EndEdit()
             Try
                 SharedState.BatchAdapter.Update(SharedState.BatchDataSet, "PhoneNumbers")
@@ -437,7 +437,7 @@ Partial Public Class ContactForm
         ' '*** after a new phone number record is inserted, make it the contact's
         ' '*** phone number if the contact record has none yet
 
-        If SharedState.CompressionLevel = 1 Then
+        If SharedState.PhoneNumberEditMode = 1 Then
             ' ElapsedSeconds now holds the new id. It becomes the contact's phone number only when
             ' the contact has none yet (0 or null; prefixing "0" lets null compare as zero).
             contactRow = SharedState.ReportDataSet.Tables("Contacts").Rows.Find(SharedState.StopTicks)
@@ -495,13 +495,13 @@ Partial Public Class ContactForm
         ' edited. LoadPhoneNumber disables the edit controls before filling them and enables them
         ' only at the end.
         If Not sender.Enabled Then Exit Sub
-        SharedState.UseFileLock = True
+        SharedState.IsPhoneNumberChanged = True
 
-        ' CompressionLevel 0 means a loaded number has not changed yet, so the first change
+        ' PhoneNumberEditMode 0 means a loaded number has not changed yet, so the first change
         ' switches to edit mode 2. In insert mode 1, every time and description control is
         ' flagged, so all of them are written even if the user never touched them.
-        If SharedState.CompressionLevel = 0 Then
-            SharedState.CompressionLevel = 2
+        If SharedState.PhoneNumberEditMode = 0 Then
+            SharedState.PhoneNumberEditMode = 2
             RefreshButton.Text = "Apply"
             RefreshButton.Visible = True
             PrintButton.Visible = True
@@ -511,7 +511,7 @@ Partial Public Class ContactForm
             ButtonEighth.Visible = False
             StatusLine.Text = "Editing Phone Number"
 
-        ElseIf SharedState.CompressionLevel = 1 Then
+        ElseIf SharedState.PhoneNumberEditMode = 1 Then
             ComboFourth.Tag = True
             StartDateMaskBox.Tag = True
             EncodingBox.Tag = True

@@ -322,20 +322,20 @@ Partial Public Class ContactForm
 		Dim answer As DialogResult
 		With Me
 			'TIME TO SET THE PREFERENCES?
-			If SharedState.IsDirty Then
+			If SharedState.IsSmtpSetupNeeded Then
 				' The flag is cleared before ShowDialog because closing the dialog activates this
 				' form again, and this handler would otherwise show the dialog a second time.
-				SharedState.IsDirty = False
+				SharedState.IsSmtpSetupNeeded = False
 				Dim objForm As Form = New SmtpSettingsForm
 				objForm.ShowDialog()
 			End If
 
 			'ARE SECURITY OPTIONS TO BE SET?  IF YES, DON'T SHOW CONTACT SCREEN YET
-			If SharedState.IsPaused Then
-				SharedState.IsPaused = False
-				' IsStopped stays True only if the user goes to Preferences, and it suppresses the
+			If SharedState.IsFirstRun Then
+				SharedState.IsFirstRun = False
+				' IsFirstRunSetup stays True only if the user goes to Preferences, and it suppresses the
 				' "add a new Contact" prompt below. Answering No resets it.
-				SharedState.IsStopped = True
+				SharedState.IsFirstRunSetup = True
 
 				If MessageBox.Show("Do you want " & AppSettings.SettingText01 & " to start with Windows?", "Set Preferences", MessageBoxButtons.YesNo) = DialogResult.Yes Then
 					' Writing to the per-user Run key makes Windows start the app at logon with
@@ -352,15 +352,15 @@ Partial Public Class ContactForm
 					' prompt and the browser window.
 					Return
 				Else
-					SharedState.IsStopped = False
+					SharedState.IsFirstRunSetup = False
 					SharedWindowRegistry.MainWindow.Activate()
 					.ActiveControl = UrlInput
 				End If
 			End If
 
 			'HOW ABOUT ADDING A NEW CONTACT
-			If (SharedState.IsAutoRefreshEnabled And SharedState.IsStopped = False) Then
-				SharedState.IsAutoRefreshEnabled = False
+			If (SharedState.PromptForFirstContact And SharedState.IsFirstRunSetup = False) Then
+				SharedState.PromptForFirstContact = False
 				answer = MessageBox.Show("No Contacts exist, would you like to add a new Contact Now?", AppSettings.SettingText01, MessageBoxButtons.YesNo)
 				If answer = DialogResult.Yes Then
 					MainTabs.SelectedTab = GeneralPage
@@ -373,10 +373,10 @@ Partial Public Class ContactForm
 				.ActiveControl = UrlInput
 			End If
 
-			' When the repair flag is set, this form is hidden once instead of showing the browser
+			' After a silent start this form is hidden once instead of showing the browser
 			' window.
-			If SharedState.IsRepairRunning Then
-				SharedState.IsRepairRunning = False
+			If SharedState.IsSilentStart Then
+				SharedState.IsSilentStart = False
 				.Hide()
 			Else
 				SharedWindowRegistry.MainWindow.Show()

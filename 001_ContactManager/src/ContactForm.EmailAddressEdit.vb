@@ -7,21 +7,21 @@ Partial Public Class ContactForm
 
     Private Sub OnSaveEmailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton57.Click
 
-        If SharedState.AccessLevel = 1 Then
+        If SharedState.EmailAddressEditMode = 1 Then
 
-            If SharedState.IsHidden = True Then 'we are adding a new email address
+            If SharedState.IsEmailAddressChanged = True Then 'we are adding a new email address
                 SaveEmailAddress()
                 StatusLine.Text = "New Email Address Saved"
             Else
-                ' With AccessLevel 1 but IsHidden False nothing is saved; the fields are only
+                ' With EmailAddressEditMode 1 but IsEmailAddressChanged False nothing is saved; the fields are only
                 ' locked and cleared.
                 DisableEmailFields()
                 ClearEmailFields()
             End If
 
-        ElseIf SharedState.AccessLevel = 2 Then
+        ElseIf SharedState.EmailAddressEditMode = 2 Then
             'We are making a change in Email Address Info.
-            If SharedState.IsHidden = True Then
+            If SharedState.IsEmailAddressChanged = True Then
                 SaveEmailAddress()
                 EnableEmailFields()
                 StatusLine.Text = "Changes to Email Address Saved"
@@ -33,7 +33,7 @@ Partial Public Class ContactForm
 
         ' Contact and business list rows are refreshed after every edit, but after an add only
         ' when LastRestoreTicks equals TargetSize.
-        If SharedState.AccessLevel = 2 Or (SharedState.AccessLevel = 1 And SharedState.LastRestoreTicks = SharedState.TargetSize) Then
+        If SharedState.EmailAddressEditMode = 2 Or (SharedState.EmailAddressEditMode = 1 And SharedState.LastRestoreTicks = SharedState.TargetSize) Then
             'Need to update the current record to show the change in Email Address.
 
             Dim ContactEdit As Object() = New Object(6) {}
@@ -68,14 +68,14 @@ Partial Public Class ContactForm
 
         Button4.Visible = True
 
-        ' RetryCount holds the address count. CommandButton55 and CommandButton59 need at least
+        ' CommandButton55 and CommandButton59 need at least
         ' one address, and CommandButton58 needs at least two.
-        SharedState.RetryCount = CInt(LoadEmailAddresses(SharedState.StopTicks))
+        SharedState.EmailAddressCount = CInt(LoadEmailAddresses(SharedState.StopTicks))
 
-        If SharedState.RetryCount > 0 Then 'There are one or more email addresses.
+        If SharedState.EmailAddressCount > 0 Then 'There are one or more email addresses.
             CommandButton55.Visible = True
             CommandButton59.Visible = True
-            If SharedState.RetryCount > 1 Then
+            If SharedState.EmailAddressCount > 1 Then
                 CommandButton58.Visible = True
             End If
 
@@ -83,20 +83,20 @@ Partial Public Class ContactForm
 
         ' When the saved address is the contact's only one, it is shown as the current address and
         ' ApplyFilterButton is offered.
-        If SharedState.AccessLevel = 1 And SharedState.RetryCount = 1 Then
+        If SharedState.EmailAddressEditMode = 1 And SharedState.EmailAddressCount = 1 Then
             Me.SearchTextBox.Enabled = False
             Me.SearchTextBox.Text = SearchTextBox2.Text
             Me.SearchTextBox.Enabled = True
             Me.ApplyFilterButton.Visible = True
         End If
-        SharedState.IsHidden = False
+        SharedState.IsEmailAddressChanged = False
 
-        ' AccessLevel and IsHidden are both reset here, so later Save or Cancel clicks find
+        ' EmailAddressEditMode and IsEmailAddressChanged are both reset here, so later Save or Cancel clicks find
         ' neither an add nor an edit under way.
-        SharedState.AccessLevel = 0
+        SharedState.EmailAddressEditMode = 0
         DbGrdEmailAddresses.Focus()
         ' An empty grid gets no current cell: .NET ignores it, Mono's DataGrid throws.
-        If SharedState.RetryCount > 0 Then DbGrdEmailAddresses.CurrentCell = New DataGridCell(0, 0)
+        If SharedState.EmailAddressCount > 0 Then DbGrdEmailAddresses.CurrentCell = New DataGridCell(0, 0)
     End Sub
     Private Sub OnCancelEmailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton56.Click
 
@@ -115,29 +115,29 @@ Partial Public Class ContactForm
 
         End If
 
-        If SharedState.AccessLevel = 1 Then
+        If SharedState.EmailAddressEditMode = 1 Then
 
             StatusLine.Text = "Cancelled new Email Address add"
 
-        ElseIf SharedState.AccessLevel = 2 Then
+        ElseIf SharedState.EmailAddressEditMode = 2 Then
             'We are making a change in Email Address Info.
             StatusLine.Text = "Aborted changes to Email Address"
 
         End If
-        SharedState.IsHidden = False
+        SharedState.IsEmailAddressChanged = False
 
-        SharedState.AccessLevel = 0
+        SharedState.EmailAddressEditMode = 0
 
         CommandButton57.Text = "Save"
 
         CommandButton57.Visible = False
         CommandButton56.Visible = False
         Button4.Visible = True
-        If SharedState.RetryCount > 0 Then 'There are one or more email addresses.
+        If SharedState.EmailAddressCount > 0 Then 'There are one or more email addresses.
 
             CommandButton59.Visible = True
             CommandButton55.Visible = True
-            If SharedState.RetryCount > 1 Then
+            If SharedState.EmailAddressCount > 1 Then
                 CommandButton58.Visible = True
             End If
 
@@ -171,12 +171,12 @@ Partial Public Class ContactForm
         ' without the removed address.
         DeleteEmailAddress(SharedState.TargetSize)
         'Get all Email Addresses for Contact
-        SharedState.RetryCount = CInt(LoadEmailAddresses(SharedState.StopTicks))
+        SharedState.EmailAddressCount = CInt(LoadEmailAddresses(SharedState.StopTicks))
 
         'If there are less than 2 then hide previous, next and remove
-        If SharedState.RetryCount < 2 Then
+        If SharedState.EmailAddressCount < 2 Then
             CommandButton58.Visible = False
-            If SharedState.RetryCount = 0 Then
+            If SharedState.EmailAddressCount = 0 Then
                 CommandButton58.Visible = False
                 CommandButton59.Visible = False
                 CommandButton55.Visible = False
@@ -288,7 +288,7 @@ Partial Public Class ContactForm
         StatusLine.Text = "Removed Email Address: " + TheEmailAddress
         DbGrdEmailAddresses.Focus()
         ' An empty grid gets no current cell: .NET ignores it, Mono's DataGrid throws.
-        If SharedState.RetryCount > 0 Then DbGrdEmailAddresses.CurrentCell = New DataGridCell(0, 0)
+        If SharedState.EmailAddressCount > 0 Then DbGrdEmailAddresses.CurrentCell = New DataGridCell(0, 0)
 
 
 

@@ -110,7 +110,7 @@ Partial Public Class ContactForm
 
         ' While False, BeginEditNote ignores TextChanged, so filling the box from code isn't taken
         ' for a user edit.
-        SharedState.ShowHeaders = False
+        SharedState.TrackNoteChanges = False
 
         ' Rows.Find needs a primary key on the table and returns Nothing when no row has that ID.
         SharedState.ChargeRow = SharedState.ChargeDataSet.Tables("ContactNotes").Rows.Find(lngContactNote_ID)
@@ -144,7 +144,7 @@ Partial Public Class ContactForm
             _searchPosition = 0
 
             ' Only reached when the row was found; otherwise edit detection stays off.
-            SharedState.ShowHeaders = True
+            SharedState.TrackNoteChanges = True
 
         End If
 
@@ -184,7 +184,7 @@ Partial Public Class ContactForm
 
     Private Sub BeginEditNote(ByVal sender As Object, ByVal e As EventArgs) Handles txtContactNote.TextChanged
 
-        If SharedState.ShowHeaders = False Then Exit Sub
+        If SharedState.TrackNoteChanges = False Then Exit Sub
         ' DeleteContactNote disables the box while clearing it, so that clear doesn't start an
         ' edit.
         If Not sender.Enabled = True Then Exit Sub
@@ -198,15 +198,15 @@ Partial Public Class ContactForm
         txtContactNote.BackColor = System.Drawing.Color.White
 
         ' Editing
-        SharedState.ColumnWidth = 2
+        SharedState.NoteEditMode = 2
 
     End Sub
 
     Private Sub StartNewNote(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandButton64.Click
 
-        SharedState.ColumnWidth = 1
+        SharedState.NoteEditMode = 1
 
-        SharedState.ShowHeaders = False
+        SharedState.TrackNoteChanges = False
 
         txtContactNote.Text = ""
         txtContactNote.Enabled = True
@@ -230,9 +230,9 @@ Partial Public Class ContactForm
 
         Dim objData As DataRow
 
-        ' ColumnWidth is the edit mode: 0 not editing, 1 adding a new note, 2 editing the note
+        ' NoteEditMode: 0 not editing, 1 adding a new note, 2 editing the note
         ' whose ID is in ReportLineCount.
-        If SharedState.ColumnWidth = 1 Then
+        If SharedState.NoteEditMode = 1 Then
 
             objData = SharedState.ChargeDataSet.Tables("ContactNotes").NewRow
 
@@ -244,7 +244,7 @@ Partial Public Class ContactForm
             objData("Published") = True
             objData("DateTimeAdded") = DateTime.Now
 
-        ElseIf SharedState.ColumnWidth = 2 Then
+        ElseIf SharedState.NoteEditMode = 2 Then
 
             ' ReportLineCount must be the ID of a row still present in ChargeDataSet.
             objData = SharedState.ChargeDataSet.Tables("ContactNotes").Rows.Find(SharedState.ReportLineCount)
@@ -261,7 +261,7 @@ Partial Public Class ContactForm
 
 
         ' Add or edit the record in the ContactNotes table
-        If SharedState.ColumnWidth = 1 Then
+        If SharedState.NoteEditMode = 1 Then
 
             SharedState.ChargeDataSet.Tables("ContactNotes").Rows.Add(objData)
 
@@ -277,16 +277,16 @@ Partial Public Class ContactForm
                 MsgBox(ex.ToString)
             End Try
 
-            ' CompletedFiles tracks the number of notes; CancelNoteEdit uses it to decide whether
+            ' NoteCount tracks the number of notes; CancelNoteEdit uses it to decide whether
             ' Print and Delete come back.
-            SharedState.CompletedFiles += 1
+            SharedState.NoteCount += 1
             Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.ChargeAdapter, SharedState.ChargeCommandBuilder, SharedState.ChargeDataSet, "ContactNotes", "", Nothing, "ContactNote_ID", True)
 
             ' Values follow the column order of the SELECT in FillContactNotes: ContactNote_ID,
             ' Contact_ID, DateTimeAdded, ContactNote.
             Helpers.AddRowToTable(NoteData, "ContactNotes", New Object() {SharedState.ReportLineCount, SharedState.StopTicks, objData("DateTimeAdded"), txtContactNote.Text})
 
-        ElseIf SharedState.ColumnWidth = 2 Then
+        ElseIf SharedState.NoteEditMode = 2 Then
 
 
             ' EndEdit commits the proposed values so the row is Modified before Update.
@@ -319,8 +319,8 @@ Partial Public Class ContactForm
         CommandButton66.Visible = False
         CommandButton65.Visible = False
         ' Not editing
-        SharedState.ColumnWidth = 0
-        SharedState.ShowHeaders = True
+        SharedState.NoteEditMode = 0
+        SharedState.TrackNoteChanges = True
         txtContactNote.BackColor = AppSettings.DefaultBackgroundColor
 
         ' Refresh with Contact info
@@ -334,7 +334,7 @@ Partial Public Class ContactForm
 
     Private Sub CancelNoteEdit(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandButton65.Click
 
-        If SharedState.CompletedFiles > 0 Then
+        If SharedState.NoteCount > 0 Then
             BtnNotesPrint.Visible = True
             CommandButton63.Visible = True
         Else
@@ -351,7 +351,7 @@ Partial Public Class ContactForm
         If SharedState.ReportLineCount > 0 Then LoadContactNote(SharedState.ReportLineCount)
 
         ' Not editing
-        SharedState.ColumnWidth = 0
+        SharedState.NoteEditMode = 0
         Me.ActiveControl = txtContactNotesSearchFor
 
     End Sub
@@ -444,9 +444,9 @@ Partial Public Class ContactForm
         txtContactNote.Enabled = True
 
         ' Reload
-        SharedState.CompletedFiles = FillContactNotes(SharedState.StopTicks)
+        SharedState.NoteCount = FillContactNotes(SharedState.StopTicks)
 
-        If SharedState.CompletedFiles > 0 Then
+        If SharedState.NoteCount > 0 Then
             ' Column 0 is ContactNote_ID; row 0 is the newest note because of ORDER BY
             ' DateTimeAdded DESC.
             LoadContactNote(DbGrdContactNotes(0, 0))

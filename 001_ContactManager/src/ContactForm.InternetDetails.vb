@@ -27,9 +27,9 @@ Partial Public Class ContactForm
         Dim myWebAddressRow As DataRow
         Dim myIPAddressRow As DataRow
 
-        ' DisplayOrder 2 is the edit mode entered by the first change in OnInternetFieldChanged; in any
+        ' InternetEditMode 2 is the edit mode entered by the first change in OnInternetFieldChanged; in any
         ' other mode no table is written.
-        If SharedState.DisplayOrder = 2 Then
+        If SharedState.InternetEditMode = 2 Then
             If Me.StartDateMask.Tag Or Me.HeaderTextBox.Tag Then
                 ' Validate Existing ICQ Record.
                 myICQRow = SharedState.RefundDataSet.Tables("ICQ").Rows.Find(SharedState.LastSessionId)
@@ -43,13 +43,13 @@ Partial Public Class ContactForm
                     myICQRow("UserGroup_ID") = SharedState.BytesTotal
                     myICQRow("DateTimeStamp") = DateTime.Now
                     myICQRow("Published") = True
-                    ' PinnedOrder tells the steps below whether to insert a new row (1) or update
+                    ' IcqSaveMode tells the steps below whether to insert a new row (1) or update
                     ' the found one (2); it goes back to 0 once this table is saved.
-                    SharedState.PinnedOrder = 1
+                    SharedState.IcqSaveMode = 1
                 Else
                     ' Edit.
                     myICQRow.BeginEdit()
-                    SharedState.PinnedOrder = 2
+                    SharedState.IcqSaveMode = 2
                 End If
 
                 ' Update ICQ Data Into the Detaset.
@@ -59,7 +59,7 @@ Partial Public Class ContactForm
                 If Me.HeaderTextBox.Tag Then
                     myICQRow("ICQNickName") = Me.HeaderTextBox.Text
                 End If
-                If SharedState.PinnedOrder = 1 Then
+                If SharedState.IcqSaveMode = 1 Then
                     ' Add ICQ Data Into Dataset.
                     SharedState.RefundDataSet.Tables("ICQ").Rows.Add(myICQRow)
                     ' Add ICQ Data to Database Directly.
@@ -81,7 +81,7 @@ Partial Public Class ContactForm
                     ' The table is reloaded after every insert attempt, even when the update
                     ' failed, because this call sits outside the Try.
                     Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.RefundAdapter, SharedState.RefundCommandBuilder, SharedState.RefundDataSet, "ICQ", "", Nothing, "ICQ_ID", True)
-                ElseIf SharedState.PinnedOrder = 2 Then
+                ElseIf SharedState.IcqSaveMode = 2 Then
                     ' Save Changed ICQ Data in Bettween Changes.
                     myICQRow.EndEdit()
                     ' Update.
@@ -91,7 +91,7 @@ Partial Public Class ContactForm
                         MsgBox("Update Failed:" & vbCrLf & dbEx.Message)
                     End Try
                 End If
-                SharedState.PinnedOrder = 0
+                SharedState.IcqSaveMode = 0
             End If
 
             If Me.FilterTextBox4.Tag Then
@@ -105,18 +105,18 @@ Partial Public Class ContactForm
                     myMSNMessengerRow("UserGroup_ID") = SharedState.BytesTotal
                     myMSNMessengerRow("DateTimeStamp") = DateTime.Now
                     myMSNMessengerRow("Published") = True
-                    SharedState.SortKey = 1
+                    SharedState.MsnMessengerSaveMode = 1
                 Else
                     ' Edit.
                     myMSNMessengerRow.BeginEdit()
-                    SharedState.SortKey = 2
+                    SharedState.MsnMessengerSaveMode = 2
                 End If
 
                 ' Update MSNMessenger Data Into the Detaset.
                 If Me.FilterTextBox4.Tag Then
                     myMSNMessengerRow("MSNMessengerNickName") = Me.FilterTextBox4.Text
                 End If
-                If SharedState.SortKey = 1 Then
+                If SharedState.MsnMessengerSaveMode = 1 Then
                     ' Add MSNMessenger Data Into Dataset.
                     SharedState.CreditDataSet.Tables("MSNMessenger").Rows.Add(myMSNMessengerRow)
                     ' Add MSNMessenger Data to Database Directly.
@@ -129,7 +129,7 @@ Partial Public Class ContactForm
                         MsgBox("Update Failed:" & vbCrLf & dbEx.Message)
                     End Try
                     Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.CreditAdapter, SharedState.CreditCommandBuilder, SharedState.CreditDataSet, "MSNMessenger", "", Nothing, "MSNMessenger_ID", True)
-                ElseIf SharedState.SortKey = 2 Then
+                ElseIf SharedState.MsnMessengerSaveMode = 2 Then
                     ' Save Changed MSNMessenger Data in Bettween Changes.
                     myMSNMessengerRow.EndEdit()
                     ' Update.
@@ -139,12 +139,12 @@ Partial Public Class ContactForm
                         MsgBox("Update Failed:" & vbCrLf & dbEx.Message)
                     End Try
                 End If
-                SharedState.SortKey = 0
+                SharedState.MsnMessengerSaveMode = 0
             End If
 
             ' HostTextBox is the first web address (WebAddress1_ID via SessionTicks) and
             ' MarginTextBox the second (WebAddress2_ID via ReportOffset); both use the WebAddress
-            ' table and the same SortDirection flag, which is reset to 0 between them.
+            ' table and the same WebAddressSaveMode flag, which is reset to 0 between them.
             If Me.txtInternetWebAddress1.Tag Then
                 ' Validate Existing WebAddress Record.
                 myWebAddressRow = SharedState.DebitDataSet.Tables("WebAddress").Rows.Find(SharedState.SessionTicks)
@@ -156,11 +156,11 @@ Partial Public Class ContactForm
                     myWebAddressRow("UserGroup_ID") = SharedState.BytesTotal
                     myWebAddressRow("DateTimeStamp") = DateTime.Now
                     myWebAddressRow("Published") = True
-                    SharedState.SortDirection = 1
+                    SharedState.WebAddressSaveMode = 1
                 Else
                     ' Edit.
                     myWebAddressRow.BeginEdit()
-                    SharedState.SortDirection = 2
+                    SharedState.WebAddressSaveMode = 2
                 End If
 
                 ' Scroll Back To The Start Of The Address.
@@ -171,7 +171,7 @@ Partial Public Class ContactForm
                 If Me.txtInternetWebAddress1.Tag Then
                     myWebAddressRow("WebAddress") = Me.txtInternetWebAddress1.Text
                 End If
-                If SharedState.SortDirection = 1 Then
+                If SharedState.WebAddressSaveMode = 1 Then
                     ' Add WebAddress Data Into Dataset.
                     SharedState.DebitDataSet.Tables("WebAddress").Rows.Add(myWebAddressRow)
                     ' Add WebAddress Data to Database Directly.
@@ -184,7 +184,7 @@ Partial Public Class ContactForm
                         MsgBox("Update Failed:" & vbCrLf & dbEx.Message)
                     End Try
                     Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.DebitAdapter, SharedState.DebitCommandBuilder, SharedState.DebitDataSet, "WebAddress", "", Nothing, "WebAddress_ID", True)
-                ElseIf SharedState.SortDirection = 2 Then
+                ElseIf SharedState.WebAddressSaveMode = 2 Then
                     ' Save Changed WebAddress Data in Bettween Changes.
                     myWebAddressRow.EndEdit()
                     ' Update.
@@ -194,7 +194,7 @@ Partial Public Class ContactForm
                         MsgBox("Update Failed:" & vbCrLf & dbEx.Message)
                     End Try
                 End If
-                SharedState.SortDirection = 0
+                SharedState.WebAddressSaveMode = 0
             End If
 
             If Me.MarginTextBox.Tag Then
@@ -208,11 +208,11 @@ Partial Public Class ContactForm
                     myWebAddressRow("UserGroup_ID") = SharedState.BytesTotal
                     myWebAddressRow("DateTimeStamp") = DateTime.Now
                     myWebAddressRow("Published") = True
-                    SharedState.SortDirection = 1
+                    SharedState.WebAddressSaveMode = 1
                 Else
                     ' Edit.
                     myWebAddressRow.BeginEdit()
-                    SharedState.SortDirection = 2
+                    SharedState.WebAddressSaveMode = 2
                 End If
 
                 ' Scroll Back To The Start Of The Address.
@@ -223,7 +223,7 @@ Partial Public Class ContactForm
                 If Me.MarginTextBox.Tag Then
                     myWebAddressRow("WebAddress") = Me.MarginTextBox.Text
                 End If
-                If SharedState.SortDirection = 1 Then
+                If SharedState.WebAddressSaveMode = 1 Then
                     ' Add WebAddress Data Into Dataset.
                     SharedState.DebitDataSet.Tables("WebAddress").Rows.Add(myWebAddressRow)
                     ' Add WebAddress Data to Database Directly.
@@ -236,7 +236,7 @@ Partial Public Class ContactForm
                         MsgBox("Update Failed:" & vbCrLf & dbEx.Message)
                     End Try
                     Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.DebitAdapter, SharedState.DebitCommandBuilder, SharedState.DebitDataSet, "WebAddress", "", Nothing, "WebAddress_ID", True)
-                ElseIf SharedState.SortDirection = 2 Then
+                ElseIf SharedState.WebAddressSaveMode = 2 Then
                     ' Save Changed WebAddress Data in Bettween Changes.
                     myWebAddressRow.EndEdit()
                     ' Update.
@@ -246,7 +246,7 @@ Partial Public Class ContactForm
                         MsgBox("Update Failed:" & vbCrLf & dbEx.Message)
                     End Try
                 End If
-                SharedState.SortDirection = 0
+                SharedState.WebAddressSaveMode = 0
             End If
 
             ' A change in any of the three IP fields saves the one IPAddress row, but only the
@@ -264,11 +264,11 @@ Partial Public Class ContactForm
                     myIPAddressRow("UserGroup_ID") = SharedState.BytesTotal
                     myIPAddressRow("DateTimeStamp") = DateTime.Now
                     myIPAddressRow("Published") = True
-                    SharedState.GroupLevel = 1
+                    SharedState.IpAddressSaveMode = 1
                 Else
                     ' Edit.
                     myIPAddressRow.BeginEdit()
-                    SharedState.GroupLevel = 2
+                    SharedState.IpAddressSaveMode = 2
                 End If
 
                 ' Update IPAddress Data Into the Detaset.
@@ -282,7 +282,7 @@ Partial Public Class ContactForm
                 If Me.ComboSecond.Tag Then
                     myIPAddressRow("IPAddressDesc") = Me.ComboSecond.Text
                 End If
-                If SharedState.GroupLevel = 1 Then
+                If SharedState.IpAddressSaveMode = 1 Then
                     ' Add IPAddress Data Into Dataset.
                     SharedState.LedgerDataSet.Tables("IPAddress").Rows.Add(myIPAddressRow)
                     ' Add IPAddress Data to Database Directly.
@@ -295,7 +295,7 @@ Partial Public Class ContactForm
                         MsgBox("Update Failed:" & vbCrLf & dbEx.Message)
                     End Try
                     Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.LedgerAdapter, SharedState.LedgerCommandBuilder, SharedState.LedgerDataSet, "IPAddress", "", Nothing, "IPAddress_ID", True)
-                ElseIf SharedState.GroupLevel = 2 Then
+                ElseIf SharedState.IpAddressSaveMode = 2 Then
                     ' Save Changed IPAddress Data in Bettween Changes.
                     myIPAddressRow.EndEdit()
                     ' Update.
@@ -305,12 +305,12 @@ Partial Public Class ContactForm
                         MsgBox("Update Failed:" & vbCrLf & dbEx.Message)
                     End Try
                 End If
-                SharedState.GroupLevel = 0
+                SharedState.IpAddressSaveMode = 0
             End If
         End If
 
         ' Save Changes to Contacts Database.
-        If SharedState.DisplayOrder = 2 Then
+        If SharedState.InternetEditMode = 2 Then
             ' StopTicks is the same contact id stamped into Contact_ID of new detail rows above;
             ' when no contact row has it, the links are not written.
             myNewRow(0) = SharedState.ReportDataSet.Tables("Contacts").Rows.Find(SharedState.StopTicks)
@@ -357,12 +357,12 @@ Partial Public Class ContactForm
             Return
         End If
         ' State of Data Change Without any Controls.
-        SharedState.IsPinned = True
+        SharedState.IsInternetChanged = True
         ' State of Data Change For Specific Record.
-        If SharedState.DisplayOrder = 0 Then
+        If SharedState.InternetEditMode = 0 Then
             ' Only the first change from mode 0 switches to edit mode and shows Apply and Cancel;
             ' later changes leave the mode and buttons as they are.
-            SharedState.DisplayOrder = 2
+            SharedState.InternetEditMode = 2
             ' Activate Apply Button.
             Me.ClearButton2.Text = "Apply"
             Me.ClearButton2.Visible = True
@@ -370,7 +370,7 @@ Partial Public Class ContactForm
             Me.SelectAllButton.Visible = True
             ' New Header.
             Me.StatusLine.Text = "Editing Misc. Internet Data"
-        ElseIf SharedState.DisplayOrder = 1 Then
+        ElseIf SharedState.InternetEditMode = 1 Then
             ' Nothing To Do.
         End If
 
@@ -443,7 +443,7 @@ Partial Public Class ContactForm
     ''' </summary>
     Private Sub OnSaveInternetClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClearButton2.Click
         ' Only Operate if there is changed data & in Edit Mode.
-        If SharedState.DisplayOrder = 2 And SharedState.IsPinned Then
+        If SharedState.InternetEditMode = 2 And SharedState.IsInternetChanged Then
             ' User is clicking Save After Edit or New data.
             SaveInternetDetails()
             ' Reset Current Mode.
@@ -458,10 +458,10 @@ Partial Public Class ContactForm
         Me.SelectAllButton.Visible = False
 
         ' Reset The Data Changed Flag.
-        SharedState.IsPinned = False
+        SharedState.IsInternetChanged = False
 
         ' Reset Data Operation Flag.
-        SharedState.DisplayOrder = 0
+        SharedState.InternetEditMode = 0
 
         ' Restore Focus to Link Button.
         Me.ActiveControl = Me.HeaderGroup
@@ -480,9 +480,9 @@ Partial Public Class ContactForm
         Me.StatusLine.Text = "Aborted changes to Misc. Internet"
 
         ' Reset Flags.
-        SharedState.IsPinned = False
+        SharedState.IsInternetChanged = False
         ' Resetting the mode to 0 lets the next change enter edit mode again.
-        SharedState.DisplayOrder = 0
+        SharedState.InternetEditMode = 0
 
         ' Disable Apply Controls.
         Me.ClearButton2.Visible = False

@@ -60,7 +60,7 @@ Partial Public Class ContactForm
                 'bypass the login form
                 SharedState.BytesCopied = SharedState.ContactTable.Rows(0).Item("User_ID")
                 SharedState.BytesTotal = SharedState.ContactTable.Rows(0).Item("UserGroup_ID")
-                SharedState.LastError = ""
+                SharedState.CurrentUserFullName = ""
                 TryAutoLogin = True
                 AppSettings.SettingFlag02 = True
 
@@ -68,7 +68,7 @@ Partial Public Class ContactForm
                 'bypass the login form
                 SharedState.BytesCopied = SharedState.ContactTable.Rows(0).Item("User_ID")
                 SharedState.BytesTotal = SharedState.ContactTable.Rows(0).Item("UserGroup_ID")
-                SharedState.LastError = ""
+                SharedState.CurrentUserFullName = ""
                 TryAutoLogin = True
                 AppSettings.SettingFlag02 = True
 

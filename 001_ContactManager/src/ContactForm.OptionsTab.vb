@@ -9,10 +9,10 @@ Partial Public Class ContactForm
 
 #Region "Set/Get Preferences"
     Public Sub LoadPreferences()
-        ' IsDebugMode stays False while the fields are filled and is set True only at the end. An
+        ' ArePreferencesLoaded stays False while the fields are filled and is set True only at the end. An
         ' exception part way through leaves it False.
-        SharedState.IsTimerEnabled = False
-        SharedState.IsDebugMode = False
+        SharedState.ArePreferencesChanged = False
+        SharedState.ArePreferencesLoaded = False
 
         Dim oContactGroupRow As DataRow
         Dim oContactSubGroupRow As DataRow
@@ -133,7 +133,7 @@ Partial Public Class ContactForm
         End If
         TextThird.Text = AppSettings.SettingText33
         ShowHeaderCheck.Checked = Len(Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Run", "321-Contact", "")) > 0
-        SharedState.IsDebugMode = True
+        SharedState.ArePreferencesLoaded = True
     End Sub
 
     Private Sub OnPreferencesContactGroupChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.SelectedIndexChanged

@@ -95,11 +95,11 @@ Partial Public Class ContactForm
 
         ' 0 means no add or edit is in progress. While adding (1) or editing (2), this button does
         ' nothing.
-        If SharedState.CompressionLevel = 0 Then ' check for currently editing a different address.
+        If SharedState.PhoneNumberEditMode = 0 Then ' check for currently editing a different phone number.
             If SharedState.ElapsedSeconds > 0 Then
                 SharedState.ElapsedMinutes = SharedState.ElapsedSeconds
             End If
-            SharedState.CompressionLevel = 1
+            SharedState.PhoneNumberEditMode = 1
             DisablePhoneNumberInputs()
             ClearPhoneNumberInputs()
             SharedState.ElapsedSeconds = 0
@@ -144,44 +144,44 @@ Partial Public Class ContactForm
             EnablePhoneNumberInputs()
             StatusLine.Text = "Add new Phone Number"
             Me.ActiveControl = TextSecond
-        ElseIf SharedState.CompressionLevel = 1 Or SharedState.CompressionLevel = 2 Then
+        ElseIf SharedState.PhoneNumberEditMode = 1 Or SharedState.PhoneNumberEditMode = 2 Then
         End If
 
     End Sub
 
     Private Sub SavePhoneNumber(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshButton.Click
 
-        ' 1 is a new number and 2 is a change to an existing one. UseFileLock decides whether
+        ' 1 is a new number and 2 is a change to an existing one. IsPhoneNumberChanged decides whether
         ' anything is written. A new number without it is simply discarded.
-        If SharedState.CompressionLevel = 1 Then
-            If SharedState.UseFileLock = True Then
+        If SharedState.PhoneNumberEditMode = 1 Then
+            If SharedState.IsPhoneNumberChanged = True Then
                 SavePhoneNumber()
                 StatusLine.Text = "New Phone Number Saved"
             Else
                 DisablePhoneNumberInputs()
                 ClearPhoneNumberInputs()
             End If
-        ElseIf SharedState.CompressionLevel = 2 Then
-            If SharedState.UseFileLock = True Then
+        ElseIf SharedState.PhoneNumberEditMode = 2 Then
+            If SharedState.IsPhoneNumberChanged = True Then
                 SavePhoneNumber()
                 EnablePhoneNumberInputs()
                 StatusLine.Text = "Changes to Phone Number Saved"
             End If
         End If
-        SharedState.UseFileLock = 0
+        SharedState.IsPhoneNumberChanged = 0
 
         RefreshButton.Visible = False
         PrintButton.Visible = False
         ' The row count drives button visibility. DeleteButton (set default) only appears when
         ' there is more than one number to choose from.
-        SharedState.ProgressMax = LoadContactPhoneNumbers(SharedState.StopTicks)
+        SharedState.PhoneNumberCount = LoadContactPhoneNumbers(SharedState.StopTicks)
         FirstButton.Visible = True
-        If SharedState.ProgressMax > 1 Then
+        If SharedState.PhoneNumberCount > 1 Then
             DeleteButton.Visible = True
         End If
         SaveButton2.Visible = True
         ButtonEighth.Visible = True
-        If SharedState.CompressionLevel = 2 Then
+        If SharedState.PhoneNumberEditMode = 2 Then
             ' The array order must match the FilteredContacts columns, starting with the contact
             ' ID, which is also the lookup key.
             Helpers.UpdateRowFromArray(FilteredContactsSet, "FilteredContacts", New Object() {SharedState.StopTicks, DescriptionInput.Text, FolderInput.Text, TextSecond.Text, SearchTextBox.Text, LanguageBox.Text, ModeBox.Text}, SharedState.StopTicks)
@@ -192,10 +192,10 @@ Partial Public Class ContactForm
         End If
         ' The mode is reset after the search lists are updated, so later clicks start from the
         ' idle state.
-        SharedState.CompressionLevel = 0
+        SharedState.PhoneNumberEditMode = 0
         ContactPhoneNumbersGrid.Focus()
         ' An empty grid gets no current cell: .NET ignores it, Mono's DataGrid throws.
-        If SharedState.ProgressMax > 0 Then ContactPhoneNumbersGrid.CurrentCell = New DataGridCell(0, 0)
+        If SharedState.PhoneNumberCount > 0 Then ContactPhoneNumbersGrid.CurrentCell = New DataGridCell(0, 0)
 
     End Sub
 
@@ -212,16 +212,16 @@ Partial Public Class ContactForm
             LoadPhoneNumber(SharedState.ElapsedSeconds)
         End If
 
-        ' The status text depends on the mode, so it is read before CompressionLevel is reset
+        ' The status text depends on the mode, so it is read before PhoneNumberEditMode is reset
         ' below.
-        If SharedState.CompressionLevel = 1 Then
+        If SharedState.PhoneNumberEditMode = 1 Then
             StatusLine.Text = "Cancelled new Phone Number add"
-        ElseIf SharedState.CompressionLevel = 2 Then
+        ElseIf SharedState.PhoneNumberEditMode = 2 Then
             StatusLine.Text = "Aborted changes to Phone Number"
         End If
 
-        SharedState.UseFileLock = 0
-        SharedState.CompressionLevel = 0
+        SharedState.IsPhoneNumberChanged = 0
+        SharedState.PhoneNumberEditMode = 0
         ' Restores the caption of the save button.
         RefreshButton.Text = "Save"
         RefreshButton.Visible = False
@@ -229,10 +229,10 @@ Partial Public Class ContactForm
         FirstButton.Visible = True
 
         ' Remove and assign need at least one number, and set default needs two.
-        If SharedState.ProgressMax > 0 Then
+        If SharedState.PhoneNumberCount > 0 Then
             SaveButton2.Visible = True
             ButtonEighth.Visible = True
-            If SharedState.ProgressMax > 1 Then
+            If SharedState.PhoneNumberCount > 1 Then
                 DeleteButton.Visible = True
             End If
         End If
@@ -258,11 +258,11 @@ Partial Public Class ContactForm
         ClearPhoneNumberInputs()
         EnablePhoneNumberInputs()
         DeletePhoneNumber(SharedState.ElapsedSeconds)
-        SharedState.ProgressMax = LoadContactPhoneNumbers(SharedState.StopTicks)
+        SharedState.PhoneNumberCount = LoadContactPhoneNumbers(SharedState.StopTicks)
         ' The set-default button needs at least two numbers. Remove and assign need at least one.
-        If SharedState.ProgressMax < 2 Then
+        If SharedState.PhoneNumberCount < 2 Then
             DeleteButton.Visible = False
-            If SharedState.ProgressMax = 0 Then
+            If SharedState.PhoneNumberCount = 0 Then
                 DeleteButton.Visible = False
                 SaveButton2.Visible = False
                 ButtonEighth.Visible = False
@@ -322,7 +322,7 @@ Partial Public Class ContactForm
         StatusLine.Text = "Removed Phone Number: " & strStateName
         ContactPhoneNumbersGrid.Focus()
         ' An empty grid gets no current cell: .NET ignores it, Mono's DataGrid throws.
-        If SharedState.ProgressMax > 0 Then ContactPhoneNumbersGrid.CurrentCell = New DataGridCell(0, 0)
+        If SharedState.PhoneNumberCount > 0 Then ContactPhoneNumbersGrid.CurrentCell = New DataGridCell(0, 0)
 
     End Sub
 
@@ -564,7 +564,7 @@ Partial Public Class ContactForm
         ' the focus while the table is empty.
         ContactPhoneNumbersSet.Tables("ContactPhoneNumbers").DefaultView.AllowNew = False
         ContactPhoneNumbersGrid.DataSource = ContactPhoneNumbersSet.Tables("ContactPhoneNumbers")
-        ' Callers store this count in ProgressMax to decide which buttons to show.
+        ' Callers store this count in PhoneNumberCount to decide which buttons to show.
         LoadContactPhoneNumbers = ContactPhoneNumbersSet.Tables("ContactPhoneNumbers").Rows.Count
 
     End Function

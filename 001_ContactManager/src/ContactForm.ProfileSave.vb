@@ -302,14 +302,14 @@ Partial Public Class ContactForm
             End If
 
 
-            ' DR_Profile stays Nothing unless Precision is 2 on entry. From here on, 2 means
+            ' DR_Profile stays Nothing unless ProfileEditMode is 2 on entry. From here on, 2 means
             ' update an existing profile and 1 means a new row still to be inserted.
             Dim DR_Profile As DataRow
-            If SharedState.Precision = 2 Then
+            If SharedState.ProfileEditMode = 2 Then
                 ' Get Profile info
                 DR_Profile = SharedState.SortDataSet.Tables("ContactProfile").Rows.Find(SharedState.ColumnCount)
                 ' No profile row with key ColumnCount exists, so a new one is built for contact
-                ' StopTicks. Precision switches to 1 so the insert branch runs instead of the
+                ' StopTicks. ProfileEditMode switches to 1 so the insert branch runs instead of the
                 ' update.
                 If DR_Profile Is Nothing Then
                     DR_Profile = SharedState.SortDataSet.Tables("ContactProfile").NewRow
@@ -318,7 +318,7 @@ Partial Public Class ContactForm
                     DR_Profile("UserGroup_ID") = SharedState.BytesTotal
                     DR_Profile("DateTimeStamp") = Now()
                     DR_Profile("Published") = True
-                    SharedState.Precision = 1 ' change to "new" state
+                    SharedState.ProfileEditMode = 1 ' change to "new" state
                 Else
                     ' BeginEdit holds the field changes below as a proposed version until EndEdit
                     ' commits them before Update.
@@ -419,7 +419,7 @@ Partial Public Class ContactForm
                 DR_Profile("RelationType_ID") = SharedState.MinCallLength
             End If
 
-            If SharedState.Precision = 1 Then ' New Record
+            If SharedState.ProfileEditMode = 1 Then ' New Record
                 ' The row is added only after all changed fields are set, so one Update inserts it
                 ' complete.
                 SharedState.SortDataSet.Tables("ContactProfile").Rows.Add(DR_Profile)
@@ -437,7 +437,7 @@ Partial Public Class ContactForm
                 ' The table is reloaded after the insert attempt, whether or not the Update
                 ' succeeded.
                 Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.SortAdapter, SharedState.SortCommandBuilder, SharedState.SortDataSet, "ContactProfile", "", Nothing, "ContactProfile_ID", True)
-            ElseIf SharedState.Precision = 2 Then ' Update
+            ElseIf SharedState.ProfileEditMode = 2 Then ' Update
                 ' EndEdit commits the proposed values so Update sees the row as modified.
                 DR_Profile.EndEdit()
                 Try
@@ -449,7 +449,7 @@ Partial Public Class ContactForm
 
             ' Linking runs only after an insert. On the update path the Contacts row is not
             ' touched.
-            If SharedState.Precision = 1 Then ' Add pointer to the new Profile to the Contact
+            If SharedState.ProfileEditMode = 1 Then ' Add pointer to the new Profile to the Contact
                 ' DR_Profile is reused here for the Contacts row with key StopTicks. If no such
                 ' row exists, the link is skipped without a message.
                 DR_Profile = SharedState.ReportDataSet.Tables("Contacts").Rows.Find(SharedState.StopTicks)

@@ -32,16 +32,16 @@ Partial Public Class ContactForm
         ' Programmatic fills happen while controls are disabled; only user typing in an enabled
         ' control starts editing.
         If Not sender.Enabled Then Exit Sub
-        SharedState.IsLoggingEnabled = True
-        ' Precision 0 means idle and 2 means editing. Only the first change switches modes; later
+        SharedState.IsProfileChanged = True
+        ' ProfileEditMode 0 means idle and 2 means editing. Only the first change switches modes; later
         ' changes just mark their control.
-        If SharedState.Precision = 0 Then
-            SharedState.Precision = 2
+        If SharedState.ProfileEditMode = 0 Then
+            SharedState.ProfileEditMode = 2
             CommandButton47.Text = "Apply"
             CommandButton47.Visible = True
             CommandButton46.Visible = True
             StatusLine.Text = "Editing Contact Profile"
-        ElseIf SharedState.Precision = 1 Then
+        ElseIf SharedState.ProfileEditMode = 1 Then
         End If
         ' The exact type name is compared, so a class derived from ComboBox gets no auto-complete.
         If sender.GetType.Name = "ComboBox" Then
@@ -64,14 +64,14 @@ Partial Public Class ContactForm
     Private Sub SaveProfileClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandButton47.Click
         ' A save happens only in edit mode and only after a change; otherwise Apply just leaves
         ' edit mode.
-        If SharedState.Precision = 2 Then
-            If SharedState.IsLoggingEnabled Then
+        If SharedState.ProfileEditMode = 2 Then
+            If SharedState.IsProfileChanged Then
                 SaveContactProfile()
                 StatusLine.Text = "Changes to Contact Profile were Saved"
             End If
         End If
-        SharedState.IsLoggingEnabled = False
-        SharedState.Precision = 0
+        SharedState.IsProfileChanged = False
+        SharedState.ProfileEditMode = 0
         CommandButton47.Visible = False
         CommandButton46.Visible = False
         Me.ActiveControl = StatusLine
@@ -84,11 +84,11 @@ Partial Public Class ContactForm
         ClearProfileInputs()
         ' The stored record is reloaded so any unsaved edits are discarded.
         LoadContactProfile(SharedState.ColumnCount)
-        If SharedState.Precision = 2 Then
+        If SharedState.ProfileEditMode = 2 Then
             StatusLine.Text = "Editing of Contact Profile was Cancelled"
         End If
-        SharedState.Precision = 0
-        SharedState.IsLoggingEnabled = False
+        SharedState.ProfileEditMode = 0
+        SharedState.IsProfileChanged = False
 
         ' The button label goes back to "Save"; OnProfileFieldChanged sets it to "Apply" again on the
         ' next edit.
@@ -250,9 +250,9 @@ Partial Public Class ContactForm
         Dim rowNew As DataRow
         Dim rowFind As DataRow
 
-        ' When RetryDelay is 1, a new statistics row is created and linked to the contact;
+        ' When ContactEditMode is 1, a new statistics row is created and linked to the contact;
         ' otherwise only DateLastModified is stamped on the row at TotalCallLength.
-        If SharedState.RetryDelay = 1 Then
+        If SharedState.ContactEditMode = 1 Then
             rowNew = SharedState.PaymentDataSet.Tables("ContactStatistics").NewRow
             rowNew.Item("User_ID") = SharedState.BytesCopied
             rowNew.Item("UserGroup_ID") = SharedState.BytesTotal
@@ -343,15 +343,15 @@ Partial Public Class ContactForm
             Exit Sub
         End If
 
-        ' AccessLevel 1 adds a new row; 2 edits the loaded row.
-        If SharedState.AccessLevel = 1 Then
+        ' EmailAddressEditMode 1 adds a new row; 2 edits the loaded row.
+        If SharedState.EmailAddressEditMode = 1 Then
             ' Add Mode
             rowNew = SharedState.QueueDataSet.Tables("EmailAddress").NewRow
             rowNew.Item("User_ID") = SharedState.BytesCopied
             rowNew.Item("UserGroup_ID") = SharedState.BytesTotal
             rowNew.Item("DateTimeStamp") = System.DateTime.Now
             rowNew.Item("Published") = True
-        ElseIf SharedState.AccessLevel = 2 Then
+        ElseIf SharedState.EmailAddressEditMode = 2 Then
             ' Edit Mode
             If SharedState.TargetSize > 0 Then
                 rowNew = SharedState.QueueDataSet.Tables("EmailAddress").Rows.Find(SharedState.TargetSize)
@@ -373,7 +373,7 @@ Partial Public Class ContactForm
         ' Contact_ID is written in both modes, so an edited address stays tied to the current
         ' contact.
         rowNew.Item("Contact_ID") = SharedState.StopTicks
-        If SharedState.AccessLevel = 1 Then
+        If SharedState.EmailAddressEditMode = 1 Then
             SharedState.QueueDataSet.Tables("EmailAddress").Rows.Add(rowNew)
             Try
                 ' Get next EmailAddress_ID
@@ -385,7 +385,7 @@ Partial Public Class ContactForm
                 MsgBox("Update Failed:" & vbNewLine & excpt.Message)
             End Try
             Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.QueueAdapter, SharedState.QueueCommandBuilder, SharedState.QueueDataSet, "EmailAddress", "", Nothing, "EmailAddress_ID", True)
-        ElseIf SharedState.AccessLevel = 2 Then
+        ElseIf SharedState.EmailAddressEditMode = 2 Then
             rowNew.EndEdit()
             Try
                 SharedState.QueueAdapter.Update(SharedState.QueueDataSet, "EmailAddress")
@@ -393,7 +393,7 @@ Partial Public Class ContactForm
                 MsgBox("Update Failed:" & vbNewLine & excpt.Message)
             End Try
         End If
-        If SharedState.AccessLevel = 1 Then
+        If SharedState.EmailAddressEditMode = 1 Then
             rowFind = SharedState.ReportDataSet.Tables("Contacts").Rows.Find(SharedState.StopTicks)
             If Not (rowFind Is Nothing) Then
                 ' The "0" prefix makes a null link read as 0, so only the first address added is
@@ -443,11 +443,11 @@ SkipAddingInfoID:
     End Sub
     Private Sub BeginEmailEditing(ByVal sender As Object, ByVal e As System.EventArgs) Handles SearchTextBox2.TextChanged, ComboThird.TextChanged
         If Not sender.Enabled Then Exit Sub
-        SharedState.IsHidden = True
+        SharedState.IsEmailAddressChanged = True
         ' Typing moves the idle state (0) into edit mode (2). In add mode (1) typing keeps add
         ' mode.
-        If SharedState.AccessLevel = 0 Then
-            SharedState.AccessLevel = 2
+        If SharedState.EmailAddressEditMode = 0 Then
+            SharedState.EmailAddressEditMode = 2
             CommandButton57.Text = "Apply"
             CommandButton57.Visible = True
             CommandButton56.Visible = True
@@ -459,7 +459,7 @@ SkipAddingInfoID:
             CommandButton59.Visible = False
 
             StatusLine.Text = "Editing Email Address"
-        ElseIf SharedState.AccessLevel = 1 Then
+        ElseIf SharedState.EmailAddressEditMode = 1 Then
             ' Do nothing
         End If
         If sender.GetType.Name = "ComboBox" Then
@@ -518,11 +518,11 @@ SkipAddingInfoID:
     End Sub
     Private Sub AddNewEmailAddress(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button4.Click
         ' Adding can start only from the idle state.
-        If SharedState.AccessLevel = 0 Then
+        If SharedState.EmailAddressEditMode = 0 Then
             If SharedState.LastRestoreTicks > 0 Then
                 SharedState.LastRepairTicks = SharedState.LastRestoreTicks
             End If
-            SharedState.AccessLevel = 1
+            SharedState.EmailAddressEditMode = 1
             DisableEmailFields()
             ClearEmailFields()
             ' While adding, no grid row counts as selected.
@@ -536,7 +536,7 @@ SkipAddingInfoID:
             EnableEmailFields()
             StatusLine.Text = "Add new Email Address"
             Me.ActiveControl = SearchTextBox2  ' Email Address
-        ElseIf SharedState.AccessLevel = 1 Or SharedState.AccessLevel = 2 Then
+        ElseIf SharedState.EmailAddressEditMode = 1 Or SharedState.EmailAddressEditMode = 2 Then
             ' Do nothing
         End If
     End Sub

@@ -16,7 +16,7 @@ Partial Public Class ContactForm
         Helpers.RestoreFormSize(Me)
 
         ' A user with no saved window size has not used the program before.
-        SharedState.IsPaused = SharedState.GroupDataSet.Tables("FormSizes").Select("User_ID = '" & SharedState.BytesCopied & "'").Length = 0
+        SharedState.IsFirstRun = SharedState.GroupDataSet.Tables("FormSizes").Select("User_ID = '" & SharedState.BytesCopied & "'").Length = 0
 
         PopulateDropDowns()
         LoadPreferences()
@@ -42,7 +42,7 @@ Partial Public Class ContactForm
 
         LoadContacts("", "")
         SearchContactsGrid.DataSource = FilteredContactsSet.Tables("FilteredContacts")
-        SharedState.IsAutoRefreshEnabled = FilteredContactsSet.Tables("FilteredContacts").Rows.Count = 0
+        SharedState.PromptForFirstContact = FilteredContactsSet.Tables("FilteredContacts").Rows.Count = 0
         LoadBusinesses("", "")
         SearchBusinessesGrid.DataSource = FilteredBusinessesSet.Tables("FilteredBusinesses")
         ' Chosen before the notes are loaded: with notes, its handler sets the grid's current cell, which

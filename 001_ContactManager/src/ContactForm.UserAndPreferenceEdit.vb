@@ -45,9 +45,9 @@ Partial Public Class ContactForm
 
     Private Sub BeginEditUser(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FromPageTextBox.TextChanged, ToPageTextBox.TextChanged, CopiesTextBox.TextChanged
 
-        If SharedState.ShowAdvancedOptions And Not SharedState.AllowRestore And SharedState.MaxRetries = 0 Then
-            SharedState.AllowRestore = True
-            SharedState.MaxRetries = 2
+        If SharedState.IsUserLoaded And Not SharedState.IsUserChanged And SharedState.UserEditMode = 0 Then
+            SharedState.IsUserChanged = True
+            SharedState.UserEditMode = 2
             CancelButton2.Visible = True
             PrintButton2.Visible = True
             StatusLine.Text = "Editing User"
@@ -56,7 +56,7 @@ Partial Public Class ContactForm
 
 
     Private Sub SaveUser(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton2.Click
-        If SharedState.MaxRetries = 2 Then
+        If SharedState.UserEditMode = 2 Then
             If TrySaveUserRecord() = True Then
                 LoadUserFields()
                 If ToPageTextBox.Text = "default" Then
@@ -71,9 +71,9 @@ Partial Public Class ContactForm
                 End If
                 CancelButton2.Visible = False
                 PrintButton2.Visible = False
-                SharedState.AllowRestore = False
-                SharedState.ShowAdvancedOptions = True
-                SharedState.MaxRetries = 0
+                SharedState.IsUserChanged = False
+                SharedState.IsUserLoaded = True
+                SharedState.UserEditMode = 0
 
                 StatusLine.Text = "Changes to User were Saved"
             End If
@@ -82,9 +82,9 @@ Partial Public Class ContactForm
     End Sub
     Private Sub CancelUserEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton2.Click
 
-        If SharedState.MaxRetries = 2 Then
+        If SharedState.UserEditMode = 2 Then
             LoadUserFields()
-            SharedState.MaxRetries = 0
+            SharedState.UserEditMode = 0
             Me.ActiveControl = StatusLine
             StatusLine.Text = "Changes to User were cancelled"
         End If
@@ -136,8 +136,8 @@ Partial Public Class ContactForm
     End Function
     Private Sub LoadUserFields()
 
-        SharedState.AllowRestore = False
-        SharedState.ShowAdvancedOptions = False
+        SharedState.IsUserChanged = False
+        SharedState.IsUserLoaded = False
 
         Dim userRow As DataRow
         userRow = SharedState.ContactDataSet.Tables("Users").Rows(0)
@@ -146,7 +146,7 @@ Partial Public Class ContactForm
         CopiesTextBox.Text = "" & userRow("UserPassWord")
         FromPageTextBox.Text = "" & userRow("UserFullName")
 
-        SharedState.ShowAdvancedOptions = True
+        SharedState.IsUserLoaded = True
 
     End Sub
     Private Sub HighlightPreferenceFieldOnEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.Enter, cboOptionsPreferencesContactSubGroup.Enter, cboOptionsPreferencesCountry.Enter, cboOptionsPreferencesProvinceState.Enter, cboOptionsPreferencesCityTown.Enter, mskOptionsPreferencesCTEnd.Enter, MaskedDateBox.Enter, FirstRecipientCombo.Enter, SecondRecipientCombo.Enter, ThirdRecipientCombo.Enter, FourthRecipientCombo.Enter, SecondMaskedDateBox.Enter
@@ -166,9 +166,9 @@ Partial Public Class ContactForm
       FilterCombo.TextChanged, TextThird.TextChanged, ListFilterCombo.TextChanged, TextFourth.TextChanged, StatusCombo.TextChanged
 
         ' set the edting flags
-        If SharedState.IsDebugMode And Not SharedState.IsTimerEnabled And SharedState.DefaultHour = 0 Then
-            SharedState.IsTimerEnabled = True
-            SharedState.DefaultHour = 2
+        If SharedState.ArePreferencesLoaded And Not SharedState.ArePreferencesChanged And SharedState.PreferencesEditMode = 0 Then
+            SharedState.ArePreferencesChanged = True
+            SharedState.PreferencesEditMode = 2
             PageDownButton.Visible = True      'display save button
             PageUpButton.Visible = True      'display cancel button
             StatusLine.Text = "Editing Preferences"
@@ -185,7 +185,7 @@ Partial Public Class ContactForm
 
     End Sub
     Private Sub SavePreferences(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageDownButton.Click
-        If SharedState.DefaultHour = 2 Then
+        If SharedState.PreferencesEditMode = 2 Then
             SaveContactPreferences()
             LoadPreferences()
             SaveColorPreferences()
@@ -193,16 +193,15 @@ Partial Public Class ContactForm
             RefreshPreferenceControls()
             PageDownButton.Visible = False
             PageUpButton.Visible = False
-            SharedState.IsTimerEnabled = False
-            SharedState.IsDebugMode = True
-            SharedState.DefaultHour = 0
+            SharedState.ArePreferencesChanged = False
+            SharedState.ArePreferencesLoaded = True
+            SharedState.PreferencesEditMode = 0
 
-            ' check if we entered preferences from a modal dialog (Browse Codes or Make Call)
-            ' if so and the save button has been selected then save the settings and
-            ' return to the call or browse codes screen
-            If SharedState.IsStopped = True Then
+            ' check if we came here from the first-start prompt; if so, go back to the
+            ' Search tab once the settings are saved
+            If SharedState.IsFirstRunSetup = True Then
                 MainTabs.SelectedTab = SitesTab
-                SharedState.IsStopped = False
+                SharedState.IsFirstRunSetup = False
                 MsgBox("Your Preferences were saved.")
             Else
                 StatusLine.Text = "Changes to Preferences were Saved"
@@ -214,10 +213,10 @@ Partial Public Class ContactForm
     Private Sub CancelPreferencesEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageUpButton.Click
 
 
-        If SharedState.DefaultHour = 2 Then
+        If SharedState.PreferencesEditMode = 2 Then
             LoadPreferences()
-            SharedState.DefaultHour = 0
-            SharedState.IsTimerEnabled = False
+            SharedState.PreferencesEditMode = 0
+            SharedState.ArePreferencesChanged = False
             StatusLine.Text = "Changes to Preferences were cancelled"
             Me.ActiveControl = StatusLine
 

@@ -104,7 +104,7 @@ Module Helpers
             Else
                 SharedState.BytesCopied = CLng(drUser("User_ID"))
                 ' Prefixing "" turns a DBNull full name into an empty string.
-                SharedState.LastError = "" & drUser("UserFullName")
+                SharedState.CurrentUserFullName = "" & drUser("UserFullName")
                 AppSettings.SettingFlag02 = True
             End If
         Else

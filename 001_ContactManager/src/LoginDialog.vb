@@ -51,7 +51,7 @@ Public Class LoginDialog
                 SharedState.ConversationAdapter.Update(SharedState.ConversationDataSet, "SystemParameters")
                 SharedState.BytesCopied = CLng(myUserDataRow("User_ID"))
                 SharedState.BytesTotal = CLng(myUserDataRow("UserGroup_ID"))
-                SharedState.LastError = CType("" & myUserDataRow("UserFullName"), String)
+                SharedState.CurrentUserFullName = CType("" & myUserDataRow("UserFullName"), String)
                 AppSettings.SettingFlag02 = True
                 Me.Close()
                 Exit Sub

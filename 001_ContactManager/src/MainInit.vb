@@ -34,9 +34,9 @@ Module MainInit
         DbMaintenance.ImportPendingXmlFiles()
 
         ' Started with Windows (the Run key adds -silent): the window stays in the tray.
-        SharedState.IsRepairRunning = InStr(Command(), "-silent") > 0
+        SharedState.IsSilentStart = InStr(Command(), "-silent") > 0
         ' No SMTP server saved yet: the SMTP settings dialog opens with the window.
-        SharedState.IsDirty = Len(AppSettings.SettingText32) = 0
+        SharedState.IsSmtpSetupNeeded = Len(AppSettings.SettingText32) = 0
 
         AddHandler Application.ThreadException, AddressOf ShowUnhandledError
         SharedWindowRegistry.MainWindow = New ContactForm

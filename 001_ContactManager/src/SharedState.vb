@@ -16,7 +16,7 @@ Module SharedState
 
     Public IsBackupRunning As Boolean
 
-    Public IsRepairRunning As Boolean
+    Public IsSilentStart As Boolean
 
     ''' <summary>
     ''' Permanent Connection String
@@ -43,13 +43,13 @@ Module SharedState
     ''' </summary>
     Public StartedAt As Date = Now
     Public ProgressStep As Integer
-    Public ProgressMax As Integer
-    Public RetryCount As Integer
-    Public TotalFiles As Integer
-    Public CompletedFiles As Integer
+    Public PhoneNumberCount As Integer
+    Public EmailAddressCount As Integer
+    Public AddressCount As Integer
+    Public NoteCount As Integer
     Public BytesCopied As Long
     Public BytesTotal As Long
-    Public LastError As String
+    Public CurrentUserFullName As String
     Public StartTicks As Long
     Public StopTicks As Long
     Public PauseTicks As Long
@@ -94,32 +94,32 @@ Module SharedState
     Public ImportRowCount As Long
     Public ImportPath As String
     Public ExportPath As String
-    Public IsTimerEnabled As Boolean
-    Public IsDebugMode As Boolean
-    Public DefaultHour As Byte
-    Public ShowAdvancedOptions As Boolean
-    Public AllowRestore As Boolean
-    Public MaxRetries As Byte
-    Public RetryDelay As Byte
-    Public IsCompressed As Boolean
-    Public CompressionLevel As Byte
-    Public UseFileLock As Boolean
-    Public LockTimeout As Byte
-    Public IsReadOnly As Boolean
-    Public AccessLevel As Byte
-    Public IsHidden As Boolean
-    Public DisplayOrder As Byte
-    Public IsPinned As Boolean
-    Public PinnedOrder As Byte
-    Public SortKey As Byte
-    Public SortDirection As Byte
-    Public GroupLevel As Byte
-    Public ColumnWidth As Byte
+    Public ArePreferencesChanged As Boolean
+    Public ArePreferencesLoaded As Boolean
+    Public PreferencesEditMode As Byte
+    Public IsUserLoaded As Boolean
+    Public IsUserChanged As Boolean
+    Public UserEditMode As Byte
+    Public ContactEditMode As Byte
+    Public IsContactChanged As Boolean
+    Public PhoneNumberEditMode As Byte
+    Public IsPhoneNumberChanged As Boolean
+    Public AddressEditMode As Byte
+    Public IsAddressChanged As Boolean
+    Public EmailAddressEditMode As Byte
+    Public IsEmailAddressChanged As Boolean
+    Public InternetEditMode As Byte
+    Public IsInternetChanged As Boolean
+    Public IcqSaveMode As Byte
+    Public MsnMessengerSaveMode As Byte
+    Public WebAddressSaveMode As Byte
+    Public IpAddressSaveMode As Byte
+    Public NoteEditMode As Byte
     Public ShowGridLines As Boolean
-    Public ShowHeaders As Boolean
-    Public ShowTotals As Boolean
-    Public Precision As Byte
-    Public IsLoggingEnabled As Boolean
+    Public TrackNoteChanges As Boolean
+    Public IsImageLoaded As Boolean
+    Public ProfileEditMode As Byte
+    Public IsProfileChanged As Boolean
     Public ConnectionText As String
     ''' <summary>
     ''' Connections start as Nothing and must be created and opened before use.
@@ -300,11 +300,11 @@ Module SharedState
     ''' These two flags default to on; every other Boolean here starts False.
     ''' </summary>
     Public IsAutoSaveEnabled As Boolean = True
-    Public IsAutoRefreshEnabled As Boolean = True
+    Public PromptForFirstContact As Boolean = True
 
-    Public IsPaused As Boolean
-    Public IsStopped As Boolean
-    Public IsDirty As Boolean
+    Public IsFirstRun As Boolean
+    Public IsFirstRunSetup As Boolean
+    Public IsSmtpSetupNeeded As Boolean
     Public IsVisible As Boolean
     Public LastUpdateTicks As Long
     ''' <summary>

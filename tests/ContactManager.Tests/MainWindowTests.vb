@@ -159,7 +159,7 @@ Public Class MainWindowTests
         Using install As New Install(2)
             Dim form As ContactForm = StartSettledUser(install)
             ' What Sub Main sets when the command line holds -silent, as the Run value does.
-            SharedState.IsRepairRunning = True
+            SharedState.IsSilentStart = True
             Handle(form, "OnMainFormActivated")
             Assert.False(form.Visible)
             Assert.True(form.TrayIcon.Visible)

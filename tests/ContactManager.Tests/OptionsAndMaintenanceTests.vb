@@ -136,7 +136,7 @@ Public Class OptionsAndMaintenanceTests
                 install.Start()
                 Assert.False(signIn.Enabled, "no sign-in window")
             End Using
-            Assert.Equal("Alice Smith", SharedState.LastError)
+            Assert.Equal("Alice Smith", SharedState.CurrentUserFullName)
             Assert.Equal("alice", install.Scalar("Users.mdb", "SELECT LastLoginUserName FROM SystemParameters"))
         End Using
     End Sub

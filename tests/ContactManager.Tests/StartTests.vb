@@ -13,7 +13,7 @@ Public Class StartTests
             Assert.Equal(1, form.SearchContactsGrid.DataSource.Rows.Count)
             Assert.Equal("Family", form.SettingsTree.Nodes(0).Text)
             Assert.True(form.LanguageBox.Items.Contains("Family"))
-            Assert.False(SharedState.IsAutoRefreshEnabled)
+            Assert.False(SharedState.PromptForFirstContact)
         End Using
     End Sub
 
