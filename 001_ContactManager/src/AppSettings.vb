@@ -6,18 +6,18 @@ Imports System.Drawing
 Imports System.Data.OleDb
 Module AppSettings
 
-    Public CurrentSettings As SettingsRecord
+    Public ErrorReportInfo As SettingsRecord
     Public Structure SettingsRecord
-        Dim Field01 As String
-        Dim Field02 As String
-        Dim Timestamp01 As Date
-        Dim Timestamp02 As Date
-        Dim Field03 As String
-        Dim Field04 As String
-        Dim Field05 As String
-        Dim Field06 As String
-        Dim Field07 As String
-        Dim Field08 As String
+        Dim ExecutableName As String
+        Dim ExecutableBuild As String
+        Dim ErrorDate As Date
+        Dim ErrorTime As Date
+        Dim MachineName As String
+        Dim UserName As String
+        Dim ErrorMessage As String
+        Dim ErrorSource As String
+        Dim ErrorNote As String
+        Dim ErrorStackTrace As String
     End Structure
     Public SettingText01 As String
     Public SettingText02 As String
@@ -37,27 +37,27 @@ Module AppSettings
     Public SettingText16 As String
     Public SettingText17 As String
     Public SettingText18 As String
-    Public SettingText19 As String
+    Public DbConnectionString As String
     Public SettingText20 As String
-    Public SettingText21 As String
+    Public DbProvider As String
     Public SettingFlag01 As Boolean
-    Public SettingText22 As String
-    Public SettingText23 As String
+    Public ResourcePath As String
+    Public ResourceDb As String
 
-    Public SettingText24 As String
-    Public SettingText25 As String
-    Public SettingText26 As String
-    Public SettingText27 As String
-    Public SettingText28 As String
-    Public SettingText29 As String
-    Public SettingFlag02 As Boolean
+    Public UserPreferencesPath As String
+    Public UserPreferencesDb As String
+    Public UserDataPath As String
+    Public UserDataDb As String
+    Public PicturesPath As String
+    Public AppStartupPath As String
+    Public IsLoggedIn As Boolean
     Public SettingByte As Byte
     Public SettingsHostForm As Form
 
     Public SettingText30 As String
     Public SettingText31 As String
-    Public SettingText32 As String
-    Public SettingText33 As String
+    Public SmtpServer As String
+    Public SmtpEmailAddress As String
 
     Public SelectedTextColor As Color
     Public SelectedBackColor As Color

@@ -200,7 +200,7 @@ Partial Public Class ContactForm
 
         If SharedState.IsVisible = True Then
             ' Save the Image as a JPG file.
-            SharedState.ImportPath = AppSettings.SettingText28
+            SharedState.ImportPath = AppSettings.PicturesPath
             ' With no name typed, a persisted counter names the file. For example, counter 41
             ' becomes 42 and the file is "Img00042.jpg". The five-digit padding only sets a
             ' minimum, so 100000 gives six digits.
@@ -471,7 +471,7 @@ Partial Public Class ContactForm
 #End Region
 #Region "LoadContactImage"
     ''' <summary>
-    ''' The stored PathName is tried first, then the SettingText28 folder, and then an error label
+    ''' The stored PathName is tried first, then the PicturesPath folder, and then an error label
     ''' is shown. IsImageLoaded stays False throughout so SizeModeChanged ignores changes made while
     ''' loading.
     ''' </summary>
@@ -502,7 +502,7 @@ Partial Public Class ContactForm
 
             Catch
                 Try
-                    i45 = Helpers.ImageFromFile(AppSettings.SettingText28 & "\" & SharedState.ExportPath)
+                    i45 = Helpers.ImageFromFile(AppSettings.PicturesPath & "\" & SharedState.ExportPath)
                     PicContactImage.Image = Helpers.CreateThumbnail(i45, PicContactImage.Width, PicContactImage.Height, True)
                     PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
                     CancelButton3.Visible = True

@@ -62,7 +62,7 @@ Partial Public Class ContactForm
                 SharedState.BytesTotal = SharedState.ContactTable.Rows(0).Item("UserGroup_ID")
                 SharedState.CurrentUserFullName = ""
                 TryAutoLogin = True
-                AppSettings.SettingFlag02 = True
+                AppSettings.IsLoggedIn = True
 
             ElseIf Len(SharedState.ContactTable.Rows(0).Item("UserPassword")) = 0 Then
                 'bypass the login form
@@ -70,7 +70,7 @@ Partial Public Class ContactForm
                 SharedState.BytesTotal = SharedState.ContactTable.Rows(0).Item("UserGroup_ID")
                 SharedState.CurrentUserFullName = ""
                 TryAutoLogin = True
-                AppSettings.SettingFlag02 = True
+                AppSettings.IsLoggedIn = True
 
             End If
         End If
@@ -91,7 +91,7 @@ Partial Public Class ContactForm
 
         ' The result always comes from this flag, so a flag that was already set also counts as
         ' signed in.
-        TryAutoLogin = AppSettings.SettingFlag02
+        TryAutoLogin = AppSettings.IsLoggedIn
     End Function
 
     Private Sub HookButtonHoverEvents(ByVal ctl As Control)

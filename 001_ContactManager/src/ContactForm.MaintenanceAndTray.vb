@@ -25,7 +25,7 @@ Partial Public Class ContactForm
         Try
             ' Renaming first keeps the original until the copy succeeds. If this step fails
             ' nothing has changed, so only the cursor and progress bar are reset.
-            Rename(AppSettings.SettingText22 & "\" & AppSettings.SettingText23, AppSettings.SettingText22 & "\_" & AppSettings.SettingText23)
+            Rename(AppSettings.ResourcePath & "\" & AppSettings.ResourceDb, AppSettings.ResourcePath & "\_" & AppSettings.ResourceDb)
         Catch ex As Exception
             MsgBox("Restore Failed!" & vbCrLf & ex.Message)
             ProgressThird.Visible = False
@@ -35,11 +35,11 @@ Partial Public Class ContactForm
 
         'restore file
         Try
-            FileCopy(BackupFilesPath & "\" & AppSettings.SettingText23, AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
+            FileCopy(BackupFilesPath & "\" & AppSettings.ResourceDb, AppSettings.ResourcePath & "\" & AppSettings.ResourceDb)
             restored = True
         Catch ex As Exception
             ' Puts the original back under its own name.
-            Rename(AppSettings.SettingText22 & "\_" & AppSettings.SettingText23, AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
+            Rename(AppSettings.ResourcePath & "\_" & AppSettings.ResourceDb, AppSettings.ResourcePath & "\" & AppSettings.ResourceDb)
             MsgBox("Restore Failed!" & vbCrLf & ex.Message)
             ProgressThird.Visible = False
             Cursor = Cursors.Arrow
@@ -50,12 +50,12 @@ Partial Public Class ContactForm
         ProgressThird.Value = 2
         'Rename files
         Try
-            Rename(AppSettings.SettingText24 & "\" & AppSettings.SettingText25, AppSettings.SettingText24 & "\_" & AppSettings.SettingText25)
+            Rename(AppSettings.UserPreferencesPath & "\" & AppSettings.UserPreferencesDb, AppSettings.UserPreferencesPath & "\_" & AppSettings.UserPreferencesDb)
         Catch ex As Exception
             ' The first database was already replaced, so its restored copy is deleted before the
             ' original is renamed back. Rename fails when the new name already exists.
-            Kill(AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
-            Rename(AppSettings.SettingText22 & "\_" & AppSettings.SettingText23, AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
+            Kill(AppSettings.ResourcePath & "\" & AppSettings.ResourceDb)
+            Rename(AppSettings.ResourcePath & "\_" & AppSettings.ResourceDb, AppSettings.ResourcePath & "\" & AppSettings.ResourceDb)
             MsgBox("Restore Failed!" & vbCrLf & ex.Message)
             ProgressThird.Visible = False
             Cursor = Cursors.Arrow
@@ -63,13 +63,13 @@ Partial Public Class ContactForm
         End Try
         'restore file
         Try
-            FileCopy(BackupFilesPath & "\" & AppSettings.SettingText25, AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
+            FileCopy(BackupFilesPath & "\" & AppSettings.UserPreferencesDb, AppSettings.UserPreferencesPath & "\" & AppSettings.UserPreferencesDb)
             restored = True
         Catch ex As Exception
-            Kill(AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
-            Rename(AppSettings.SettingText22 & "\_" & AppSettings.SettingText23, AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
-            If Len(Dir(AppSettings.SettingText24 & "\" & AppSettings.SettingText25)) > 0 Then Kill(AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
-            Rename(AppSettings.SettingText24 & "\_" & AppSettings.SettingText25, AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
+            Kill(AppSettings.ResourcePath & "\" & AppSettings.ResourceDb)
+            Rename(AppSettings.ResourcePath & "\_" & AppSettings.ResourceDb, AppSettings.ResourcePath & "\" & AppSettings.ResourceDb)
+            If Len(Dir(AppSettings.UserPreferencesPath & "\" & AppSettings.UserPreferencesDb)) > 0 Then Kill(AppSettings.UserPreferencesPath & "\" & AppSettings.UserPreferencesDb)
+            Rename(AppSettings.UserPreferencesPath & "\_" & AppSettings.UserPreferencesDb, AppSettings.UserPreferencesPath & "\" & AppSettings.UserPreferencesDb)
             MsgBox("Restore Failed!" & vbCrLf & ex.Message)
             ProgressThird.Visible = False
             Cursor = Cursors.Arrow
@@ -82,12 +82,12 @@ Partial Public Class ContactForm
         ProgressThird.Value = 3
         'Rename files
         Try
-            Rename(AppSettings.SettingText26 & "\" & AppSettings.SettingText27, AppSettings.SettingText26 & "\_" & AppSettings.SettingText27)
+            Rename(AppSettings.UserDataPath & "\" & AppSettings.UserDataDb, AppSettings.UserDataPath & "\_" & AppSettings.UserDataDb)
         Catch ex As Exception
-            Kill(AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
-            Rename(AppSettings.SettingText22 & "\_" & AppSettings.SettingText23, AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
-            Kill(AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
-            Rename(AppSettings.SettingText24 & "\_" & AppSettings.SettingText25, AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
+            Kill(AppSettings.ResourcePath & "\" & AppSettings.ResourceDb)
+            Rename(AppSettings.ResourcePath & "\_" & AppSettings.ResourceDb, AppSettings.ResourcePath & "\" & AppSettings.ResourceDb)
+            Kill(AppSettings.UserPreferencesPath & "\" & AppSettings.UserPreferencesDb)
+            Rename(AppSettings.UserPreferencesPath & "\_" & AppSettings.UserPreferencesDb, AppSettings.UserPreferencesPath & "\" & AppSettings.UserPreferencesDb)
             MsgBox("Restore Failed!" & vbCrLf & ex.Message)
             ProgressThird.Visible = False
             Cursor = Cursors.Arrow
@@ -95,15 +95,15 @@ Partial Public Class ContactForm
         End Try
         'restore file
         Try
-            FileCopy(BackupFilesPath & "\" & AppSettings.SettingText27, AppSettings.SettingText26 & "\" & AppSettings.SettingText27)
+            FileCopy(BackupFilesPath & "\" & AppSettings.UserDataDb, AppSettings.UserDataPath & "\" & AppSettings.UserDataDb)
             restored = True
         Catch ex As Exception
-            Kill(AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
-            Rename(AppSettings.SettingText22 & "\_" & AppSettings.SettingText23, AppSettings.SettingText22 & "\" & AppSettings.SettingText23)
-            Kill(AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
-            Rename(AppSettings.SettingText24 & "\_" & AppSettings.SettingText25, AppSettings.SettingText24 & "\" & AppSettings.SettingText25)
-            If Len(Dir(AppSettings.SettingText26 & "\" & AppSettings.SettingText27)) > 0 Then Kill(AppSettings.SettingText26 & "\" & AppSettings.SettingText27)
-            Rename(AppSettings.SettingText26 & "\_" & AppSettings.SettingText27, AppSettings.SettingText26 & "\" & AppSettings.SettingText27)
+            Kill(AppSettings.ResourcePath & "\" & AppSettings.ResourceDb)
+            Rename(AppSettings.ResourcePath & "\_" & AppSettings.ResourceDb, AppSettings.ResourcePath & "\" & AppSettings.ResourceDb)
+            Kill(AppSettings.UserPreferencesPath & "\" & AppSettings.UserPreferencesDb)
+            Rename(AppSettings.UserPreferencesPath & "\_" & AppSettings.UserPreferencesDb, AppSettings.UserPreferencesPath & "\" & AppSettings.UserPreferencesDb)
+            If Len(Dir(AppSettings.UserDataPath & "\" & AppSettings.UserDataDb)) > 0 Then Kill(AppSettings.UserDataPath & "\" & AppSettings.UserDataDb)
+            Rename(AppSettings.UserDataPath & "\_" & AppSettings.UserDataDb, AppSettings.UserDataPath & "\" & AppSettings.UserDataDb)
             MsgBox("Restore Failed!" & vbCrLf & ex.Message)
             ProgressThird.Visible = False
             Cursor = Cursors.Arrow
@@ -117,9 +117,9 @@ Partial Public Class ContactForm
         If restored Then
             ' The underscore copies are deleted only now, after all three copies succeeded,
             ' because the rollback paths above depend on them.
-            Kill(AppSettings.SettingText22 & "\_" & AppSettings.SettingText23)
-            Kill(AppSettings.SettingText24 & "\_" & AppSettings.SettingText25)
-            Kill(AppSettings.SettingText26 & "\_" & AppSettings.SettingText27)
+            Kill(AppSettings.ResourcePath & "\_" & AppSettings.ResourceDb)
+            Kill(AppSettings.UserPreferencesPath & "\_" & AppSettings.UserPreferencesDb)
+            Kill(AppSettings.UserDataPath & "\_" & AppSettings.UserDataDb)
             MsgBox("Database Restore Complete." & vbCrLf & "You need to restart " & AppSettings.SettingText01, MsgBoxStyle.OkOnly)
             ' End stops the process at once without the normal form closing, so the tray icon is
             ' cleared first.
@@ -138,22 +138,22 @@ Partial Public Class ContactForm
         LabelTwelfth.Visible = True
         ProgressFirst.Visible = True
         ProgressFirst.Value = 1
-        LabelTwelfth.Text = "Compacting/Repairing " & AppSettings.SettingText23 & " ..."
+        LabelTwelfth.Text = "Compacting/Repairing " & AppSettings.ResourceDb & " ..."
         ' DoEvents lets the label and progress bar repaint before the next call blocks the UI
         ' thread.
         System.Windows.Forms.Application.DoEvents()
         Dim succeeded As Boolean
-        If Helpers.CompactAndRepairDatabase(AppSettings.SettingText22, AppSettings.SettingText23, MainConnectionSuffix, MainConnectionOptions) Then
+        If Helpers.CompactAndRepairDatabase(AppSettings.ResourcePath, AppSettings.ResourceDb, ResourceConnectionSuffix, ResourceConnectionOptions) Then
             succeeded = True
         End If
         ProgressFirst.Value = 2
-        LabelTwelfth.Text = "Compacting/Repairing " & AppSettings.SettingText25 & " ..."
+        LabelTwelfth.Text = "Compacting/Repairing " & AppSettings.UserPreferencesDb & " ..."
         System.Windows.Forms.Application.DoEvents()
-        If Not Helpers.CompactAndRepairDatabase(AppSettings.SettingText24, AppSettings.SettingText25, RepairConnectionSuffix, RepairConnectionOptions) Then succeeded = False
+        If Not Helpers.CompactAndRepairDatabase(AppSettings.UserPreferencesPath, AppSettings.UserPreferencesDb, UserPreferencesConnectionSuffix, UserPreferencesConnectionOptions) Then succeeded = False
         ProgressFirst.Value = 3
-        LabelTwelfth.Text = "Compacting/Repairing " & AppSettings.SettingText27 & " ..."
+        LabelTwelfth.Text = "Compacting/Repairing " & AppSettings.UserDataDb & " ..."
         System.Windows.Forms.Application.DoEvents()
-        If Not Helpers.CompactAndRepairDatabase(AppSettings.SettingText26, AppSettings.SettingText27, BackupConnectionSuffix, BackupConnectionOptions) Then succeeded = False
+        If Not Helpers.CompactAndRepairDatabase(AppSettings.UserDataPath, AppSettings.UserDataDb, UserDataConnectionSuffix, UserDataConnectionOptions) Then succeeded = False
         Cursor = Cursors.Arrow
         LabelTwelfth.Visible = False
         ProgressFirst.Visible = False

@@ -64,9 +64,9 @@ Partial Public Class ContactForm
             ' files. Without it, Process.Start would try to run the PDF as a program.
             objProcessInfo.UseShellExecute = True
             objProcessInfo.WindowStyle = ProcessWindowStyle.Maximized
-            ' If SettingText29 is "C:\Docs", the path becomes "C:\Docs\" followed by the manual's
+            ' If AppStartupPath is "C:\Docs", the path becomes "C:\Docs\" followed by the manual's
             ' file name. A trailing backslash in the setting gives a doubled separator.
-            objProcessInfo.FileName = (AppSettings.SettingText29 & "\" & strManualName)
+            objProcessInfo.FileName = (AppSettings.AppStartupPath & "\" & strManualName)
 
             Try
                 'NOTE: The “UseShellExecute = True” is important for this to work

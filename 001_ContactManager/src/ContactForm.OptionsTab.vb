@@ -126,12 +126,12 @@ Partial Public Class ContactForm
         CategoryBox.Text = _contactRecord.Detail
         SortOrderCombo.Text = _contactRecord.Remarks
 
-        ' An empty SettingText32 keeps whatever TextFourth already holds, while SettingText33 is
+        ' An empty SmtpServer keeps whatever TextFourth already holds, while SmtpEmailAddress is
         ' always copied.
-        If Len(AppSettings.SettingText32) > 0 Then
-            TextFourth.Text = AppSettings.SettingText32
+        If Len(AppSettings.SmtpServer) > 0 Then
+            TextFourth.Text = AppSettings.SmtpServer
         End If
-        TextThird.Text = AppSettings.SettingText33
+        TextThird.Text = AppSettings.SmtpEmailAddress
         ShowHeaderCheck.Checked = Len(Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Run", "321-Contact", "")) > 0
         SharedState.ArePreferencesLoaded = True
     End Sub
@@ -605,10 +605,10 @@ Partial Public Class ContactForm
         ' Prefixing "" guards against a Nothing Text.
         If Len("" & TextFifth.Text) = 0 Then
             If MessageBox.Show("You have not specified a folder for the backup," & vbCrLf & _
-                "Use the default of: " & AppSettings.SettingText29 & "\" & AppSettings.SettingText26 & "Backup?", _
+                "Use the default of: " & AppSettings.AppStartupPath & "\" & AppSettings.UserDataPath & "Backup?", _
                 "Backup " & AppSettings.SettingText01 & " Data", _
                 MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                TextFifth.Text = AppSettings.SettingText29 & "\" & AppSettings.SettingText26 & "Backup"
+                TextFifth.Text = AppSettings.AppStartupPath & "\" & AppSettings.UserDataPath & "Backup"
                 sPath = TextFifth.Text
                 Try
                     ' An existing folder makes MkDir throw, and that error is ignored.
@@ -622,7 +622,7 @@ Partial Public Class ContactForm
             sPath = TextFifth.Text
             ' Backing up into one of the three source folders is refused; the paths are compared
             ' as exact strings.
-            If sPath = AppSettings.SettingText22 Or sPath = AppSettings.SettingText24 Or sPath = AppSettings.SettingText26 Then
+            If sPath = AppSettings.ResourcePath Or sPath = AppSettings.UserPreferencesPath Or sPath = AppSettings.UserDataPath Then
                 MsgBox("Source folder and Target folder cannot be the same," & vbCrLf & _
                   "Please create or select a different folder.")
                 Exit Sub
@@ -636,14 +636,14 @@ Partial Public Class ContactForm
         Try
             ' An old copy in the target is removed first. A failure, such as no file being there,
             ' is ignored.
-            Kill(sPath & "\" & AppSettings.SettingText23) 'if the file exists
+            Kill(sPath & "\" & AppSettings.ResourceDb) 'if the file exists
         Catch ex As Exception
             'doesn't matter if this works or not
         End Try
         Try
             ' The three files are copied in order. A failure stops at once, leaves the earlier
             ' copies in place and does not record the location.
-            FileCopy(AppSettings.SettingText22 & "\" & AppSettings.SettingText23, sPath & "\" & AppSettings.SettingText23)
+            FileCopy(AppSettings.ResourcePath & "\" & AppSettings.ResourceDb, sPath & "\" & AppSettings.ResourceDb)
             bBackupOK = True
         Catch ex As Exception
             MsgBox("Backup Failed!" & vbCrLf & ex.Message)
@@ -654,12 +654,12 @@ Partial Public Class ContactForm
 
         ProgressSecond.Value = 2
         Try
-            Kill(sPath & "\" & AppSettings.SettingText25) 'if the file exists
+            Kill(sPath & "\" & AppSettings.UserPreferencesDb) 'if the file exists
         Catch ex As Exception
             'doesn't matter if this works or not
         End Try
         Try
-            FileCopy(AppSettings.SettingText24 & "\" & AppSettings.SettingText25, sPath & "\" & AppSettings.SettingText25) 'copy DB to target directory
+            FileCopy(AppSettings.UserPreferencesPath & "\" & AppSettings.UserPreferencesDb, sPath & "\" & AppSettings.UserPreferencesDb) 'copy DB to target directory
             bBackupOK = True
         Catch ex As Exception
             MsgBox("Backup Failed!" & vbCrLf & ex.Message)
@@ -670,12 +670,12 @@ Partial Public Class ContactForm
         ProgressSecond.Visible = True
         ProgressSecond.Value = 3
         Try
-            Kill(sPath & "\" & AppSettings.SettingText27) 'if the file exists
+            Kill(sPath & "\" & AppSettings.UserDataDb) 'if the file exists
         Catch ex As Exception
             'doesn't matter if this works or not
         End Try
         Try
-            FileCopy(AppSettings.SettingText26 & "\" & AppSettings.SettingText27, sPath & "\" & AppSettings.SettingText27)
+            FileCopy(AppSettings.UserDataPath & "\" & AppSettings.UserDataDb, sPath & "\" & AppSettings.UserDataDb)
             bBackupOK = True
         Catch ex As Exception
             MsgBox("Backup Failed!" & vbCrLf & ex.Message)

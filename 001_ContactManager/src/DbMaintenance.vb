@@ -84,27 +84,27 @@ Module DbMaintenance
         If Len(strCtrl) > 0 Then Exit Sub
         '----------------------------------------------------------------
         'run the table export to XML module for now obsolete datamodels
-        If Len(Dir(AppSettings.SettingText26 & "\DbMods.xml")) > 0 Then
+        If Len(Dir(AppSettings.UserDataPath & "\DbMods.xml")) > 0 Then
             ' This runs before the lookup imports, so any tables or fields it adds already exist
             ' when those imports fill them.
             ApplyDbModifications()
             ' Deleting each file after it is processed is what makes the import run once per file.
             ' If the file is left in place, the next start processes it again.
-            Kill(AppSettings.SettingText26 & "DbMods.xml")
+            Kill(AppSettings.UserDataPath & "DbMods.xml")
         End If
-        If Len(Dir(AppSettings.SettingText26 & "\TreatmentTypes.xml")) > 0 Then
+        If Len(Dir(AppSettings.UserDataPath & "\TreatmentTypes.xml")) > 0 Then
             ' The file is only deleted if the import returns. ImportTableFromXml ends the program
             ' on an unreadable file, so that file stays for the next start.
-            ImportTableFromXml(AppSettings.SettingText26 & "TreatmentTypes.xml", "TreatmentTypes")
-            Kill(AppSettings.SettingText26 & "TreatmentTypes.xml")
+            ImportTableFromXml(AppSettings.UserDataPath & "TreatmentTypes.xml", "TreatmentTypes")
+            Kill(AppSettings.UserDataPath & "TreatmentTypes.xml")
         End If
-        If Len(Dir(AppSettings.SettingText26 & "\ConditionTypes.xml")) > 0 Then
-            ImportTableFromXml(AppSettings.SettingText26 & "ConditionTypes.xml", "ConditionTypes")
-            Kill(AppSettings.SettingText26 & "ConditionTypes.xml")
+        If Len(Dir(AppSettings.UserDataPath & "\ConditionTypes.xml")) > 0 Then
+            ImportTableFromXml(AppSettings.UserDataPath & "ConditionTypes.xml", "ConditionTypes")
+            Kill(AppSettings.UserDataPath & "ConditionTypes.xml")
         End If
-        If Len(Dir(AppSettings.SettingText26 & "\RootConditionTypes.xml")) > 0 Then
-            ImportTableFromXml(AppSettings.SettingText26 & "RootConditionTypes.xml", "RootConditionTypes")
-            Kill(AppSettings.SettingText26 & "RootConditionTypes.xml")
+        If Len(Dir(AppSettings.UserDataPath & "\RootConditionTypes.xml")) > 0 Then
+            ImportTableFromXml(AppSettings.UserDataPath & "RootConditionTypes.xml", "RootConditionTypes")
+            Kill(AppSettings.UserDataPath & "RootConditionTypes.xml")
         End If
     End Sub
 
@@ -129,7 +129,7 @@ Module DbMaintenance
         Dim trnAppData As System.Data.Common.DbTransaction
         '----------------------------------------------------------------
         'Open a connection to the database
-        cnnAppData = New System.Data.OleDb.OleDbConnection(AppSettings.SettingText19)
+        cnnAppData = New System.Data.OleDb.OleDbConnection(AppSettings.DbConnectionString)
         '----------------------------------------------------------------
         'Open a Table Commandtype for the dataadapter
         strSQL = "SELECT * FROM " & strTargetTable
@@ -224,7 +224,7 @@ Module DbMaintenance
         Dim strSchemaSetting As String
         '----------------------------------------------------------------
         'Open a connection to the database
-        cnnAppData = New System.Data.OleDb.OleDbConnection(AppSettings.SettingText19)
+        cnnAppData = New System.Data.OleDb.OleDbConnection(AppSettings.DbConnectionString)
         '----------------------------------------------------------------
         'Open a table type command for the data adapter
         If Len(strOrderIndex) > 0 Then
@@ -298,9 +298,9 @@ Module DbMaintenance
         Dim lngMods As Long
         Dim strException As String
         Dim strTable As String = "DbMods"
-        ' SettingText26 is joined to the file name with no separator, so it must end in a
+        ' UserDataPath is joined to the file name with no separator, so it must end in a
         ' backslash.
-        Dim strXMLFile As String = AppSettings.SettingText26 & "DbMods.xml"
+        Dim strXMLFile As String = AppSettings.UserDataPath & "DbMods.xml"
         '----------------------------------------------------------------------------
         '-load XML defined DataModifications 
         '-into dataset
@@ -320,10 +320,10 @@ Module DbMaintenance
         'open a connection to the target database
         cnnDBTarget = New ADODB.Connection
         cgsDBTarget = New ADOX.Catalog
-        ' The data source is SettingText26 followed by SettingText27. Engine Type 5 selects the
+        ' The data source is UserDataPath followed by UserDataDb. Engine Type 5 selects the
         ' Jet 4.0 database format.
         cnnDBTarget.Open("Provider='Microsoft.Jet.OLEDB.4.0';Data Source= '" & _
-                         AppSettings.SettingText26 & AppSettings.SettingText27 & _
+                         AppSettings.UserDataPath & AppSettings.UserDataDb & _
                          "';Jet OLEDB:Engine Type=5;")
         cgsDBTarget.ActiveConnection = cnnDBTarget
         '----------------------------------------------------------------------------

@@ -75,28 +75,28 @@ Public Class ErrorDialog
         'Log the error right away!
         Helpers.WriteErrorLog(objEx.Message, objEx.Source, sOtherInfo, objEx.StackTrace)
 
-        ' These values are a snapshot that the e-mail report reads back (Field01, Field02,
-        ' Field05, Field06, Field08 and both timestamps). Form Load has to run before Report
+        ' These values are a snapshot that the e-mail report reads back (ExecutableName, ExecutableBuild,
+        ' ErrorMessage, ErrorSource, ErrorStackTrace and both timestamps). Form Load has to run before Report
         ' is clicked.
-        With AppSettings.CurrentSettings
-            .Field01 = System.IO.Path.GetFileName(System.Windows.Forms.Application.ExecutablePath)
+        With AppSettings.ErrorReportInfo
+            .ExecutableName = System.IO.Path.GetFileName(System.Windows.Forms.Application.ExecutablePath)
             ' This builds "major.minor.build - " followed by the executable's last-write time
             ' in general date format.
-            .Field02 = Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileMajorPart & "." & _
+            .ExecutableBuild = Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileMajorPart & "." & _
                Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileMinorPart & "." & _
                Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileBuildPart & " - " & _
                Format(FileDateTime(System.Windows.Forms.Application.ExecutablePath), "")
 
             ' The date and the time of day are kept apart. The report puts them back together
             ' as "date, time".
-            .Timestamp01 = CDate(Today.ToShortDateString)
-            .Timestamp02 = CDate(Now.TimeOfDay.ToString)
-            .Field03 = System.Environment.MachineName
-            .Field04 = System.Environment.UserName
-            .Field05 = objEx.Message
-            .Field06 = objEx.Source
-            .Field07 = sOtherInfo
-            .Field08 = objEx.StackTrace
+            .ErrorDate = CDate(Today.ToShortDateString)
+            .ErrorTime = CDate(Now.TimeOfDay.ToString)
+            .MachineName = System.Environment.MachineName
+            .UserName = System.Environment.UserName
+            .ErrorMessage = objEx.Message
+            .ErrorSource = objEx.Source
+            .ErrorNote = sOtherInfo
+            .ErrorStackTrace = objEx.StackTrace
         End With
 
         Application.DoEvents()
@@ -248,11 +248,11 @@ Load_Err:
             iReturnCode = 1
             OpenReportInBrowser()
         Else
-            ' The SMTP server (SettingText32) and the sender address (SettingText33) are both
+            ' The SMTP server (SmtpServer) and the sender address (SmtpEmailAddress) are both
             ' required. If either is missing, the process ends at once. The only exception is
             ' while a backup is running: then the cursor is restored and the dialog stays
             ' open.
-            If Len(AppSettings.SettingText32) = 0 Or Len(AppSettings.SettingText33) = 0 Then
+            If Len(AppSettings.SmtpServer) = 0 Or Len(AppSettings.SmtpEmailAddress) = 0 Then
                 MsgBox("You have not specified your ISP's SMTP Server and your Email Address," & vbCrLf & "Go to the Options->Preferences tab and configure this option the next time you start " & AppSettings.SettingText01)
                 If Not SharedState.IsBackupRunning Then
                     SharedWindowRegistry.MainWindow().TrayIcon.Icon = Nothing
@@ -273,8 +273,8 @@ Load_Err:
                     "Product Version: " & AppSettings.SettingText04 & vbCrLf &
                     "Product Build Date: " & AppSettings.SettingText16 & vbCrLf &
                     "Internal Build: " & AppSettings.SettingText14 & vbCrLf &
-                    "Executable Name: " & AppSettings.CurrentSettings.Field01 & vbCrLf &
-                    "Executable Build: " & AppSettings.CurrentSettings.Field02 & vbCrLf &
+                    "Executable Name: " & AppSettings.ErrorReportInfo.ExecutableName & vbCrLf &
+                    "Executable Build: " & AppSettings.ErrorReportInfo.ExecutableBuild & vbCrLf &
                     "Executable Version Stamp: " & AppSettings.SettingText02 & vbCrLf &
                     "Registered User Type: " & sUserType & vbCrLf &
                     "Registered User Name: " & sFirstName & vbCrLf &
@@ -286,10 +286,10 @@ Load_Err:
 
             sErrInfo = "Error Information" & vbCrLf &
                     "--------------------------------------------------" & vbCrLf &
-                    "Error Date/Time: " & AppSettings.CurrentSettings.Timestamp01.ToShortDateString & ", " & AppSettings.CurrentSettings.Timestamp02.ToShortTimeString() & vbCrLf &
-                    "Error Message: " & AppSettings.CurrentSettings.Field05 & vbCrLf &
-                    "Error Source: " & AppSettings.CurrentSettings.Field06 & vbCrLf &
-                    "Stack Trace: " & AppSettings.CurrentSettings.Field08 & vbCrLf
+                    "Error Date/Time: " & AppSettings.ErrorReportInfo.ErrorDate.ToShortDateString & ", " & AppSettings.ErrorReportInfo.ErrorTime.ToShortTimeString() & vbCrLf &
+                    "Error Message: " & AppSettings.ErrorReportInfo.ErrorMessage & vbCrLf &
+                    "Error Source: " & AppSettings.ErrorReportInfo.ErrorSource & vbCrLf &
+                    "Stack Trace: " & AppSettings.ErrorReportInfo.ErrorStackTrace & vbCrLf
             sBody = sBody & sErrInfo & vbCrLf
 
             sEnvInfo = "Environment Information" & vbCrLf &
@@ -391,13 +391,13 @@ Load_Err:
             sBody = sBody & sTaskInfoFmt & vbCrLf & "End of Problem Report" & vbCrLf
 
             Dim msg As MailMessage = New MailMessage()
-            msg.From = AppSettings.SettingText33
+            msg.From = AppSettings.SmtpEmailAddress
             msg.To = sTo
             msg.Subject = sSubject
             msg.BodyFormat = MailFormat.Text
             msg.Body = sBody
 
-            SmtpMail.SmtpServer = AppSettings.SettingText32
+            SmtpMail.SmtpServer = AppSettings.SmtpServer
 
             ' A failed send only shows the exception message. After that the flow goes on to
             ' the same ending as a successful send.
@@ -761,8 +761,8 @@ Load_Err:
             .Add("Product Version", AppSettings.SettingText04)
             .Add("Product Build Date", AppSettings.SettingText16)
             .Add("Internal Build", AppSettings.SettingText14)
-            .Add("Executable Name", AppSettings.CurrentSettings.Field01)
-            .Add("Executable Build", AppSettings.CurrentSettings.Field02)
+            .Add("Executable Name", AppSettings.ErrorReportInfo.ExecutableName)
+            .Add("Executable Build", AppSettings.ErrorReportInfo.ExecutableBuild)
             .Add("Executable Version Stamp", AppSettings.SettingText02)
             .Add("Registered User Type", sUserType)
             .Add("Registered User Name", sFirstName)

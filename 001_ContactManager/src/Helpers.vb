@@ -105,7 +105,7 @@ Module Helpers
                 SharedState.BytesCopied = CLng(drUser("User_ID"))
                 ' Prefixing "" turns a DBNull full name into an empty string.
                 SharedState.CurrentUserFullName = "" & drUser("UserFullName")
-                AppSettings.SettingFlag02 = True
+                AppSettings.IsLoggedIn = True
             End If
         Else
             MsgBox("Please check the spelling of your User Name in app.config and try again")
@@ -138,8 +138,8 @@ Module Helpers
             ' stay untouched until the compact has succeeded. strUID and strPW are appended
             ' straight after "Engine Type=5", so each must bring its own leading ";" and key name.
             pobjJet.CompactDatabase( _
-                "Provider=" & AppSettings.SettingText21 & ";Data Source=" & pstrOriginal & ";Jet OLEDB:Engine Type=5" & strUID & strPW, _
-                "Provider=" & AppSettings.SettingText21 & ";Data Source=" & pstrCompacted & ";Jet OLEDB:Engine Type=5" & strUID & strPW)
+                "Provider=" & AppSettings.DbProvider & ";Data Source=" & pstrOriginal & ";Jet OLEDB:Engine Type=5" & strUID & strPW, _
+                "Provider=" & AppSettings.DbProvider & ";Data Source=" & pstrCompacted & ";Jet OLEDB:Engine Type=5" & strUID & strPW)
 
             ' The original is deleted only after both the backup copy and the compacted file
             ' exist, and Rename needs the target name free, so these steps must stay in this
@@ -429,7 +429,7 @@ Module Helpers
         ' elsewhere. Append creates ErrorLog.txt if missing, but the folder must already exist.
         ' Errors here are not caught.
         iErrLogFile = 1
-        FileOpen(iErrLogFile, AppSettings.SettingText29 & "\ErrorLog.txt", OpenMode.Append)
+        FileOpen(iErrLogFile, AppSettings.AppStartupPath & "\ErrorLog.txt", OpenMode.Append)
 
         ' Print adds no line break of its own, so every entry after the separator starts with
         ' vbNewLine.
@@ -477,7 +477,7 @@ Module Helpers
             & ", " & "Procedure: " & strProcName
 
         Try
-            FileOpen(iErrLogFile, AppSettings.SettingText29 & "\ErrorLog.txt", OpenMode.Append)
+            FileOpen(iErrLogFile, AppSettings.AppStartupPath & "\ErrorLog.txt", OpenMode.Append)
 
             Print(iErrLogFile, strLogErr)
             Print(iErrLogFile, vbNewLine & strSourceInfo)

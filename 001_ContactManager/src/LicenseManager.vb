@@ -50,9 +50,9 @@ Module LicenseManager
         SharedState.LastUpdateTicks = SharedState.ConversationTable.Rows(0)("LastImageAutoFileNameCnt")
 
         ' Concatenating with "" turns a null column into an empty string instead of throwing.
-        AppSettings.SettingText32 = "" & SharedState.ConversationTable.Rows(0)("SMTPAddress")
+        AppSettings.SmtpServer = "" & SharedState.ConversationTable.Rows(0)("SMTPAddress")
 
-        AppSettings.SettingText33 = "" & SharedState.ConversationTable.Rows(0)("SMTPEmailAddress")
+        AppSettings.SmtpEmailAddress = "" & SharedState.ConversationTable.Rows(0)("SMTPEmailAddress")
 
     End Sub
 
@@ -314,23 +314,23 @@ TRY_LOGIN_PASS:
 
 TRY_READ_PROVIDER:
         Try
-            AppSettings.SettingText21 = app.GetValue("DbProvider", GetType(String))
+            AppSettings.DbProvider = app.GetValue("DbProvider", GetType(String))
         Catch
             ' Used when DbProvider is not configured.
-            AppSettings.SettingText21 = "Microsoft.JET.OLEDB.4.0"
+            AppSettings.DbProvider = "Microsoft.JET.OLEDB.4.0"
         End Try
 
 TRY_READ_XML_CONNECT:
         ' All seven path and file settings are required, and any one missing ends the application.
         Try
 
-            AppSettings.SettingText22 = app.GetValue("AppResourcePath", GetType(String))
-            AppSettings.SettingText23 = app.GetValue("AppResourceDB", GetType(String))
-            AppSettings.SettingText24 = app.GetValue("AppUserPreferencesPath", GetType(String))
-            AppSettings.SettingText25 = app.GetValue("AppUserPreferencesDB", GetType(String))
-            AppSettings.SettingText26 = app.GetValue("AppUserDataPath", GetType(String))
-            AppSettings.SettingText27 = app.GetValue("AppUserDataDB", GetType(String))
-            AppSettings.SettingText28 = app.GetValue("AppPicturesPath", GetType(String))
+            AppSettings.ResourcePath = app.GetValue("AppResourcePath", GetType(String))
+            AppSettings.ResourceDb = app.GetValue("AppResourceDB", GetType(String))
+            AppSettings.UserPreferencesPath = app.GetValue("AppUserPreferencesPath", GetType(String))
+            AppSettings.UserPreferencesDb = app.GetValue("AppUserPreferencesDB", GetType(String))
+            AppSettings.UserDataPath = app.GetValue("AppUserDataPath", GetType(String))
+            AppSettings.UserDataDb = app.GetValue("AppUserDataDB", GetType(String))
+            AppSettings.PicturesPath = app.GetValue("AppPicturesPath", GetType(String))
 
         Catch Ex As Exception
 
@@ -341,69 +341,69 @@ TRY_READ_XML_CONNECT:
 
         ' The path and file name are joined with no separator, so each path setting must end with
         ' a backslash. For example, "C:\Data\" and "App.mdb" give "C:\Data\App.mdb".
-        AppSettings.SettingText19 = "Provider=" & AppSettings.SettingText21 & ";" & "Data Source=" & AppSettings.SettingText22 & AppSettings.SettingText23
+        AppSettings.DbConnectionString = "Provider=" & AppSettings.DbProvider & ";" & "Data Source=" & AppSettings.ResourcePath & AppSettings.ResourceDb
 
-        If SharedState.MainConnectionSuffix IsNot Nothing Then
-            AppSettings.SettingText19 = AppSettings.SettingText19 & SharedState.MainConnectionSuffix
+        If SharedState.ResourceConnectionSuffix IsNot Nothing Then
+            AppSettings.DbConnectionString = AppSettings.DbConnectionString & SharedState.ResourceConnectionSuffix
         End If
-        If SharedState.MainConnectionOptions IsNot Nothing Then
-            AppSettings.SettingText19 = AppSettings.SettingText19 & SharedState.MainConnectionOptions
+        If SharedState.ResourceConnectionOptions IsNot Nothing Then
+            AppSettings.DbConnectionString = AppSettings.DbConnectionString & SharedState.ResourceConnectionOptions
         End If
 
 
 TRY_DB1_CONNECT:
         Try
             'Connect to database
-            SharedState.BackupConnection = New OleDb.OleDbConnection(AppSettings.SettingText19)
+            SharedState.BackupConnection = New OleDb.OleDbConnection(AppSettings.DbConnectionString)
         Catch DbErr As Exception
             Helpers.LogExceptionDetails(1, "MainInit", "AppInitialize", "CRITICAL", DbErr.Message.ToString)
-            MsgBox("Could not create a connection to database: " & AppSettings.SettingText22 & AppSettings.SettingText23)
+            MsgBox("Could not create a connection to database: " & AppSettings.ResourcePath & AppSettings.ResourceDb)
             MsgBox(AppSettings.SettingText01 & " will now close.")
             End
         End Try
 
         ' The user preferences database feeds RepairConnection, which holds SystemParameters,
         ' AppMessage and Register.
-        AppSettings.SettingText19 = "Provider=" & AppSettings.SettingText21 & ";" & "Data Source=" & AppSettings.SettingText24 & AppSettings.SettingText25
+        AppSettings.DbConnectionString = "Provider=" & AppSettings.DbProvider & ";" & "Data Source=" & AppSettings.UserPreferencesPath & AppSettings.UserPreferencesDb
 
 
-        If SharedState.RepairConnectionSuffix IsNot Nothing Then
-            AppSettings.SettingText19 = AppSettings.SettingText19 & SharedState.RepairConnectionSuffix
+        If SharedState.UserPreferencesConnectionSuffix IsNot Nothing Then
+            AppSettings.DbConnectionString = AppSettings.DbConnectionString & SharedState.UserPreferencesConnectionSuffix
         End If
-        If SharedState.RepairConnectionOptions IsNot Nothing Then
-            AppSettings.SettingText19 = AppSettings.SettingText19 & SharedState.RepairConnectionOptions
+        If SharedState.UserPreferencesConnectionOptions IsNot Nothing Then
+            AppSettings.DbConnectionString = AppSettings.DbConnectionString & SharedState.UserPreferencesConnectionOptions
         End If
 TRY_DB2_CONNECT:
 
         Try
             'Connect to database
-            SharedState.RepairConnection = New OleDb.OleDbConnection(AppSettings.SettingText19)
+            SharedState.RepairConnection = New OleDb.OleDbConnection(AppSettings.DbConnectionString)
         Catch DbErr As Exception
             Helpers.LogExceptionDetails(1, "MainInit", "AppInitialize", "CRITICAL", DbErr.Message.ToString)
-            MsgBox("Could not create a connection to database: " & AppSettings.SettingText24 & AppSettings.SettingText25)
+            MsgBox("Could not create a connection to database: " & AppSettings.UserPreferencesPath & AppSettings.UserPreferencesDb)
             MsgBox(AppSettings.SettingText01 & " will now close.")
             End
         End Try
 
 
         ' The user data database feeds MainConnection, which holds EvalDates.
-        AppSettings.SettingText19 = "Provider=" & AppSettings.SettingText21 & ";" & "Data Source=" & AppSettings.SettingText26 & AppSettings.SettingText27
+        AppSettings.DbConnectionString = "Provider=" & AppSettings.DbProvider & ";" & "Data Source=" & AppSettings.UserDataPath & AppSettings.UserDataDb
 
 
-        If SharedState.BackupConnectionSuffix IsNot Nothing Then
-            AppSettings.SettingText19 = AppSettings.SettingText19 & SharedState.BackupConnectionSuffix
+        If SharedState.UserDataConnectionSuffix IsNot Nothing Then
+            AppSettings.DbConnectionString = AppSettings.DbConnectionString & SharedState.UserDataConnectionSuffix
         End If
-        If SharedState.BackupConnectionOptions IsNot Nothing Then
-            AppSettings.SettingText19 = AppSettings.SettingText19 & SharedState.BackupConnectionOptions
+        If SharedState.UserDataConnectionOptions IsNot Nothing Then
+            AppSettings.DbConnectionString = AppSettings.DbConnectionString & SharedState.UserDataConnectionOptions
         End If
 
 TRY_DB3_CONNECT:
 
         Try
             'Connect to database
-            SharedState.MainConnection = New OleDb.OleDbConnection(AppSettings.SettingText19)
+            SharedState.MainConnection = New OleDb.OleDbConnection(AppSettings.DbConnectionString)
         Catch DbErr As Exception
-            MsgBox("Could not create a connection to database: " & AppSettings.SettingText26 & AppSettings.SettingText27)
+            MsgBox("Could not create a connection to database: " & AppSettings.UserDataPath & AppSettings.UserDataDb)
             MsgBox(AppSettings.SettingText01 & " will now close.")
             End
         End Try

@@ -52,7 +52,7 @@ Public Class LoginDialog
                 SharedState.BytesCopied = CLng(myUserDataRow("User_ID"))
                 SharedState.BytesTotal = CLng(myUserDataRow("UserGroup_ID"))
                 SharedState.CurrentUserFullName = CType("" & myUserDataRow("UserFullName"), String)
-                AppSettings.SettingFlag02 = True
+                AppSettings.IsLoggedIn = True
                 Me.Close()
                 Exit Sub
             End If
@@ -90,7 +90,7 @@ Public Class LoginDialog
         btnOk()
     End Sub
     Private Sub btnUserLoginCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
-        AppSettings.SettingFlag02 = False
+        AppSettings.IsLoggedIn = False
         SharedWindowRegistry.MainWindow.TrayIcon.Icon = Nothing
         Me.Close()
     End Sub

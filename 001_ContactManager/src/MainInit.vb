@@ -26,7 +26,7 @@ Module MainInit
 
     Public Sub AppInitialize()
         ' The program's folder holds ErrorLog.txt, the user manual and the default backup folder.
-        AppSettings.SettingText29 = Application.StartupPath
+        AppSettings.AppStartupPath = Application.StartupPath
 
         LicenseManager.LoadRegistryInfo()
         LicenseManager.ValidateRegisteredProduct()
@@ -36,7 +36,7 @@ Module MainInit
         ' Started with Windows (the Run key adds -silent): the window stays in the tray.
         SharedState.IsSilentStart = InStr(Command(), "-silent") > 0
         ' No SMTP server saved yet: the SMTP settings dialog opens with the window.
-        SharedState.IsSmtpSetupNeeded = Len(AppSettings.SettingText32) = 0
+        SharedState.IsSmtpSetupNeeded = Len(AppSettings.SmtpServer) = 0
 
         AddHandler Application.ThreadException, AddressOf ShowUnhandledError
         SharedWindowRegistry.MainWindow = New ContactForm

@@ -19,21 +19,23 @@ Module SharedState
     Public IsSilentStart As Boolean
 
     ''' <summary>
-    ''' Permanent Connection String
+    ''' The Jet account added to the resource database's connection string
     ''' </summary>
-    Public MainConnectionSuffix As String = ";User ID=Admin;"
+    Public ResourceConnectionSuffix As String = ";User ID=Admin;"
     ''' <summary>
-    ''' Each database has a suffix and an options string, passed together to
-    ''' Helpers.CompactAndRepairDatabase. Main goes with SettingText22 and SettingText23, Repair
-    ''' with SettingText24 and SettingText25, and Backup with SettingText26 and SettingText27. Keep
-    ''' each set matched with its folder and file, or a database is opened with another's password.
+    ''' Each database has a suffix and an options string, added to its connection string and passed
+    ''' together to Helpers.CompactAndRepairDatabase: the resource database (ResourcePath and
+    ''' ResourceDb) opens as BackupConnection, the user preferences (UserPreferencesPath and
+    ''' UserPreferencesDb) as RepairConnection and the user data (UserDataPath and UserDataDb) as
+    ''' MainConnection. Keep each set matched with its folder and file, or a database is opened
+    ''' with another's password.
     ''' User ID=Admin is the default Jet account, used when a database has only a database password.
     ''' </summary>
-    Public MainConnectionOptions As String = "Jet OLEDB:Database Password=<resource-db-password>"
-    Public BackupConnectionSuffix As String = ";User ID=Admin;"
-    Public BackupConnectionOptions As String = "Jet OLEDB:Database Password=<userdata-db-password>"
-    Public RepairConnectionSuffix As String = ";User ID=Admin;"
-    Public RepairConnectionOptions As String = "Jet OLEDB:Database Password=<userpref-db-password>"
+    Public ResourceConnectionOptions As String = "Jet OLEDB:Database Password=<resource-db-password>"
+    Public UserDataConnectionSuffix As String = ";User ID=Admin;"
+    Public UserDataConnectionOptions As String = "Jet OLEDB:Database Password=<userdata-db-password>"
+    Public UserPreferencesConnectionSuffix As String = ";User ID=Admin;"
+    Public UserPreferencesConnectionOptions As String = "Jet OLEDB:Database Password=<userpref-db-password>"
 
     Public LastCheckTicks As Long
     Public BackupFolder As String

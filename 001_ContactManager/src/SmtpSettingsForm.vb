@@ -143,8 +143,8 @@ Public Class SmtpSettingsForm
             ' it and the label refresh succeed.
             Call LicenseManager.LoadSystemParameters()
 
-            SharedWindowRegistry.MainWindow().TextFourth.Text = AppSettings.SettingText32
-            SharedWindowRegistry.MainWindow().TextThird.Text = AppSettings.SettingText33
+            SharedWindowRegistry.MainWindow().TextFourth.Text = AppSettings.SmtpServer
+            SharedWindowRegistry.MainWindow().TextThird.Text = AppSettings.SmtpEmailAddress
 
             Me.Close()
         Catch ex As Exception
