@@ -124,7 +124,7 @@ Public Class AboutForm
             'Actions are made on the MDI Child Form, not the MDI Parent!
         End If
 
-        Helpers.ShowHelpTopic(1000L)
+        Helpers.LogAppMessage(1000L)
 
     End Sub
 

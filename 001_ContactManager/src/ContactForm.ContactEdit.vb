@@ -82,7 +82,7 @@ Partial Public Class ContactForm
     ' Clicking while an add or edit is already in progress does nothing.
     If SharedState.ContactEditMode = 0 Then
       If (SharedState.ProgressStep = 0) Then
-        Helpers.OpenWindow(2)
+        Helpers.LogAppMessage(2)
       End If
       SharedWindowRegistry.MainWindow.Activate()
       Me.NotesTabControl.SelectedTab = HistoryPage

@@ -413,7 +413,7 @@ Partial Public Class ContactForm
 			Else
 				' Any close that did not come from the quit menu only hides the window and cancels
 				' the close. The app keeps running.
-				Helpers.PromptBeforeQuit(11)
+				Helpers.LogAppMessage(11)
 				Me.Hide()
 				ExitRequested = False
 				e.Cancel = True

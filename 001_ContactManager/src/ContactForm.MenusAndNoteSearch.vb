@@ -200,12 +200,12 @@ Partial Public Class ContactForm
             Case GeneralPage.Name
                 StatusLine.Text = "View Contact information"
             Case HelpTabPage.Name
-                Call Helpers.SetHelpContext(8)
+                Call Helpers.LogAppMessage(8)
                 StatusLine.Text = "Generate Reports"
             Case ResultsTabPage.Name
                 StatusLine.Text = "Schedule Appointments and Reminders"
             Case RecipientsTab.Name
-                Call Helpers.SetHelpContext(9)
+                Call Helpers.LogAppMessage(9)
                 StatusLine.Text = "Compose Email to a group of Contacts"
                 ActiveControl = SubjectTextBox
                 'Send empty string to set dataview filter
@@ -265,29 +265,29 @@ Partial Public Class ContactForm
             Case ReportPage.Name
                 'Internet
                 Helpers.CheckMenuItem(3, 8, RecentMenuItem, AboutMenuItem)
-                Call Helpers.SetHelpContext(4)
+                Call Helpers.LogAppMessage(4)
                 StatusLine.Text = "Internet related information"
             Case AdvancedPage.Name
                 'Misc
                 Helpers.CheckMenuItem(3, 8, RecentMenuItem, ExitMenuItem2)
-                Call Helpers.SetHelpContext(3)
+                Call Helpers.LogAppMessage(3)
                 StatusLine.Text = "Miscellaneous and Personal information about the contact"
             Case TabPgPicture.Name
                 'Image
                 Helpers.CheckMenuItem(3, 8, RecentMenuItem, SettingsMenuItem)
-                Call Helpers.SetHelpContext(5)
+                Call Helpers.LogAppMessage(5)
                 StatusLine.Text = "Attach an image file to the contact"
             Case DetailsTabPage2.Name
                 'Notes
                 Helpers.CheckMenuItem(3, 8, RecentMenuItem, ToolsMenuItem)
                 StatusLine.Text = "Contact Notes"
-                Call Helpers.SetHelpContext(6)
+                Call Helpers.LogAppMessage(6)
                 ActiveControl = txtContactNotesSearchFor
             Case SecondTabPage.Name
                 'Summary
                 Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewMenuItem)
                 StatusLine.Text = "Summary of Contact information"
-                Call Helpers.SetHelpContext(7)
+                Call Helpers.LogAppMessage(7)
                 ActiveControl = CheckOptionFourth
         End Select
     End Sub
@@ -301,7 +301,7 @@ Partial Public Class ContactForm
             Case TabPgOptionsUserIdentity.Name
                 StatusLine.Text = "Enter information about yourself for Registration and Support purposes"
             Case TabPgOptionsUsers.Name
-                Call Helpers.SetHelpContext(10)
+                Call Helpers.LogAppMessage(10)
                 StatusLine.Text = "Password-Protect " & AppSettings.SettingText01
         End Select
     End Sub

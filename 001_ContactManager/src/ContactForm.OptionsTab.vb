@@ -380,7 +380,7 @@ Partial Public Class ContactForm
         BrowseButton3.Location = bypoint
 
         ExportButton2.Visible = True
-        Helpers.Beep(800)
+        Helpers.LogAppMessage(800)
 
         LabelFifth.Text = "Click the 'Select File' button to locate the Outlook Express export file."
     End Sub
@@ -416,7 +416,7 @@ Partial Public Class ContactForm
         bypoint.Y = 76
         BrowseButton3.Location = bypoint
         ExportButton2.Visible = False
-        Helpers.Beep(801)
+        Helpers.LogAppMessage(801)
         LabelFifth.Text = "Click the 'Select File' button to locate the Eudora Express export file."
     End Sub
 

@@ -907,29 +907,4 @@ Module Helpers
         SharedWindowRegistry.AppMessageWindow = Nothing
     End Sub
 
-    '** The help texts, notices and prompts below are AppMessage rows too.
-    Public Sub OpenWindow(ByVal lngAppMessage_ID As Long)
-        LogAppMessage(lngAppMessage_ID)
-    End Sub
-
-    Public Sub SetHelpContext(ByVal lngAppMessage_ID As Long)
-        LogAppMessage(lngAppMessage_ID)
-    End Sub
-
-    Public Sub ShowHelpTopic(ByVal lngAppMessage_ID As Long)
-        LogAppMessage(lngAppMessage_ID)
-    End Sub
-
-    Public Sub PromptBeforeQuit(ByVal lngAppMessage_ID As Long)
-        LogAppMessage(lngAppMessage_ID)
-    End Sub
-
-    Public Sub Beep(ByVal lngAppMessage_ID As Long)
-        LogAppMessage(lngAppMessage_ID)
-    End Sub
-
-    Public Sub Wait(ByVal lngAppMessage_ID As Long)
-        LogAppMessage(lngAppMessage_ID)
-    End Sub
-
 End Module

@@ -55,9 +55,9 @@ Friend Module UpdateChecker
       If CancelDownload Then
         Exit Sub
       Else
-        ' Pauses before downloading only on platforms other than Win32NT.
+        ' Shows the update notice before downloading, only on platforms other than Win32NT.
         If Environment.OSVersion.Platform.ToString <> "Win32NT" Then
-          Helpers.Wait(900)
+          Helpers.LogAppMessage(900)
         End If
         DownloadUpdate()
       End If
