@@ -66,12 +66,12 @@ Public Class AboutForm
 
         ' Only direct children of AboutGroup are scanned, so a button placed inside a nested
         ' container gets no hover colours.
-        SetControlsToEvalMode(AboutGroup)
+        SetButtonHoverHandlers(AboutGroup)
         Me.ActiveControl = AboutGroup
 
     End Sub
 
-    Private Sub SetControlsToEvalMode(ByVal ctl As System.Windows.Forms.Control)
+    Private Sub SetButtonHoverHandlers(ByVal ctl As System.Windows.Forms.Control)
         Dim ctlChild As System.Windows.Forms.Control
 
         For Each ctlChild In ctl.Controls

@@ -20,7 +20,7 @@ Public Class AppMessageForm
 
     Private Sub frmAppMessage_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
-		Dim ScrSize As New System.Drawing.Size
+		Dim FormSize As New System.Drawing.Size
 
         AdjustFormSizeToResolution()
 
@@ -28,14 +28,14 @@ Public Class AppMessageForm
 		' of 500 becomes "0500", which compares as 500. Both values must be positive to resize.
 		If (0 & MessageRow("Width")) > 0 And (0 & MessageRow("Height")) > 0 Then
 
-			ScrSize.Width = MessageRow("Width")
+			FormSize.Width = MessageRow("Width")
 
 			If System.Environment.OSVersion.Version.Major = 5 And System.Environment.OSVersion.Version.Minor = 1 Then
-				ScrSize.Height = MessageRow("Height") + 10
+				FormSize.Height = MessageRow("Height") + 10
 			Else
-				ScrSize.Height = MessageRow("Height")
+				FormSize.Height = MessageRow("Height")
 			End If
-			Me.Size = ScrSize
+			Me.Size = FormSize
 
             ' This centres on the row's size, e.g. (1920 - 500) / 2 = 710.
             Me.Left = (System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width - MessageRow("Width")) / 2
@@ -72,7 +72,7 @@ Public Class AppMessageForm
         MessageTextBox.ScrollToCaret()
 
         ' This searches only controls placed directly on the form.
-        RemoveAllButtonControls(Me)
+        SetButtonHoverHandlers(Me)
         Me.ActiveControl = MessageTextBox
 
     End Sub
@@ -91,7 +91,7 @@ Public Class AppMessageForm
         End If
     End Sub
 
-    Private Sub RemoveAllButtonControls(ByVal ctl As Control)
+    Private Sub SetButtonHoverHandlers(ByVal ctl As Control)
         For Each ctrl As Control In ctl.Controls
             If TypeOf ctrl Is Button Then
                 AddHandler ctrl.MouseEnter, AddressOf EnterButton

@@ -2,11 +2,11 @@ Module CsvUtilities
     Public Sub ConvertFileDelimiters(ByVal strFileName As String, ByVal strOrgDelimiter As String, ByVal strNewDelimiter As String, ByVal iMaxColumns As Integer)
         Dim strDir As String
         Dim strFile As String
-        Dim tmpFile As System.IO.StreamReader
-        Dim tmpFileTemp As System.IO.StreamWriter
+        Dim srSource As System.IO.StreamReader
+        Dim swTemp As System.IO.StreamWriter
         Dim strData As String
-        Dim strTemp1 As String
-        Dim structValues As String
+        Dim strNextLine As String
+        Dim strConverted As String
         Dim iLoop As Integer
         Dim blnQuotes As Boolean
         Dim iColumnCount As Integer
@@ -16,19 +16,19 @@ Module CsvUtilities
         strFile = System.IO.Path.GetFileNameWithoutExtension(strFileName) & ".tmp"
 
         If System.IO.File.Exists(strFileName) Then
-            tmpFile = System.IO.File.OpenText(strFileName)
+            srSource = System.IO.File.OpenText(strFileName)
             ' The temp file sits beside the source with a .tmp extension, and any existing file of
             ' that name is overwritten.
-            tmpFileTemp = System.IO.File.CreateText(strDir & "\" & strFile)
+            swTemp = System.IO.File.CreateText(strDir & "\" & strFile)
 
             Do
                 ' A line read ahead by the joining loops is used before reading again. An empty
                 ' read-ahead line has length zero, so it is skipped.
-                If Len(strTemp1) > 0 Then
-                    strData = strTemp1
-                    strTemp1 = ""
+                If Len(strNextLine) > 0 Then
+                    strData = strNextLine
+                    strNextLine = ""
                 Else
-                    strData = tmpFile.ReadLine
+                    strData = srSource.ReadLine
                 End If
 
                 If Not strData Is Nothing Then
@@ -40,21 +40,21 @@ Module CsvUtilities
                         ' following lines, joined with a space, until the delimiter count reaches
                         ' iMaxColumns or the file ends. Quoted delimiters count too.
                         Do Until iColumnCount >= iMaxColumns
-                            strTemp1 = tmpFile.ReadLine
-                            If strTemp1 Is Nothing Then Exit Do
-                            strData = strData & " " & strTemp1
+                            strNextLine = srSource.ReadLine
+                            If strNextLine Is Nothing Then Exit Do
+                            strData = strData & " " & strNextLine
                             iColumnCount = Helpers.CountOccurrences(strData, strOrgDelimiter)
                         Loop
 
                         iNextColumnCount = 0
                         ' Lines with no delimiter at all are also treated as continuation. The first
-                        ' line that has one stays in strTemp1 for the next pass.
+                        ' line that has one stays in strNextLine for the next pass.
                         Do While iNextColumnCount = 0
-                            strTemp1 = tmpFile.ReadLine
-                            If strTemp1 Is Nothing Then Exit Do
-                            iNextColumnCount = Helpers.CountOccurrences(strTemp1, strOrgDelimiter)
+                            strNextLine = srSource.ReadLine
+                            If strNextLine Is Nothing Then Exit Do
+                            iNextColumnCount = Helpers.CountOccurrences(strNextLine, strOrgDelimiter)
 
-                            If iNextColumnCount = 0 Then strData = strData & " " & strTemp1
+                            If iNextColumnCount = 0 Then strData = strData & " " & strNextLine
                         Loop
                     End If
 
@@ -71,12 +71,12 @@ Module CsvUtilities
                         ' gives a|"b,c". The quote characters are kept.
                         If Mid(strData, iLoop, 1) = strOrgDelimiter Then
                             If Not blnQuotes Then
-                                structValues = structValues & strNewDelimiter
+                                strConverted = strConverted & strNewDelimiter
                             Else
-                                structValues = structValues & strOrgDelimiter
+                                strConverted = strConverted & strOrgDelimiter
                             End If
                         Else
-                            structValues = structValues & Mid(strData, iLoop, 1)
+                            strConverted = strConverted & Mid(strData, iLoop, 1)
                         End If
                     Next iLoop
 
@@ -84,19 +84,19 @@ Module CsvUtilities
                     ' was left open.
                     If iColumnCount = iMaxColumns Then blnQuotes = False
 
-                    ' While a quote is open, structValues carries over, and the next line is
+                    ' While a quote is open, strConverted carries over, and the next line is
                     ' appended directly with no separator.
                     If Not blnQuotes Then
-                        tmpFileTemp.WriteLine(structValues)
-                        structValues = ""
+                        swTemp.WriteLine(strConverted)
+                        strConverted = ""
                     End If
                 End If
             Loop Until strData Is Nothing
             ' A quote left open in the last record still leaves that record to be written.
-            If Len(structValues) > 0 Then tmpFileTemp.WriteLine(structValues)
+            If Len(strConverted) > 0 Then swTemp.WriteLine(strConverted)
 
-            If Not tmpFile Is Nothing Then tmpFile.Close()
-            If Not tmpFile Is Nothing Then tmpFileTemp.Close()
+            If Not srSource Is Nothing Then srSource.Close()
+            If Not srSource Is Nothing Then swTemp.Close()
         End If
     End Sub
 
@@ -136,7 +136,7 @@ Module CsvUtilities
     Private Function GetNumberBeforeDash(ByVal strAddress As String) As String
         Dim astrTokens() As String
         Dim nTknCount As Integer
-        Dim sName As String
+        Dim sNumber As String
         Dim i As Integer
         Dim delim(0) As Char
 
@@ -146,19 +146,19 @@ Module CsvUtilities
             If Helpers.IsValidNumericString(astrTokens(0), "-") And Helpers.IsValidAlphaString(astrTokens(1), " ") Then
                 For i = 1 To Len(astrTokens(0))
                     If Mid(astrTokens(0), i, 1) = "-" Then Exit For
-                    sName = sName & Mid(astrTokens(0), i, 1)
+                    sNumber = sNumber & Mid(astrTokens(0), i, 1)
                 Next
             End If
         ElseIf nTknCount = 3 Then
             If Helpers.IsValidNumericString(astrTokens(0), "-") And Helpers.IsValidAlphaString(astrTokens(1), " ") And Helpers.IsValidAlphaString(astrTokens(2), ". ") Then
                 For i = 1 To Len(astrTokens(0))
                     If Mid(astrTokens(0), i, 1) = "-" Then Exit For
-                    sName = sName & Mid(astrTokens(0), i, 1)
+                    sNumber = sNumber & Mid(astrTokens(0), i, 1)
                 Next
             End If
         End If
         'return value
-        Return sName
+        Return sNumber
     End Function
 
     ''' <summary>
@@ -167,7 +167,7 @@ Module CsvUtilities
     Private Function GetNumberAfterDash(ByVal strAddress As String) As String
         Dim astrTokens() As String
         Dim nTknCount As Integer
-        Dim sAddress As String
+        Dim sNumber As String
         Dim lx As Integer, i As Integer
         Dim delim(0) As Char
 
@@ -178,7 +178,7 @@ Module CsvUtilities
                 For i = 1 To Len(astrTokens(0))
                     If Mid(astrTokens(0), i, 1) = "-" Then
                         For lx = i + 1 To Len(astrTokens(0))
-                            sAddress = sAddress & Mid(astrTokens(0), lx, 1)
+                            sNumber = sNumber & Mid(astrTokens(0), lx, 1)
                         Next
                         Exit For
                     End If
@@ -189,7 +189,7 @@ Module CsvUtilities
                 For i = 1 To Len(astrTokens(0))
                     If Mid(astrTokens(0), i, 1) = "-" Then
                         For lx = i + 1 To Len(astrTokens(0))
-                            sAddress = sAddress & Mid(astrTokens(0), lx, 1)
+                            sNumber = sNumber & Mid(astrTokens(0), lx, 1)
                         Next
                         Exit For
                     End If
@@ -197,7 +197,7 @@ Module CsvUtilities
             End If
         End If
         'return value
-        Return sAddress
+        Return sNumber
     End Function
 
     ''' <summary>

@@ -125,7 +125,7 @@ Module DbMaintenance
         ' its own name, so the two sit side by side in one DataSet.
         Dim strTable As String = "DS_TargetTable"
         Dim strSQL As String
-        Dim lngTable As Long
+        Dim lngRow As Long
         Dim trnAppData As System.Data.Common.DbTransaction
         '----------------------------------------------------------------
         'Open a connection to the database
@@ -160,8 +160,8 @@ Module DbMaintenance
         If dsAppData.Tables(strTable).Rows.Count > 0 Then
             ' Deleting by position works because Delete on an unchanged row only marks it Deleted.
             ' The row stays in Rows until Update, so the indexes do not shift during the loop.
-            For lngTable = 1 To dsAppData.Tables(strTable).Rows.Count
-                dsAppData.Tables(strTable).Rows(lngTable - 1).Delete()
+            For lngRow = 1 To dsAppData.Tables(strTable).Rows.Count
+                dsAppData.Tables(strTable).Rows(lngRow - 1).Delete()
             Next
             Try
                 ' The deletes are sent here, before the XML file is read, and are rolled back
@@ -188,8 +188,8 @@ Module DbMaintenance
         End Try
         '----------------------------------------------------------------
         'transfer new system Types to the database
-        For lngTable = 1 To dsAppData.Tables(strTargetTable).Rows.Count
-            rowAppData = dsAppData.Tables(strTargetTable).Rows(lngTable - 1)
+        For lngRow = 1 To dsAppData.Tables(strTargetTable).Rows.Count
+            rowAppData = dsAppData.Tables(strTargetTable).Rows(lngRow - 1)
             dsAppData.Tables(strTable).ImportRow(rowAppData)
         Next
         '----------------------------------------------------------------

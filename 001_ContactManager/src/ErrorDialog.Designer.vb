@@ -24,7 +24,7 @@ Partial Class ErrorDialog
     Friend WithEvents lblUserID As System.Windows.Forms.Label
     Friend WithEvents cmdReport As System.Windows.Forms.Button
     Friend WithEvents cmdRetry As System.Windows.Forms.Button
-    Friend WithEvents cmdAbort As System.Windows.Forms.Button
+    Friend WithEvents cmdContinue As System.Windows.Forms.Button
     Friend WithEvents StatBarErrorHandler As System.Windows.Forms.StatusBar
     Friend WithEvents cmdQuitProgram As System.Windows.Forms.Button
     'NOTE: The following procedure is required by the Windows Form Designer
@@ -41,7 +41,7 @@ Partial Class ErrorDialog
         Me.lblUserID = New System.Windows.Forms.Label
         Me.cmdReport = New System.Windows.Forms.Button
         Me.cmdRetry = New System.Windows.Forms.Button
-        Me.cmdAbort = New System.Windows.Forms.Button
+        Me.cmdContinue = New System.Windows.Forms.Button
         Me.StatBarErrorHandler = New System.Windows.Forms.StatusBar
         Me.cmdQuitProgram = New System.Windows.Forms.Button
         Me.SuspendLayout()
@@ -173,17 +173,17 @@ Partial Class ErrorDialog
         Me.cmdRetry.Tag = "Retries the operation that failed"
         Me.cmdRetry.Text = "&Retry"
         '
-        'cmdAbort
+        'cmdContinue
         '
-        Me.cmdAbort.BackColor = System.Drawing.Color.Silver
-        Me.cmdAbort.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.cmdAbort.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cmdAbort.Location = New System.Drawing.Point(24, 312)
-        Me.cmdAbort.Name = "cmdAbort"
-        Me.cmdAbort.Size = New System.Drawing.Size(79, 24)
-        Me.cmdAbort.TabIndex = 2
-        Me.cmdAbort.Tag = "Closes this window and continues"
-        Me.cmdAbort.Text = "&Continue"
+        Me.cmdContinue.BackColor = System.Drawing.Color.Silver
+        Me.cmdContinue.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdContinue.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdContinue.Location = New System.Drawing.Point(24, 312)
+        Me.cmdContinue.Name = "cmdContinue"
+        Me.cmdContinue.Size = New System.Drawing.Size(79, 24)
+        Me.cmdContinue.TabIndex = 2
+        Me.cmdContinue.Tag = "Closes this window and continues"
+        Me.cmdContinue.Text = "&Continue"
         '
         'StatBarErrorHandler
         '
@@ -218,7 +218,7 @@ Partial Class ErrorDialog
         Me.Controls.Add(Me.lblUserID)
         Me.Controls.Add(Me.cmdReport)
         Me.Controls.Add(Me.cmdRetry)
-        Me.Controls.Add(Me.cmdAbort)
+        Me.Controls.Add(Me.cmdContinue)
         Me.Controls.Add(Me.rtbErrMessage)
         Me.Controls.Add(Me.lblTime)
         Me.Controls.Add(Me.lblDate)

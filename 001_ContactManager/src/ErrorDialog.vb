@@ -33,7 +33,7 @@ Public Class ErrorDialog
     Private iRetryCount As Integer
     Private iReturnCode As Integer
     Private objRegExp As Regex
-    Private sMsg1 As String
+    Private sMessage As String
     Private sUserType As String = "Not Registered"
     Private sFirstName As String = "Not Registered"
     Private sCompanyName As String = "Not Registered"
@@ -43,7 +43,7 @@ Public Class ErrorDialog
 
     Private Sub frmErrorHandler_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
-        HandleAllButtons(Me)
+        SetButtonHoverHandlers(Me)
         ' Under the debugger the trap breaks and Resume re-runs the statement that failed.
         ' Otherwise the user is asked, with No as the default button. Yes re-runs the same
         ' statement, and No clears the error and leaves the form loading without the rest of
@@ -111,13 +111,13 @@ Load_Err:
             Resume
         End If
 
-        sMsg1 = "Error in Load_Err " &
+        sMessage = "Error in Load_Err " &
                 vbCrLf & "Form =" & Me.Name &
                 vbCrLf & "Procedure = Form_Load" & vbCrLf & CStr(Err.Number) &
                 " " & Err.Description &
                 vbCrLf & "Do you wish to Retry?"
 
-        If MsgBox(sMsg1, MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.DefaultButton2, " ") = MsgBoxResult.Yes Then
+        If MsgBox(sMessage, MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.DefaultButton2, " ") = MsgBoxResult.Yes Then
             Resume
         End If
 
@@ -145,7 +145,7 @@ Load_Err:
     ''' Only direct children of the given control are walked. Every button here sits directly on
     ''' the form, so all of them get the hover handlers.
     ''' </summary>
-    Private Sub HandleAllButtons(ByVal ctl As Control)
+    Private Sub SetButtonHoverHandlers(ByVal ctl As Control)
         Dim ctlControl As Control
         For Each ctlControl In ctl.Controls
             If TypeOf ctlControl Is Button Then
@@ -175,7 +175,7 @@ Load_Err:
         btn = Nothing
     End Sub
 
-    Private Sub cmdAbort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAbort.Click
+    Private Sub cmdAbort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdContinue.Click
 
         iReturnCode = 0
         Me.Close()
@@ -308,14 +308,14 @@ Load_Err:
             Dim searcher As ManagementObjectSearcher = New ManagementObjectSearcher()
             Dim query As SelectQuery = New SelectQuery()
             Dim oReturn As ManagementObject
-            Dim lMbSize As Long
+            Dim lBytes As Long
             Dim iCtr As Integer
             query.QueryString = "SELECT * FROM Win32_ComputerSystem"
             searcher.Query = query
             ' Each returned instance gets its own numbered line, starting at 1.
             For Each oReturn In searcher.Get()
-                lMbSize = Long.Parse(oReturn.Item("TotalPhysicalMemory").ToString())
-                sPhysMemInfo = sPhysMemInfo & "Physical Memory" & CStr(iCtr + 1) & ": " & SprintfLng(lMbSize) & vbCrLf
+                lBytes = Long.Parse(oReturn.Item("TotalPhysicalMemory").ToString())
+                sPhysMemInfo = sPhysMemInfo & "Physical Memory" & CStr(iCtr + 1) & ": " & SprintfLng(lBytes) & vbCrLf
                 iCtr = iCtr + 1
             Next
             sEnvInfo = sEnvInfo & sPhysMemInfo
@@ -323,8 +323,8 @@ Load_Err:
             searcher.Query = query
             iCtr = 0
             For Each oReturn In searcher.Get()
-                lMbSize = Long.Parse(oReturn.Item("FreePhysicalMemory").ToString()) * 1024
-                sFreeMemInfo = sFreeMemInfo & "Free Memory" & CStr(iCtr + 1) & ": " & SprintfLng(lMbSize) & vbCrLf
+                lBytes = Long.Parse(oReturn.Item("FreePhysicalMemory").ToString()) * 1024
+                sFreeMemInfo = sFreeMemInfo & "Free Memory" & CStr(iCtr + 1) & ": " & SprintfLng(lBytes) & vbCrLf
                 iCtr = iCtr + 1
             Next
             sFreeMemInfo = sFreeMemInfo & "Memory Mapped: " & SprintfLng(Environment.WorkingSet)
@@ -348,10 +348,10 @@ Load_Err:
             searcher.Query = query
             iCtr = 0
             For Each oReturn In searcher.Get()
-                lMbSize = Long.Parse(oReturn.Item("Size").ToString())
-                sTaskInfoDta = oReturn.Item("Name") & " Size = " & SprintfLng(lMbSize)
-                lMbSize = Long.Parse(oReturn.Item("FreeSpace").ToString())
-                sTaskInfoDta = sTaskInfoDta & ", Free Space = " & SprintfLng(lMbSize)
+                lBytes = Long.Parse(oReturn.Item("Size").ToString())
+                sTaskInfoDta = oReturn.Item("Name") & " Size = " & SprintfLng(lBytes)
+                lBytes = Long.Parse(oReturn.Item("FreeSpace").ToString())
+                sTaskInfoDta = sTaskInfoDta & ", Free Space = " & SprintfLng(lBytes)
                 sDiskInfo = sDiskInfo & "Disk" & CStr(iCtr + 1) & sTaskInfoDta & vbCrLf
                 iCtr = iCtr + 1
             Next
@@ -363,7 +363,7 @@ Load_Err:
 
             sTaskInfoFmt = "Running Tasks Information" & vbCrLf &
                     "--------------------------------------------------" & vbCrLf
-            Dim iMaxBP As Integer
+            Dim iMaxWorkingSet As Integer
             Dim sMaxTsk As String
             Dim pRunningProcess As Process
             ' The sum is kept in a Long, so the total of many working sets can go past the
@@ -371,7 +371,7 @@ Load_Err:
             Dim lMemTotal As Long
 
             lMemTotal = 0
-            iMaxBP = 0
+            iMaxWorkingSet = 0
             iCtr = 0
             For Each pRunningProcess In Process.GetProcesses()
                 ' Refresh drops the cached process data, so WorkingSet is read fresh for each
@@ -380,8 +380,8 @@ Load_Err:
                 sTaskInfoDta = " ID#: " & pRunningProcess.Id.ToString() & ", Memory: " & SprintfLng(pRunningProcess.WorkingSet)
                 sTaskInfoFmt = sTaskInfoFmt & pRunningProcess.ProcessName & sTaskInfoDta & vbCrLf
                 iCtr = iCtr + 1
-                If pRunningProcess.WorkingSet > iMaxBP Then
-                    iMaxBP = pRunningProcess.WorkingSet
+                If pRunningProcess.WorkingSet > iMaxWorkingSet Then
+                    iMaxWorkingSet = pRunningProcess.WorkingSet
                     sMaxTsk = pRunningProcess.ProcessName
                 End If
                 lMemTotal = lMemTotal + pRunningProcess.WorkingSet
@@ -450,13 +450,13 @@ Load_Err:
     End Function
 
     Private Sub cmdHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdHelp.Click
-        sMsg1 = "An Error has been detected in the application." &
+        sMessage = "An Error has been detected in the application." &
                     vbCrLf &
                     "You can either Abort the Application or " &
                     vbCrLf &
                     "Retry the process that caused the Error to occure."
 
-        MessageBox.Show(sMsg1, "Error Help", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show(sMessage, "Error Help", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 
     ''' <summary>
@@ -509,19 +509,19 @@ Load_Err:
         ' out of the report instead of aborting it.
         On Error Resume Next
 
-        Dim iMaxBP As Integer
+        Dim iMaxWorkingSet As Integer
         Dim iCtr As Integer = 0
         Dim iErrType As Integer
-        Dim lMbSize As Long
+        Dim lBytes As Long
         Dim nvaCollect As New Specialized.NameValueCollection
         Dim pRunningProcess As Process
         Dim sErrClassName As String
-        Dim sExeVersion As String
+        Dim sExePath As String
         Dim sReport As String
-        Dim sSqlDta As String
+        Dim sDiskInfo As String
         Dim sErrorFile As String
 
-        sExeVersion = System.Windows.Forms.Application.ExecutablePath
+        sExePath = System.Windows.Forms.Application.ExecutablePath
         sErrClassName = objEx.GetType().ToString()
         iErrType = 0
         sErrorFile = System.IO.Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath) & "\ErrorRpt.htm"
@@ -536,11 +536,11 @@ Load_Err:
         End If
 
         Dim strProblemApp As String = "mineVan.Net"
-        Dim strExe As String = System.IO.Path.GetFileName(sExeVersion)
+        Dim strExe As String = System.IO.Path.GetFileName(sExePath)
         Dim strVersionStamp As String = Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileMajorPart & "." & _
       Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileMinorPart & "." & _
       Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileBuildPart & " - " & _
-      Format(FileDateTime(sExeVersion), "")
+      Format(FileDateTime(sExePath), "")
 
         If strProblemApp.Length = 0 Then
             strProblemApp = strExe
@@ -633,7 +633,7 @@ Load_Err:
             Loop
 
         End With
-        sReport = sReport & RenderRow(nvaCollect)
+        sReport = sReport & RenderTable(nvaCollect)
 
         sReport = sReport & "<table border=""0"" width=""100%"" cellpadding=""1"" cellspacing=""0""> "
         sReport = sReport & "<tr>"
@@ -666,8 +666,8 @@ Load_Err:
         searcher.Query = query
         iCtr = 0
         For Each oReturn In searcher.Get()
-            lMbSize = Long.Parse(oReturn.Item("TotalPhysicalMemory").ToString())
-            nvaCollect.Add("Physical Memory" & CStr(iCtr + 1), SprintfLng(lMbSize))
+            lBytes = Long.Parse(oReturn.Item("TotalPhysicalMemory").ToString())
+            nvaCollect.Add("Physical Memory" & CStr(iCtr + 1), SprintfLng(lBytes))
             iCtr = iCtr + 1
         Next
 
@@ -676,8 +676,8 @@ Load_Err:
         searcher.Query = query
         iCtr = 0
         For Each oReturn In searcher.Get()
-            lMbSize = Long.Parse(oReturn.Item("FreePhysicalMemory").ToString()) * 1024
-            nvaCollect.Add("Free Memory" & CStr(iCtr + 1), SprintfLng(lMbSize))
+            lBytes = Long.Parse(oReturn.Item("FreePhysicalMemory").ToString()) * 1024
+            nvaCollect.Add("Free Memory" & CStr(iCtr + 1), SprintfLng(lBytes))
             iCtr = iCtr + 1
         Next
 
@@ -700,11 +700,11 @@ Load_Err:
         searcher.Query = query
         iCtr = 0
         For Each oReturn In searcher.Get()
-            lMbSize = Long.Parse(oReturn.Item("Size").ToString())
-            sSqlDta = oReturn.Item("Name") & " Size = " & SprintfLng(lMbSize)
-            lMbSize = Long.Parse(oReturn.Item("FreeSpace").ToString())
-            sSqlDta = sSqlDta & ", Free Space = " & SprintfLng(lMbSize)
-            nvaCollect.Add("Disk" & CStr(iCtr + 1), sSqlDta)
+            lBytes = Long.Parse(oReturn.Item("Size").ToString())
+            sDiskInfo = oReturn.Item("Name") & " Size = " & SprintfLng(lBytes)
+            lBytes = Long.Parse(oReturn.Item("FreeSpace").ToString())
+            sDiskInfo = sDiskInfo & ", Free Space = " & SprintfLng(lBytes)
+            nvaCollect.Add("Disk" & CStr(iCtr + 1), sDiskInfo)
             iCtr = iCtr + 1
         Next
 
@@ -719,7 +719,7 @@ Load_Err:
         'Cycle thru running tasks and add the info
         Dim iMemTotal As Long = 0
         Dim sMaxTask As String
-        iMaxBP = 0
+        iMaxWorkingSet = 0
         iCtr = 0
 
         Dim sRunningProcess As String
@@ -733,18 +733,18 @@ Load_Err:
             nvaCollect.Add(pRunningProcess.ProcessName, sRunningProcess)
             iCtr = iCtr + 1
 
-            If pRunningProcess.WorkingSet > iMaxBP Then
-                iMaxBP = pRunningProcess.WorkingSet
+            If pRunningProcess.WorkingSet > iMaxWorkingSet Then
+                iMaxWorkingSet = pRunningProcess.WorkingSet
                 sMaxTask = pRunningProcess.ProcessName
             End If
             iMemTotal = iMemTotal + pRunningProcess.WorkingSet
         Next
 
-        ' sMaxTask names the process with the largest working set. Passing it to RenderRow
+        ' sMaxTask names the process with the largest working set. Passing it to RenderTable
         ' turns that row red.
         nvaCollect.Add("------Total Memory------", SprintfLng(iMemTotal) & " Note: Max Task is in Red*")
 
-        sReport = sReport & RenderRow(nvaCollect, sMaxTask)
+        sReport = sReport & RenderTable(nvaCollect, sMaxTask)
 
         sReport = sReport & "<table border=""0"" width=""100%"" cellpadding=""1"" cellspacing=""0""> "
         sReport = sReport & "<tr>"
@@ -772,7 +772,7 @@ Load_Err:
             .Add("Evaluation Days Remaining", 31 - SharedState.HistoryDataSet.Tables("EvalDates").Rows.Count)
         End With
 
-        sReport = sReport & RenderRow(nvaCollect)
+        sReport = sReport & RenderTable(nvaCollect)
         nvaCollect.Clear()
         nvaCollect = Nothing
 
@@ -783,7 +783,7 @@ Load_Err:
     ''' This renders a two-column table, with the name at 20% and the value at 80% of the width.
     ''' A header row comes first, then one row per key in insertion order.
     ''' </summary>
-    Private Function RenderRow(ByVal nvCol As Specialized.NameValueCollection, Optional ByVal sHiliteKey As String = "") As String
+    Private Function RenderTable(ByVal nvCol As Specialized.NameValueCollection, Optional ByVal sHiliteKey As String = "") As String
         Dim iKey As Integer
         Dim sRowColor As String
         Dim sRed As String = "Color=""Red"""
@@ -823,7 +823,7 @@ Load_Err:
                 sDTdFmt.Replace("<!--VALUE-->", nvCol(iKey)).Replace("<!--COLOR-->", sRowColor) & "</TR> ")
         Next
         sBuff.Append("</TABLE>")
-        RenderRow = sBuff.ToString
+        RenderTable = sBuff.ToString
 
         sBuff = Nothing
     End Function

@@ -54,7 +54,7 @@ Public Class ImageZoomForm
         End If
     End Sub
 
-    Private Sub setScrollButtonResize()
+    Private Sub AdjustFormSizeToResolution()
         If SystemInformation.CaptionHeight <> 19 Then
             If SystemInformation.CaptionHeight = 26 Then
                 ContactPictureBox.Height = ContactPictureBox.Height - 7
@@ -113,7 +113,7 @@ Public Class ImageZoomForm
                 ContactPictureBox.Width = Me.Width - 16
             End If
         End If
-        setScrollButtonResize()
+        AdjustFormSizeToResolution()
     End Sub
 
     Private Sub CopyMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyMenuItem.Click
@@ -188,7 +188,7 @@ Public Class ImageZoomForm
             Me.Left = rowx(0)("FormLeft")
         End If
         SetButtonHoverHandlers(Me)
-        setScrollButtonResize()
+        AdjustFormSizeToResolution()
     End Sub
 
     Private Sub LoadContactButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)

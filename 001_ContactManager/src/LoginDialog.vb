@@ -17,7 +17,7 @@ Public Class LoginDialog
 
 #End Region
 
-    Private Sub btnOk()
+    Private Sub TryLogin()
         Dim myUserDataRow As DataRow
         Dim mfrm As Form = Me
         If UserNameBox.Text.Length = 0 Then
@@ -65,13 +65,13 @@ Public Class LoginDialog
     Private Sub txtUserLoginP_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles PasswordBox.KeyPress
         If e.KeyChar = Chr(13) Then
             e.Handled = True
-            btnOk()
+            TryLogin()
         End If
     End Sub
     Private Sub txtUserLoginU_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles UserNameBox.KeyPress
         If e.KeyChar = Chr(13) Then
             e.Handled = True
-            btnOk()
+            TryLogin()
         End If
     End Sub
     Private Sub ApplyControlColors(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -87,7 +87,7 @@ Public Class LoginDialog
         End With
     End Sub
     Private Sub btnUserLoginOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
-        btnOk()
+        TryLogin()
     End Sub
     Private Sub btnUserLoginCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         AppSettings.IsLoggedIn = False
@@ -95,13 +95,13 @@ Public Class LoginDialog
         Me.Close()
     End Sub
     Private Sub frmUserAppLogin_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        ApplyControlColors(LoginGroup)
+        SetButtonHoverHandlers(LoginGroup)
         If Not IsDBNull(SharedState.ConversationTable.Rows(0)("LastLoginUserName")) AndAlso Len(SharedState.ConversationTable.Rows(0)("LastLoginUserName")) > 0 Then
             Me.UserNameBox.Text = CStr(SharedState.ConversationTable.Rows(0)("LastLoginUserName"))
         End If
         ActiveControl = Me.PasswordBox
     End Sub
-    Private Sub ApplyControlColors(ByVal ctl As Windows.Forms.Control)
+    Private Sub SetButtonHoverHandlers(ByVal ctl As Windows.Forms.Control)
         Dim c As Windows.Forms.Control
         For Each c In ctl.Controls
             If TypeOf c Is Windows.Forms.Button Then

@@ -17,10 +17,10 @@ Public Class ProgressDialog
 #End Region
     Public _cancelRequested As Boolean
     Private Sub frmProgress_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        ApplyControlColors(ProgressGroup)
+        SetButtonHoverHandlers(ProgressGroup)
         ActiveControl = ProgressGroup
     End Sub
-    Private Sub ApplyControlColors(ByVal ctl As Windows.Forms.Control)
+    Private Sub SetButtonHoverHandlers(ByVal ctl As Windows.Forms.Control)
         Dim c As Windows.Forms.Control
         For Each c In ctl.Controls
             If TypeOf c Is Windows.Forms.Button Then

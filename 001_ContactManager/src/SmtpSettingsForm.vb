@@ -11,12 +11,12 @@ Public Class SmtpSettingsForm
     Private Sub SmtpSettingsForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         ' Only the direct children of SmtpGroup get hover colours, which covers all three buttons.
-        SET_ButtonColor(SmtpGroup)
+        SetButtonHoverHandlers(SmtpGroup)
         Me.ActiveControl = SmtpAddressBox
     End Sub
 
 
-    Private Sub SET_ButtonColor(ByVal ctl As Control)
+    Private Sub SetButtonHoverHandlers(ByVal ctl As Control)
 
         Dim ctl1 As Control
 
@@ -24,8 +24,8 @@ Public Class SmtpSettingsForm
         For Each ctl1 In ctl.Controls
             ' Attach hover handlers to buttons
             If TypeOf ctl1 Is Button Then
-                AddHandler ctl1.MouseEnter, AddressOf SET_Enter
-                AddHandler ctl1.MouseLeave, AddressOf SET_Leave
+                AddHandler ctl1.MouseEnter, AddressOf Button_MouseEnter
+                AddHandler ctl1.MouseLeave, AddressOf Button_MouseLeave
 
             End If
 
@@ -33,7 +33,7 @@ Public Class SmtpSettingsForm
 
     End Sub
 
-    Private Sub SET_Enter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Button_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
 
         ' Set variables
         Dim Ctrl As Control
@@ -45,7 +45,7 @@ Public Class SmtpSettingsForm
         Ctrl = Nothing
     End Sub
 
-    Private Sub SET_Leave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Button_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
 
         Dim Ctrl As Control
         ' Set object variable to sender object

@@ -2,7 +2,7 @@ Imports System.Threading
 
 Friend Module UpdateChecker
 
-  Public WithEvents Notifier As FileDownloader
+  Public WithEvents Downloader As FileDownloader
 
 
   ''' <summary>
@@ -15,7 +15,7 @@ Friend Module UpdateChecker
       If Not SharedWindowRegistry.GetUpdateWindow() Is Nothing Then
         SharedWindowRegistry.GetUpdateWindow().Activate()
         Exit Sub
-      ElseIf Not Notifier Is Nothing Then
+      ElseIf Not Downloader Is Nothing Then
         ' A running download has the progress window it opened, registered or not.
         progressForm.WindowState = FormWindowState.Normal
         progressForm.BringToFront()
@@ -100,19 +100,19 @@ Friend Module UpdateChecker
     SharedWindowRegistry.UpdateProgressWindow.MessageLabel.Text = "Downloading " & remoteVersion & " from " & updateUrl
     SharedWindowRegistry.UpdateProgressWindow.Progress.Visible = True
     SharedWindowRegistry.UpdateProgressWindow.Show()
-    Notifier = New FileDownloader
-    Notifier.Download(updateUrl & "321Setup.msi", localFileName)
-    Do While Not Notifier Is Nothing
+    Downloader = New FileDownloader
+    Downloader.Download(updateUrl & "321Setup.msi", localFileName)
+    Do While Not Downloader Is Nothing
       If SharedWindowRegistry.UpdateProgressWindow._cancelRequested Then
         SharedWindowRegistry.UpdateProgressWindow._cancelRequested = False
-        Notifier.Cancel()
+        Downloader.Cancel()
       End If
       Application.DoEvents()
       Thread.Sleep(20)
     Loop
   End Sub
 
-  Private Sub Notifier_ProgressChanged(ByVal BytesReceived As Long, ByVal TotalBytes As Long) Handles Notifier.ProgressChanged
+  Private Sub Downloader_ProgressChanged(ByVal BytesReceived As Long, ByVal TotalBytes As Long) Handles Downloader.ProgressChanged
     fileSize = TotalBytes
     If TotalBytes > 0 Then SharedWindowRegistry.UpdateProgressWindow.Progress.Value = CInt(BytesReceived * 100 \ TotalBytes)
   End Sub
@@ -121,8 +121,8 @@ Friend Module UpdateChecker
   ''' A finished package is handed to the updater, which takes the install folder as its command
   ''' line, and the program ends so that the updater can replace it.
   ''' </summary>
-  Private Sub Notifier_DownloadCompleted(ByVal Cancelled As Boolean, ByVal ErrorMessage As String) Handles Notifier.DownloadCompleted
-    Notifier = Nothing
+  Private Sub Downloader_DownloadCompleted(ByVal Cancelled As Boolean, ByVal ErrorMessage As String) Handles Downloader.DownloadCompleted
+    Downloader = Nothing
     SharedWindowRegistry.UpdateProgressWindow.Close()
     SharedWindowRegistry.UpdateProgressWindow = Nothing
     If Cancelled Then

@@ -281,7 +281,7 @@ Public Class ErrorReportTests
                                message = dialog.rtbErrMessage.Text
                                dialog.BeginInvoke(Sub()
                                                       dialog.cmdHelp.PerformClick()
-                                                      dialog.cmdAbort.PerformClick()
+                                                      dialog.cmdContinue.PerformClick()
                                                   End Sub)
                            End Sub)
             ClickInWindow(form.MenuItemSecond)
@@ -324,7 +324,7 @@ Public Class ErrorReportTests
 
             ' Continue and Retry close the dialog with the answer they stand for.
             Dim exception As New Exception("Test")
-            Dialogs.Answer(Sub(f) f.BeginInvoke(Sub() CType(f, ErrorDialog).cmdAbort.PerformClick()))
+            Dialogs.Answer(Sub(f) f.BeginInvoke(Sub() CType(f, ErrorDialog).cmdContinue.PerformClick()))
             Assert.Equal(0, New ErrorDialog().ShowError(exception, 0))
             Dialogs.Answer(Sub(f) f.BeginInvoke(Sub() CType(f, ErrorDialog).cmdRetry.PerformClick()))
             Assert.Equal(1, New ErrorDialog().ShowError(exception, 1))
