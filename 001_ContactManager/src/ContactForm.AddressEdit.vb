@@ -39,7 +39,7 @@ Partial Public Class ContactForm
 #Region " GUI Events "
 
     Private Sub StartEditing(ByVal sender As Object, ByVal e As System.EventArgs) _
-    Handles PortInput.TextChanged, UserInput.TextChanged, TimeoutBox.TextChanged, MainComboBox.TextChanged, SecondaryComboBox.TextChanged, TertiaryComboBox.TextChanged, MainTextBox.TextChanged, QuaternaryComboBox.TextChanged, FooterTextBox.TextChanged, NoteTextBox.TextChanged, CaptionTextBox.TextChanged, PromptTextBox.TextChanged, EnabledCheckBox.CheckedChanged, FooterTextBox2.TextChanged, ComboFirst.TextChanged
+    Handles PortInput.TextChanged, UserInput.TextChanged, TimeoutBox.TextChanged, MainComboBox.TextChanged, SecondaryComboBox.TextChanged, TertiaryComboBox.TextChanged, MainTextBox.TextChanged, QuaternaryComboBox.TextChanged, FooterTextBox.TextChanged, NoteTextBox.TextChanged, CaptionTextBox.TextChanged, PromptTextBox.TextChanged, MailingAddressCheckBox.CheckedChanged, FooterTextBox2.TextChanged, ComboFirst.TextChanged
         ' Clearing or loading fields while they are disabled raises TextChanged too; this exit
         ' keeps those changes from starting edit mode. That is why every caller disables the
         ' inputs before clearing them.
@@ -53,9 +53,9 @@ Partial Public Class ContactForm
             SharedState.AddressEditMode = 2
             SharedState.LastBackupTicks = SharedState.ElapsedHours
             ' change Save button to Apply button on form
-            ClearFilterButton.Text = "Apply"
-            ClearFilterButton.Visible = True
-            ExportButton.Visible = True
+            AddressSaveButton.Text = "Apply"
+            AddressSaveButton.Visible = True
+            AddressCancelButton.Visible = True
             LaunchButton.Visible = False
             ExportButton3.Visible = False
             RefreshButton2.Visible = False
@@ -167,8 +167,8 @@ Partial Public Class ContactForm
             MainComboBox.Text = _contactRecord.Owner
             TimeoutBox.Text = _contactRecord.Location
             ComboFirst.Text = _contactRecord.Code
-            ClearFilterButton.Visible = True
-            ExportButton.Visible = True
+            AddressSaveButton.Visible = True
+            AddressCancelButton.Visible = True
             LaunchButton.Visible = False
             ExportButton3.Visible = False
             RefreshButton2.Visible = False
@@ -179,7 +179,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub SaveAddressChanges(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearFilterButton.Click
+    Private Sub SaveAddressChanges(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddressSaveButton.Click
 
         Me.Cursor = Cursors.WaitCursor
         ' IsAddressChanged is the change flag set in StartEditing. In add mode without a change the form
@@ -201,8 +201,8 @@ Partial Public Class ContactForm
 
         SharedState.IsAddressChanged = False
         SharedState.AddressEditMode = 0
-        ClearFilterButton.Visible = False
-        ExportButton.Visible = False
+        AddressSaveButton.Visible = False
+        AddressCancelButton.Visible = False
         LaunchButton.Visible = True
         ' StopTicks is the contact's ID. The returned count drives the buttons: removing needs at
         ' least one address, changing the default at least two.
@@ -217,7 +217,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub CancelAddressEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportButton.Click
+    Private Sub CancelAddressEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddressCancelButton.Click
 
         DisableAddressInputs()
         ClearAddressInputs()
@@ -236,9 +236,9 @@ Partial Public Class ContactForm
         PhoneNumberGrid.Focus()
         SharedState.AddressEditMode = 0
         SharedState.IsAddressChanged = False
-        ClearFilterButton.Text = "Save"
-        ClearFilterButton.Visible = False
-        ExportButton.Visible = False
+        AddressSaveButton.Text = "Save"
+        AddressSaveButton.Visible = False
+        AddressCancelButton.Visible = False
         LaunchButton.Visible = True
         If SharedState.AddressCount > 0 Then
             RefreshButton2.Visible = True
@@ -384,7 +384,7 @@ Partial Public Class ContactForm
         UserInput.Enabled = False
         PortInput.Enabled = False
         ComboFirst.Enabled = False
-        EnabledCheckBox.Enabled = False
+        MailingAddressCheckBox.Enabled = False
         FooterTextBox2.Enabled = False
     End Sub
 
@@ -403,7 +403,7 @@ Partial Public Class ContactForm
         UserInput.Enabled = True
         PortInput.Enabled = True
         ComboFirst.Enabled = True
-        EnabledCheckBox.Enabled = True
+        MailingAddressCheckBox.Enabled = True
         FooterTextBox2.Enabled = True
 
     End Sub
@@ -434,7 +434,7 @@ Partial Public Class ContactForm
         If ComboFirst.Items.Count > 0 Then
             ComboFirst.SelectedIndex = -1
         End If
-        EnabledCheckBox.Checked = False
+        MailingAddressCheckBox.Checked = False
     End Sub
 
     ''' <summary>

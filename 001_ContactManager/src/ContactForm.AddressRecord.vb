@@ -28,7 +28,7 @@ Partial Public Class ContactForm
             UserInput.Text = "" & SharedState.JobRow("PostalZip")
             PortInput.Text = "" & SharedState.JobRow("DescNotes")
             FooterTextBox2.Text = "" & SharedState.JobRow("LocationName")
-            EnabledCheckBox.Checked = SharedState.JobRow("IsMailingAddress")
+            MailingAddressCheckBox.Checked = SharedState.JobRow("IsMailingAddress")
             ' StreetName_ID
             Dim streetRow As DataRow
             ' Any error from the lookup is ignored. The row stays Nothing and the combo keeps the
@@ -105,7 +105,7 @@ Partial Public Class ContactForm
             And TertiaryComboBox.Tag = False And QuaternaryComboBox.Tag = False And ComboFirst.Tag = False _
             And PromptTextBox.Tag = False And CaptionTextBox.Tag = False And NoteTextBox.Tag = False _
             And FooterTextBox.Tag = False And MainTextBox.Tag = False And UserInput.Tag = False _
-            And PortInput.Tag = False And EnabledCheckBox.Tag = False And FooterTextBox2.Tag = False Then
+            And PortInput.Tag = False And MailingAddressCheckBox.Tag = False And FooterTextBox2.Tag = False Then
             Exit Sub
         End If
         Dim se(0) As DataRow
@@ -340,8 +340,8 @@ Partial Public Class ContactForm
         If FooterTextBox2.Tag Then
             ab("LocationName") = FooterTextBox2.Text
         End If
-        If EnabledCheckBox.Tag Then
-            ab("IsMailingAddress") = EnabledCheckBox.Checked
+        If MailingAddressCheckBox.Tag Then
+            ab("IsMailingAddress") = MailingAddressCheckBox.Checked
         End If
         If ComboFirst.Tag Then
             ab("AddressDesc") = ComboFirst.Text
@@ -415,7 +415,7 @@ Partial Public Class ContactForm
         MainTextBox.Tag = False
         UserInput.Tag = False
         PortInput.Tag = False
-        EnabledCheckBox.Tag = False
+        MailingAddressCheckBox.Tag = False
         FooterTextBox2.Tag = False
     End Sub
 

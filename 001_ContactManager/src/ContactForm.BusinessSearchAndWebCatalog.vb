@@ -130,7 +130,7 @@ Partial Public Class ContactForm
         End If
     End Sub
 
-    Private Sub AddBusinessClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchBusinessesButton.Click
+    Private Sub AddBusinessClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddBusinessButton.Click
         Dim a As System.Windows.Forms.Form
         MainTabs.SelectedTab = GeneralPage
         BeginAddContact(sender, e)

@@ -42,8 +42,8 @@ Partial Public Class ContactForm
     Friend WithEvents LoadProgressBar As System.Windows.Forms.ProgressBar
     Friend WithEvents SearchContactsGrid As Global.Controls.SelectionGrid
     Friend WithEvents SearchBusinessesGrid As Global.Controls.SelectionGrid
-    Friend WithEvents SearchContactsButton As System.Windows.Forms.Button
-    Friend WithEvents SearchBusinessesButton As System.Windows.Forms.Button
+    Friend WithEvents AddContactButton As System.Windows.Forms.Button
+    Friend WithEvents AddBusinessButton As System.Windows.Forms.Button
     Friend WithEvents DetailsTabPage As System.Windows.Forms.TabPage
     Friend WithEvents DetailsTabLabel As System.Windows.Forms.Label
     Friend WithEvents SummaryLabel As System.Windows.Forms.Label
@@ -57,17 +57,12 @@ Partial Public Class ContactForm
     Friend WithEvents DateRangeLabel As System.Windows.Forms.Label
     Friend WithEvents ApplyFilterButton As System.Windows.Forms.Button
     Friend WithEvents FilterLabel As System.Windows.Forms.Label
-    Friend WithEvents ClearFilterButton As System.Windows.Forms.Button
-    Friend WithEvents ExportButton As System.Windows.Forms.Button
-    Friend WithEvents PrintButton As System.Windows.Forms.Button
-    Friend WithEvents RefreshButton As System.Windows.Forms.Button
-    Friend WithEvents CloseButton As System.Windows.Forms.Button
-    ''' <summary>
-    ''' Shadows hides the inherited Form.HelpButton Boolean property; code typed as ContactForm gets
-    ''' this button, while code holding a plain Form reference still reads and sets the caption-bar
-    ''' help flag.
-    ''' </summary>
-    Friend Shadows WithEvents HelpButton As System.Windows.Forms.Button
+    Friend WithEvents AddressSaveButton As System.Windows.Forms.Button
+    Friend WithEvents AddressCancelButton As System.Windows.Forms.Button
+    Friend WithEvents PhoneNumberCancelButton As System.Windows.Forms.Button
+    Friend WithEvents PhoneNumberSaveButton As System.Windows.Forms.Button
+    Friend WithEvents ContactCancelButton As System.Windows.Forms.Button
+    Friend WithEvents ContactSaveButton As System.Windows.Forms.Button
     Friend WithEvents SearchTextBox As System.Windows.Forms.TextBox
     Friend WithEvents SearchLabel As System.Windows.Forms.Label
     Friend WithEvents FilterTextBox As System.Windows.Forms.TextBox

@@ -27,11 +27,11 @@ Partial Public Class ContactForm
     ' set only by BeginAddContact.
     If SharedState.ContactEditMode = 0 Then
       SharedState.ContactEditMode = 2
-      HelpButton.Text = "Apply"
-      HelpButton.Visible = True
-      CloseButton.Visible = True
+      ContactSaveButton.Text = "Apply"
+      ContactSaveButton.Visible = True
+      ContactCancelButton.Visible = True
       AddButton2.Visible = False
-      BrowseButton4.Visible = False
+      ContactRemoveButton.Visible = False
       btnCallTimerStartStop.Visible = False
       ApplyFilterButton.Visible = False
       StatusLine.Text = "Editing Contact"
@@ -85,8 +85,8 @@ Partial Public Class ContactForm
         Helpers.LogAppMessage(2)
       End If
       SharedWindowRegistry.MainWindow.Activate()
-      Me.NotesTabControl.SelectedTab = HistoryPage
-      Helpers.CheckMenuItem(3, 8, RecentMenuItem, HelpMenuItem)
+      Me.NotesTabControl.SelectedTab = AddressTabPage
+      Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewAddressMenuItem)
       ' Keeps the current contact id so CancelContactEdit can reload it if the add is cancelled. With no
       ' contact loaded, PauseTicks is left as it was.
       If SharedState.StopTicks > 0 Then SharedState.PauseTicks = SharedState.StopTicks
@@ -112,11 +112,11 @@ Partial Public Class ContactForm
       RelatedDataSetTwo.Clear()
       EmailAddressData.Clear()
       NoteData.Clear()
-      ListTabs.TabPages.Remove(LogPage)
-      NotesTabControl.TabPages.Remove(ReportPage)
+      ListTabs.TabPages.Remove(ContactTreeTabPage)
+      NotesTabControl.TabPages.Remove(InternetTabPage)
       NotesTabControl.TabPages.Remove(AdvancedPage)
       NotesTabControl.TabPages.Remove(TabPgPicture)
-      NotesTabControl.TabPages.Remove(DetailsTabPage2)
+      NotesTabControl.TabPages.Remove(NotesTabPage)
       NotesTabControl.TabPages.Remove(SecondTabPage)
       SharedState.PhoneNumberCount = 0
       SharedState.EmailAddressCount = 0
@@ -195,10 +195,10 @@ Partial Public Class ContactForm
       MainComboBox.Text = _contactRecord.Owner
       TimeoutBox.Text = _contactRecord.Location
       ComboFirst.Text = _contactRecord.Code
-      HelpButton.Visible = True
-      CloseButton.Visible = True
+      ContactSaveButton.Visible = True
+      ContactCancelButton.Visible = True
       AddButton2.Visible = False
-      BrowseButton4.Visible = False
+      ContactRemoveButton.Visible = False
       ApplyFilterButton.Visible = False
       FirstButton.Visible = False
       DeleteButton.Visible = False
@@ -211,12 +211,12 @@ Partial Public Class ContactForm
       Button4.Visible = False
       CommandButton58.Visible = False
       CommandButton59.Visible = False
-      PreviewButton.Visible = False
-      BrowseButton2.Visible = False
+      IcqButton.Visible = False
+      MsnButton.Visible = False
       btnInternetWebAddressSurfTo1.Visible = False
-      OkButton.Visible = False
-      ResetButton2.Visible = False
-      CancelButton3.Visible = False
+      WebAddress2GoButton.Visible = False
+      IpAddressButton.Visible = False
+      ImagePrintButton.Visible = False
       btnContactImageRemove.Visible = False
       btnContactImageInsert.Visible = False
       DetailButton.Visible = False
@@ -224,19 +224,19 @@ Partial Public Class ContactForm
       CommandButton64.Visible = False
       BtnNotesPrint.Visible = False
       CommandButton63.Visible = False
-      ExportMenuItem.Enabled = False
-      ImportMenuItem.Enabled = False
-      PrintMenuItem2.Enabled = False
-      PrintPreviewMenuItem.Enabled = False
-      NewMenuItem.Enabled = False
-      EditMenuItem2.Enabled = False
-      HelpMenuItem.Enabled = False
-      AboutMenuItem.Enabled = False
-      ExitMenuItem2.Enabled = False
-      SettingsMenuItem.Enabled = False
-      ToolsMenuItem.Enabled = False
+      AddAddressMenuItem.Enabled = False
+      AddPhoneNumberMenuItem.Enabled = False
+      AddEmailAddressMenuItem.Enabled = False
+      AddNoteMenuItem.Enabled = False
+      ViewContactDetailsMenuItem.Enabled = False
+      ViewContactTreeMenuItem.Enabled = False
+      ViewAddressMenuItem.Enabled = False
+      ViewInternetMenuItem.Enabled = False
+      ViewMiscMenuItem.Enabled = False
+      ViewImageMenuItem.Enabled = False
+      ViewNotesMenuItem.Enabled = False
       ViewMenuItem.Enabled = False
-      FindMenuItem.Enabled = False
+      PrintContactSummaryMenuItem.Enabled = False
       EnableContactFields()
       EnablePhoneNumberInputs()
       EnableAddressInputs()
@@ -248,7 +248,7 @@ Partial Public Class ContactForm
       End With
     End If
   End Sub
-  Private Sub SaveContact(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpButton.Click
+  Private Sub SaveContact(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContactSaveButton.Click
     Me.Cursor = Cursors.WaitCursor
     If SharedState.ContactEditMode = 1 Then 'Add
       If SharedState.IsContactChanged = True Then
@@ -316,25 +316,25 @@ Partial Public Class ContactForm
       SharedState.PhoneNumberEditMode = 0
       SharedState.AddressEditMode = 0
       SharedState.ProfileEditMode = 0
-      ListTabs.TabPages.Add(LogPage)
-      NotesTabControl.TabPages.Add(ReportPage)
+      ListTabs.TabPages.Add(ContactTreeTabPage)
+      NotesTabControl.TabPages.Add(InternetTabPage)
       NotesTabControl.TabPages.Add(AdvancedPage)
       NotesTabControl.TabPages.Add(TabPgPicture)
-      NotesTabControl.TabPages.Add(DetailsTabPage2)
+      NotesTabControl.TabPages.Add(NotesTabPage)
       NotesTabControl.TabPages.Add(SecondTabPage)
-      ExportMenuItem.Enabled = True
-      ImportMenuItem.Enabled = True
-      PrintMenuItem2.Enabled = True
-      PrintPreviewMenuItem.Enabled = True
-      NewMenuItem.Enabled = True
-      EditMenuItem2.Enabled = True
-      HelpMenuItem.Enabled = True
-      AboutMenuItem.Enabled = True
-      ExitMenuItem2.Enabled = True
-      SettingsMenuItem.Enabled = True
-      ToolsMenuItem.Enabled = True
+      AddAddressMenuItem.Enabled = True
+      AddPhoneNumberMenuItem.Enabled = True
+      AddEmailAddressMenuItem.Enabled = True
+      AddNoteMenuItem.Enabled = True
+      ViewContactDetailsMenuItem.Enabled = True
+      ViewContactTreeMenuItem.Enabled = True
+      ViewAddressMenuItem.Enabled = True
+      ViewInternetMenuItem.Enabled = True
+      ViewMiscMenuItem.Enabled = True
+      ViewImageMenuItem.Enabled = True
+      ViewNotesMenuItem.Enabled = True
       ViewMenuItem.Enabled = True
-      FindMenuItem.Enabled = True
+      PrintContactSummaryMenuItem.Enabled = True
       btnContactImageInsert.Visible = True
       ' DetailButton is shown only on the Win32NT platform.
       If System.Environment.OSVersion.Platform.ToString = "Win32NT" Then DetailButton.Visible = True
@@ -356,11 +356,11 @@ Partial Public Class ContactForm
       CommandButton55.Visible = True
       If SharedState.EmailAddressCount > 1 Then CommandButton58.Visible = True
     End If
-    HelpButton.Visible = False
-    CloseButton.Visible = False
+    ContactSaveButton.Visible = False
+    ContactCancelButton.Visible = False
     AddButton2.Visible = True
     btnCallTimerStartStop.Visible = True
-    BrowseButton4.Visible = True
+    ContactRemoveButton.Visible = True
     LaunchButton.Visible = True
     FirstButton.Visible = True
     Button4.Visible = True
@@ -375,7 +375,7 @@ Partial Public Class ContactForm
   ''' Discards unsaved input. A cancelled add reloads the contact that was open before it, a
   ''' cancelled edit reloads the current contact, and if neither applies the menus stay disabled.
   ''' </summary>
-  Private Sub CancelContactEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
+  Private Sub CancelContactEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContactCancelButton.Click
     DisableContactFields()
     DisablePhoneNumberInputs()
     DisableAddressInputs()
@@ -397,7 +397,7 @@ Partial Public Class ContactForm
       DisableContactFields()
       LoadContact(lngContact_ID)
       EnableContactFields()
-      BrowseButton4.Visible = True
+      ContactRemoveButton.Visible = True
       ' ContactEditMode still holds the mode here because it is reset further down; moving that reset
       ' above this check would stop the previous contact's details from reloading.
       If SharedState.ContactEditMode = 1 Then
@@ -420,19 +420,19 @@ Partial Public Class ContactForm
         StatusLine.Text = "Re-loaded previous Contact..."
       End If
     Else
-      ExportMenuItem.Enabled = False
-      ImportMenuItem.Enabled = False
-      PrintMenuItem2.Enabled = False
-      PrintPreviewMenuItem.Enabled = False
-      NewMenuItem.Enabled = False
-      EditMenuItem2.Enabled = False
-      HelpMenuItem.Enabled = False
-      AboutMenuItem.Enabled = False
-      ExitMenuItem2.Enabled = False
-      SettingsMenuItem.Enabled = False
-      ToolsMenuItem.Enabled = False
+      AddAddressMenuItem.Enabled = False
+      AddPhoneNumberMenuItem.Enabled = False
+      AddEmailAddressMenuItem.Enabled = False
+      AddNoteMenuItem.Enabled = False
+      ViewContactDetailsMenuItem.Enabled = False
+      ViewContactTreeMenuItem.Enabled = False
+      ViewAddressMenuItem.Enabled = False
+      ViewInternetMenuItem.Enabled = False
+      ViewMiscMenuItem.Enabled = False
+      ViewImageMenuItem.Enabled = False
+      ViewNotesMenuItem.Enabled = False
       ViewMenuItem.Enabled = False
-      FindMenuItem.Enabled = False
+      PrintContactSummaryMenuItem.Enabled = False
     End If
     If SharedState.ContactEditMode = 1 Then
       SharedState.IsContactChanged = False
@@ -450,9 +450,9 @@ Partial Public Class ContactForm
       StatusLine.Text = "Changes to Contact were Cancelled"
     End If
     ' Restores the caption that OnContactFieldChanged set to "Apply" when editing began.
-    HelpButton.Text = "Save"
-    HelpButton.Visible = False
-    CloseButton.Visible = False
+    ContactSaveButton.Text = "Save"
+    ContactSaveButton.Visible = False
+    ContactCancelButton.Visible = False
     AddButton2.Visible = True
     btnCallTimerStartStop.Visible = True
     With Me

@@ -75,7 +75,7 @@ Partial Public Class ContactForm
             btnContactImageInsert.Visible = False
             DetailButton.Visible = False
 
-            CancelButton3.Visible = False
+            ImagePrintButton.Visible = False
             btnContactImageRemove.Visible = False
             ButtonFifth.Visible = False
             ButtonSeventh.Visible = False
@@ -182,7 +182,7 @@ Partial Public Class ContactForm
             DetailButton.Visible = True
         End If
 
-        CancelButton3.Visible = False
+        ImagePrintButton.Visible = False
         btnContactImageRemove.Visible = False
         ButtonFifth.Visible = False
         ButtonSeventh.Visible = False
@@ -377,7 +377,7 @@ Partial Public Class ContactForm
         DetailTextBox.Visible = False
         NoteCaptionLabel.Visible = False
 
-        CancelButton3.Visible = True
+        ImagePrintButton.Visible = True
         btnContactImageRemove.Visible = True
         ButtonFifth.Visible = True
         ButtonSeventh.Visible = True
@@ -491,8 +491,8 @@ Partial Public Class ContactForm
                 PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
                 i45 = Helpers.ImageFromFile(SharedState.ImportPath & "\" & SharedState.ExportPath)
                 PicContactImage.Image = Helpers.CreateThumbnail(i45, PicContactImage.Width, PicContactImage.Height, True)
-                CancelButton3.Visible = True
-                ReplaceMenuItem.Enabled = True
+                ImagePrintButton.Visible = True
+                PrintContactImageMenuItem.Enabled = True
                 btnContactImageRemove.Visible = True
                 ButtonFifth.Visible = True
                 ButtonSeventh.Visible = True
@@ -505,7 +505,7 @@ Partial Public Class ContactForm
                     i45 = Helpers.ImageFromFile(AppSettings.PicturesPath & "\" & SharedState.ExportPath)
                     PicContactImage.Image = Helpers.CreateThumbnail(i45, PicContactImage.Width, PicContactImage.Height, True)
                     PicContactImage.SizeMode = PictureBoxSizeMode.CenterImage
-                    CancelButton3.Visible = True
+                    ImagePrintButton.Visible = True
                     btnContactImageRemove.Visible = True
                     ButtonFifth.Visible = True
                     ButtonSeventh.Visible = True
@@ -515,7 +515,7 @@ Partial Public Class ContactForm
                     ' The remove button stays visible so a reference to a missing file can still
                     ' be removed.
                     LblContactImageDisplayTitle.Text = "Can't load Image from File"
-                    CancelButton3.Visible = False
+                    ImagePrintButton.Visible = False
                     btnContactImageRemove.Visible = True
                     ButtonSeventh.Visible = False
                 End Try
@@ -523,8 +523,8 @@ Partial Public Class ContactForm
         Else
             PicContactImage.Image = Nothing
             LblContactImageDisplayTitle.Text = "No image yet selected"
-            CancelButton3.Visible = False
-            ReplaceMenuItem.Enabled = False
+            ImagePrintButton.Visible = False
+            PrintContactImageMenuItem.Enabled = False
             btnContactImageRemove.Visible = False
             ButtonFifth.Visible = False
             ButtonSeventh.Visible = False

@@ -32,7 +32,7 @@ Partial Public Class ContactForm
         DeleteButton.Visible = False
         SaveButton2.Visible = False
         ButtonEighth.Visible = False
-        BrowseButton4.Visible = True
+        ContactRemoveButton.Visible = True
 
         ' Fields are cleared and the counts zeroed before the ID check, so a failed load leaves a
         ' blank form with all counts at 0.
@@ -57,11 +57,11 @@ Partial Public Class ContactForm
 
         If SharedState.ReportRow Is Nothing = False Then
 
-            If (ListTabs.TabPages.Contains(LogPage) = False) Then
-                ListTabs.TabPages.Add(LogPage)
+            If (ListTabs.TabPages.Contains(ContactTreeTabPage) = False) Then
+                ListTabs.TabPages.Add(ContactTreeTabPage)
             End If
-            If (NotesTabControl.TabPages.Contains(ReportPage) = False) Then
-                NotesTabControl.TabPages.Add(ReportPage)
+            If (NotesTabControl.TabPages.Contains(InternetTabPage) = False) Then
+                NotesTabControl.TabPages.Add(InternetTabPage)
             End If
             If (NotesTabControl.TabPages.Contains(AdvancedPage) = False) Then
                 NotesTabControl.TabPages.Add(AdvancedPage)
@@ -69,26 +69,26 @@ Partial Public Class ContactForm
             If (NotesTabControl.TabPages.Contains(TabPgPicture) = False) Then
                 NotesTabControl.TabPages.Add(TabPgPicture)
             End If
-            If (NotesTabControl.TabPages.Contains(DetailsTabPage2) = False) Then
-                NotesTabControl.TabPages.Add(DetailsTabPage2)
+            If (NotesTabControl.TabPages.Contains(NotesTabPage) = False) Then
+                NotesTabControl.TabPages.Add(NotesTabPage)
             End If
             If (NotesTabControl.TabPages.Contains(SecondTabPage) = False) Then
                 NotesTabControl.TabPages.Add(SecondTabPage)
             End If
-            ReportMenuItem.Enabled = True
-            ExportMenuItem.Enabled = True
-            ImportMenuItem.Enabled = True
-            PrintMenuItem2.Enabled = True
-            PrintPreviewMenuItem.Enabled = True
-            NewMenuItem.Enabled = True
-            EditMenuItem2.Enabled = True
-            HelpMenuItem.Enabled = True
-            AboutMenuItem.Enabled = True
-            ExitMenuItem2.Enabled = True
-            SettingsMenuItem.Enabled = True
-            ToolsMenuItem.Enabled = True
+            AddContactMenuItem.Enabled = True
+            AddAddressMenuItem.Enabled = True
+            AddPhoneNumberMenuItem.Enabled = True
+            AddEmailAddressMenuItem.Enabled = True
+            AddNoteMenuItem.Enabled = True
+            ViewContactDetailsMenuItem.Enabled = True
+            ViewContactTreeMenuItem.Enabled = True
+            ViewAddressMenuItem.Enabled = True
+            ViewInternetMenuItem.Enabled = True
+            ViewMiscMenuItem.Enabled = True
+            ViewImageMenuItem.Enabled = True
+            ViewNotesMenuItem.Enabled = True
             ViewMenuItem.Enabled = True
-            FindMenuItem.Enabled = True
+            PrintContactSummaryMenuItem.Enabled = True
 
             Dim drContactGroup As DataRow
             Dim drContactSubGroup As DataRow

@@ -4,7 +4,7 @@ Partial Public Class ContactForm
     Inherits System.Windows.Forms.Form
 
 #Region " Contact Room "
-    Private Sub RemoveContact(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton4.Click
+    Private Sub RemoveContact(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContactRemoveButton.Click
         Dim cmd As System.Data.OleDb.OleDbCommand
         Dim answer As DialogResult
         Dim strSql As String
@@ -30,11 +30,11 @@ Partial Public Class ContactForm
 
         'delete related records
 
-        ListTabs.TabPages.Remove(LogPage)
-        NotesTabControl.TabPages.Remove(ReportPage)
+        ListTabs.TabPages.Remove(ContactTreeTabPage)
+        NotesTabControl.TabPages.Remove(InternetTabPage)
         NotesTabControl.TabPages.Remove(AdvancedPage)
         NotesTabControl.TabPages.Remove(TabPgPicture)
-        NotesTabControl.TabPages.Remove(DetailsTabPage2)
+        NotesTabControl.TabPages.Remove(NotesTabPage)
         NotesTabControl.TabPages.Remove(SecondTabPage)
 
 
@@ -104,11 +104,11 @@ Partial Public Class ContactForm
         cmd.Parameters.Add("@Contact_ID", OleDbType.Integer).Value = SharedState.StopTicks
         cmd.ExecuteNonQuery()
 
-        PreviewButton.Visible = False
-        BrowseButton2.Visible = False
+        IcqButton.Visible = False
+        MsnButton.Visible = False
         btnInternetWebAddressSurfTo1.Visible = False
-        OkButton.Visible = False
-        ResetButton2.Visible = False
+        WebAddress2GoButton.Visible = False
+        IpAddressButton.Visible = False
 
         DisableProfileInputs()
         ClearProfileInputs()
@@ -157,7 +157,7 @@ Partial Public Class ContactForm
         BtnNotesPrint.Visible = False
         CommandButton63.Visible = False
 
-        TitleNoteTextBox.Text = ""
+        SummaryTextBox.Text = ""
 
         ' This must run before ClearContactFields, which empties FilterTextBox. The businesses set
         ' is touched only when FilterTextBox has text.
@@ -176,20 +176,20 @@ Partial Public Class ContactForm
         ModifyContactTree(LanguageBox.Text, ModeBox.Text, DescriptionInput.Text & " " & FolderInput.Text, SharedState.StopTicks, 3)
 
         ApplyFilterButton.Visible = False
-        BrowseButton4.Visible = False
-        ExportMenuItem.Enabled = False
-        ImportMenuItem.Enabled = False
-        PrintMenuItem2.Enabled = False
-        PrintPreviewMenuItem.Enabled = False
-        NewMenuItem.Enabled = False
-        EditMenuItem2.Enabled = False
-        HelpMenuItem.Enabled = False
-        AboutMenuItem.Enabled = False
-        ExitMenuItem2.Enabled = False
-        SettingsMenuItem.Enabled = False
-        ToolsMenuItem.Enabled = False
+        ContactRemoveButton.Visible = False
+        AddAddressMenuItem.Enabled = False
+        AddPhoneNumberMenuItem.Enabled = False
+        AddEmailAddressMenuItem.Enabled = False
+        AddNoteMenuItem.Enabled = False
+        ViewContactDetailsMenuItem.Enabled = False
+        ViewContactTreeMenuItem.Enabled = False
+        ViewAddressMenuItem.Enabled = False
+        ViewInternetMenuItem.Enabled = False
+        ViewMiscMenuItem.Enabled = False
+        ViewImageMenuItem.Enabled = False
+        ViewNotesMenuItem.Enabled = False
         ViewMenuItem.Enabled = False
-        FindMenuItem.Enabled = False
+        PrintContactSummaryMenuItem.Enabled = False
 
         SharedState.MainConnection.Close()
         SharedState.RepairConnection.Close()
@@ -502,9 +502,9 @@ Partial Public Class ContactForm
         ' flagged, so all of them are written even if the user never touched them.
         If SharedState.PhoneNumberEditMode = 0 Then
             SharedState.PhoneNumberEditMode = 2
-            RefreshButton.Text = "Apply"
-            RefreshButton.Visible = True
-            PrintButton.Visible = True
+            PhoneNumberSaveButton.Text = "Apply"
+            PhoneNumberSaveButton.Visible = True
+            PhoneNumberCancelButton.Visible = True
             FirstButton.Visible = False
             DeleteButton.Visible = False
             SaveButton2.Visible = False

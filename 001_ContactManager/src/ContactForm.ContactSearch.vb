@@ -6,7 +6,7 @@ Partial Public Class ContactForm
     Private Sub LoadSelectedContact( _
         ByVal sender As System.Object, _
         ByVal e As System.EventArgs) _
-    Handles ClearButton3.Click
+    Handles LoadNoteContactButton.Click
 
         If SharedState.StopTicks > 0 Then SharedState.PauseTicks = SharedState.StopTicks
         SharedState.StopTicks = NotesGrid2.Item(NotesGrid2.CurrentRowIndex, 1)
@@ -42,7 +42,7 @@ Partial Public Class ContactForm
         StatusLine.Text = "Contact Loaded"
         MainTabs.SelectedTab = GeneralPage
         ListTabs.SelectedTab = SitesPage
-        NotesTabControl.SelectedTab = DetailsTabPage2
+        NotesTabControl.SelectedTab = NotesTabPage
         Me.ActiveControl = txtContactNotesSearchFor
 
         StatusLine.Text = "Contact Loaded"
@@ -359,7 +359,7 @@ Partial Public Class ContactForm
     Private Sub OpenNewContact( _
         ByVal sender As System.Object, _
         ByVal e As System.EventArgs) _
-    Handles SearchContactsButton.Click
+    Handles AddContactButton.Click
 
         MainTabs.SelectedTab = GeneralPage
 

@@ -521,7 +521,7 @@ Partial Public Class ContactForm
             End If
         End If
 
-        Me.TitleNoteTextBox.Text = strContactInformation
+        Me.SummaryTextBox.Text = strContactInformation
 
     End Sub
 
@@ -551,7 +551,7 @@ Partial Public Class ContactForm
     Private Sub OnCopySummaryClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnContactSummaryCopyToClipboard.Click
         ' The clipboard receives whatever the summary box shows at that moment, including any
         ' edits made by hand.
-        System.Windows.Forms.Clipboard.SetDataObject(Me.TitleNoteTextBox.Text)
+        System.Windows.Forms.Clipboard.SetDataObject(Me.SummaryTextBox.Text)
         Me.StatusLine.Text = "The Contact Summary was copied to the Windows ClipBoard."
     End Sub
 
@@ -612,7 +612,7 @@ Partial Public Class ContactForm
         ' the summary at 80.
         e.Graphics.DrawString(str, f2, Brushes.Black, e.PageBounds.Left + 20, e.PageBounds.Top + 20)
         e.Graphics.DrawString(strCompleteAddress, f2, Brushes.Black, e.PageBounds.Left + 20, e.PageBounds.Top + 40)
-        e.Graphics.DrawString(Me.TitleNoteTextBox.Text, f1, Brushes.Black, e.PageBounds.Left + 20, e.PageBounds.Top + 80)
+        e.Graphics.DrawString(Me.SummaryTextBox.Text, f1, Brushes.Black, e.PageBounds.Left + 20, e.PageBounds.Top + 80)
         ' The summary is printed on one page, and text that runs past the bottom of the page is
         ' not printed.
         e.HasMorePages = False

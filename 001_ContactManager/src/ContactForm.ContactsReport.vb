@@ -7,7 +7,7 @@ Partial Public Class ContactForm
 
 #Region " Add Recipients From Find Command "
 
-    Private Sub AddSelectedContactsToRecipients(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveButton.Click
+    Private Sub AddSelectedContactsToRecipients(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddAllListedButton.Click
 
         'All this sub does is add recipients from the Contacts:Find command to the E-mail Recipients List
 
@@ -452,7 +452,7 @@ GoNext:
 
     End Sub
 
-    Private Sub PreviewContactsReportClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddTagButton.Click
+    Private Sub PreviewContactsReportClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportPreviewButton.Click
 
         ' Preview needs an installed printer, because PrintDocument takes its page settings from
         ' one.
@@ -486,7 +486,7 @@ GoNext:
     ''' <summary>
     ''' Loads ContactsTable with LoadContactsReportData for the chosen group and columns, and prints it.
     ''' </summary>
-    Private Sub PrintContactsReportClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveTagButton.Click
+    Private Sub PrintContactsReportClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportPrintButton.Click
 
         ReportPrintDialog.AllowPrintToFile = False
         ReportPrintDialog.AllowSelection = True
@@ -568,16 +568,16 @@ GoNext:
 
     End Sub
 
-    Private Sub PhoneNumberCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IncludeAttachmentsCheck.CheckedChanged
+    Private Sub PhoneNumberCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IncludePhoneNumberCheck.CheckedChanged
 
-        If IncludeAttachmentsCheck.Checked Then
+        If IncludePhoneNumberCheck.Checked Then
             ShowPhoneNumbers = True
 
             ' Phone, street and e-mail together would overlap at x 390, so e-mail is switched off
             ' here.
-            If IncludeArchivedCheck.Checked And IncludeTagsCheck.Checked Then
+            If IncludeEmailAddressCheck.Checked And IncludeStreetAddressCheck.Checked Then
                 ShowEmailAddress = False
-                IncludeArchivedCheck.Checked = False
+                IncludeEmailAddressCheck.Checked = False
             End If
         Else
             ShowPhoneNumbers = False
@@ -585,18 +585,18 @@ GoNext:
 
     End Sub
 
-    Private Sub StreetAddressCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IncludeTagsCheck.CheckedChanged
+    Private Sub StreetAddressCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IncludeStreetAddressCheck.CheckedChanged
 
-        If IncludeTagsCheck.Checked Then
+        If IncludeStreetAddressCheck.Checked Then
 
             ShowFirstName = True
 
             ' Same rule as for phones: with phones and street both on, e-mail is dropped to avoid
             ' sharing the 390 column.
-            If IncludeAttachmentsCheck.Checked Then
-                If IncludeArchivedCheck.Checked Then
+            If IncludePhoneNumberCheck.Checked Then
+                If IncludeEmailAddressCheck.Checked Then
                     ShowEmailAddress = False
-                    IncludeArchivedCheck.Checked = False
+                    IncludeEmailAddressCheck.Checked = False
                 End If
             End If
         Else

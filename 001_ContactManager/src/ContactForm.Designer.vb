@@ -37,38 +37,38 @@ Partial Public Class ContactForm
         Me.TrayOpenItem = New System.Windows.Forms.MenuItem()
         Me.ExitMenuItem = New System.Windows.Forms.MenuItem()
         Me.IconMenu = New System.Windows.Forms.ContextMenu()
-        Me.SendMenuItem = New System.Windows.Forms.MenuItem()
-        Me.CancelMenuItem = New System.Windows.Forms.MenuItem()
-        Me.EditMenuItem = New System.Windows.Forms.MenuItem()
+        Me.FormHideMenuItem = New System.Windows.Forms.MenuItem()
+        Me.FormExitMenuItem = New System.Windows.Forms.MenuItem()
+        Me.FileMenu = New System.Windows.Forms.MenuItem()
         Me.FileMenuOpenItem = New System.Windows.Forms.MenuItem()
         Me.FileMenuSaveItem = New System.Windows.Forms.MenuItem()
-        Me.OpenMenuItem = New System.Windows.Forms.MenuItem()
-        Me.WindowMenuItem = New System.Windows.Forms.MenuItem()
-        Me.ReportMenuItem = New System.Windows.Forms.MenuItem()
-        Me.ExportMenuItem = New System.Windows.Forms.MenuItem()
-        Me.ImportMenuItem = New System.Windows.Forms.MenuItem()
-        Me.PrintMenuItem2 = New System.Windows.Forms.MenuItem()
-        Me.PrintPreviewMenuItem = New System.Windows.Forms.MenuItem()
+        Me.FileExitMenuItem = New System.Windows.Forms.MenuItem()
+        Me.AddMenu = New System.Windows.Forms.MenuItem()
+        Me.AddContactMenuItem = New System.Windows.Forms.MenuItem()
+        Me.AddAddressMenuItem = New System.Windows.Forms.MenuItem()
+        Me.AddPhoneNumberMenuItem = New System.Windows.Forms.MenuItem()
+        Me.AddEmailAddressMenuItem = New System.Windows.Forms.MenuItem()
+        Me.AddNoteMenuItem = New System.Windows.Forms.MenuItem()
         Me.RecentMenuItem = New System.Windows.Forms.MenuItem()
-        Me.NewMenuItem = New System.Windows.Forms.MenuItem()
-        Me.EditMenuItem2 = New System.Windows.Forms.MenuItem()
-        Me.HelpMenuItem = New System.Windows.Forms.MenuItem()
-        Me.AboutMenuItem = New System.Windows.Forms.MenuItem()
-        Me.ExitMenuItem2 = New System.Windows.Forms.MenuItem()
-        Me.SettingsMenuItem = New System.Windows.Forms.MenuItem()
-        Me.ToolsMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ViewContactDetailsMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ViewContactTreeMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ViewAddressMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ViewInternetMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ViewMiscMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ViewImageMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ViewNotesMenuItem = New System.Windows.Forms.MenuItem()
         Me.ViewMenuItem = New System.Windows.Forms.MenuItem()
-        Me.SaveMenuItem = New System.Windows.Forms.MenuItem()
-        Me.DeleteMenuItem = New System.Windows.Forms.MenuItem()
-        Me.ReplaceMenuItem = New System.Windows.Forms.MenuItem()
-        Me.FindMenuItem = New System.Windows.Forms.MenuItem()
+        Me.PrintMenu = New System.Windows.Forms.MenuItem()
+        Me.PrintContactsReportMenuItem = New System.Windows.Forms.MenuItem()
+        Me.PrintContactImageMenuItem = New System.Windows.Forms.MenuItem()
+        Me.PrintContactSummaryMenuItem = New System.Windows.Forms.MenuItem()
         Me.mnuMainMenuHelp = New System.Windows.Forms.MenuItem()
         Me.mnuMainHelpUserManual = New System.Windows.Forms.MenuItem()
         Me.mnuMainHelpAboutUpdateProduct = New System.Windows.Forms.MenuItem()
         Me.mnuMainMenuHelpAbout = New System.Windows.Forms.MenuItem()
         Me.MainMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuItemSecond = New System.Windows.Forms.MenuItem()
-        Me.SitesTab = New System.Windows.Forms.TabPage()
+        Me.SearchTabPage = New System.Windows.Forms.TabPage()
         Me.GeneralPage = New System.Windows.Forms.TabPage()
         Me.HelpTabPage = New System.Windows.Forms.TabPage()
         Me.ResultsTabPage = New System.Windows.Forms.TabPage()
@@ -81,11 +81,11 @@ Partial Public Class ContactForm
         Me.DetailsTabPage = New System.Windows.Forms.TabPage()
         Me.SiteSelector = New System.Windows.Forms.ComboBox()
         Me.UrlInput = New System.Windows.Forms.TextBox()
-        Me.SearchContactsButton = New System.Windows.Forms.Button()
+        Me.AddContactButton = New System.Windows.Forms.Button()
         Me.SearchContactsGrid = New Global.Controls.SelectionGrid()
         Me.CategoryBox = New System.Windows.Forms.ComboBox()
         Me.NameInput = New System.Windows.Forms.TextBox()
-        Me.SearchBusinessesButton = New System.Windows.Forms.Button()
+        Me.AddBusinessButton = New System.Windows.Forms.Button()
         Me.SearchBusinessesGrid = New Global.Controls.SelectionGrid()
         Me.ZoomCombo = New System.Windows.Forms.ComboBox()
         Me.SearchTextBox4 = New System.Windows.Forms.TextBox()
@@ -94,7 +94,7 @@ Partial Public Class ContactForm
         Me.TitleTextBox2 = New System.Windows.Forms.TextBox()
         Me.SearchLabel2 = New System.Windows.Forms.Label()
         Me.SearchButton2 = New System.Windows.Forms.Button()
-        Me.ClearButton3 = New System.Windows.Forms.Button()
+        Me.LoadNoteContactButton = New System.Windows.Forms.Button()
         Me.SortOrderCombo = New System.Windows.Forms.ComboBox()
         Me.SearchTextBox3 = New System.Windows.Forms.TextBox()
         Me.OrientationCombo = New System.Windows.Forms.ComboBox()
@@ -105,7 +105,7 @@ Partial Public Class ContactForm
         Me.mnuContextWebSearchUrlCopy = New System.Windows.Forms.MenuItem()
         Me.ListTabs = New System.Windows.Forms.TabControl()
         Me.SitesPage = New System.Windows.Forms.TabPage()
-        Me.LogPage = New System.Windows.Forms.TabPage()
+        Me.ContactTreeTabPage = New System.Windows.Forms.TabPage()
         Me.SiteGroup = New System.Windows.Forms.GroupBox()
         Me.FolderBox = New System.Windows.Forms.ComboBox()
         Me.DescriptionInput = New System.Windows.Forms.TextBox()
@@ -115,9 +115,9 @@ Partial Public Class ContactForm
         Me.ModeBox = New System.Windows.Forms.ComboBox()
         Me.SearchTextBox = New System.Windows.Forms.TextBox()
         Me.AddButton2 = New System.Windows.Forms.Button()
-        Me.HelpButton = New System.Windows.Forms.Button()
-        Me.CloseButton = New System.Windows.Forms.Button()
-        Me.BrowseButton4 = New System.Windows.Forms.Button()
+        Me.ContactSaveButton = New System.Windows.Forms.Button()
+        Me.ContactCancelButton = New System.Windows.Forms.Button()
+        Me.ContactRemoveButton = New System.Windows.Forms.Button()
         Me.ApplyFilterButton = New System.Windows.Forms.Button()
         Me.ContactPhoneNumbersGrid = New Global.Controls.SelectionGrid()
         Me.TextSecond = New System.Windows.Forms.TextBox()
@@ -129,17 +129,17 @@ Partial Public Class ContactForm
         Me.ProtocolBox = New System.Windows.Forms.ComboBox()
         Me.btnCallTimerStartStop = New System.Windows.Forms.Button()
         Me.FirstButton = New System.Windows.Forms.Button()
-        Me.RefreshButton = New System.Windows.Forms.Button()
-        Me.PrintButton = New System.Windows.Forms.Button()
+        Me.PhoneNumberSaveButton = New System.Windows.Forms.Button()
+        Me.PhoneNumberCancelButton = New System.Windows.Forms.Button()
         Me.SaveButton2 = New System.Windows.Forms.Button()
         Me.DeleteButton = New System.Windows.Forms.Button()
         Me.ButtonEighth = New System.Windows.Forms.Button()
         Me.NotesTabControl = New System.Windows.Forms.TabControl()
-        Me.HistoryPage = New System.Windows.Forms.TabPage()
-        Me.ReportPage = New System.Windows.Forms.TabPage()
+        Me.AddressTabPage = New System.Windows.Forms.TabPage()
+        Me.InternetTabPage = New System.Windows.Forms.TabPage()
         Me.AdvancedPage = New System.Windows.Forms.TabPage()
         Me.TabPgPicture = New System.Windows.Forms.TabPage()
-        Me.DetailsTabPage2 = New System.Windows.Forms.TabPage()
+        Me.NotesTabPage = New System.Windows.Forms.TabPage()
         Me.SecondTabPage = New System.Windows.Forms.TabPage()
         Me.DetailsGroupBox = New System.Windows.Forms.GroupBox()
         Me.PromptTextBox = New System.Windows.Forms.TextBox()
@@ -155,11 +155,11 @@ Partial Public Class ContactForm
         Me.UserInput = New System.Windows.Forms.TextBox()
         Me.ComboFirst = New System.Windows.Forms.ComboBox()
         Me.FooterTextBox2 = New System.Windows.Forms.TextBox()
-        Me.EnabledCheckBox = New System.Windows.Forms.CheckBox()
+        Me.MailingAddressCheckBox = New System.Windows.Forms.CheckBox()
         Me.PortInput = New System.Windows.Forms.TextBox()
         Me.LaunchButton = New System.Windows.Forms.Button()
-        Me.ClearFilterButton = New System.Windows.Forms.Button()
-        Me.ExportButton = New System.Windows.Forms.Button()
+        Me.AddressSaveButton = New System.Windows.Forms.Button()
+        Me.AddressCancelButton = New System.Windows.Forms.Button()
         Me.RefreshButton2 = New System.Windows.Forms.Button()
         Me.ExportButton3 = New System.Windows.Forms.Button()
         Me.btnAddressPickAddress = New System.Windows.Forms.Button()
@@ -177,28 +177,28 @@ Partial Public Class ContactForm
         Me.HeaderGroup = New System.Windows.Forms.GroupBox()
         Me.StartDateMask = New AxMSMask.AxMaskEdBox()
         Me.HeaderTextBox = New System.Windows.Forms.TextBox()
-        Me.PreviewButton = New System.Windows.Forms.Button()
+        Me.IcqButton = New System.Windows.Forms.Button()
         Me.FilterTextBox4 = New System.Windows.Forms.TextBox()
-        Me.BrowseButton2 = New System.Windows.Forms.Button()
+        Me.MsnButton = New System.Windows.Forms.Button()
         Me.txtInternetWebAddress1 = New System.Windows.Forms.TextBox()
         Me.btnInternetWebAddressSurfTo1 = New System.Windows.Forms.Button()
         Me.MarginTextBox = New System.Windows.Forms.TextBox()
-        Me.OkButton = New System.Windows.Forms.Button()
+        Me.WebAddress2GoButton = New System.Windows.Forms.Button()
         Me.TextFirst = New System.Windows.Forms.TextBox()
         Me.EndDateMask = New AxMSMask.AxMaskEdBox()
         Me.ComboSecond = New System.Windows.Forms.ComboBox()
         Me.btnInternetIPAddressPing = New System.Windows.Forms.Button()
         Me.IPAddressCopy = New System.Windows.Forms.Button()
         Me.IPAddressMap = New System.Windows.Forms.Button()
-        Me.ResetButton2 = New System.Windows.Forms.Button()
-        Me.ClearButton2 = New System.Windows.Forms.Button()
-        Me.SelectAllButton = New System.Windows.Forms.Button()
+        Me.IpAddressButton = New System.Windows.Forms.Button()
+        Me.InternetSaveButton = New System.Windows.Forms.Button()
+        Me.InternetCancelButton = New System.Windows.Forms.Button()
         Me.GrpProfile = New System.Windows.Forms.GroupBox()
         Me.txtProfilePseudonym = New System.Windows.Forms.TextBox()
         Me.PathTextBox = New System.Windows.Forms.TextBox()
         Me.mskProfileDOBInception = New AxMSMask.AxMaskEdBox()
-        Me.PaperSizeCombo = New System.Windows.Forms.ComboBox()
-        Me.CopiesNumeric = New System.Windows.Forms.NumericUpDown()
+        Me.AnniversaryMonthComboBox = New System.Windows.Forms.ComboBox()
+        Me.AnniversaryDayNumeric = New System.Windows.Forms.NumericUpDown()
         Me.SelectionComboBox48 = New System.Windows.Forms.ComboBox()
         Me.cboProfileGender = New System.Windows.Forms.ComboBox()
         Me.txtProfileHeight = New System.Windows.Forms.TextBox()
@@ -228,8 +228,8 @@ Partial Public Class ContactForm
         Me.btnContactImageRemove = New System.Windows.Forms.Button()
         Me.ButtonSeventh = New System.Windows.Forms.Button()
         Me.ButtonFifth = New System.Windows.Forms.Button()
-        Me.CancelButton3 = New System.Windows.Forms.Button()
-        Me.PrintButton3 = New System.Windows.Forms.Button()
+        Me.ImagePrintButton = New System.Windows.Forms.Button()
+        Me.ImageOptionsButton = New System.Windows.Forms.Button()
         Me.cboContactImageSizeAdjust = New System.Windows.Forms.ComboBox()
         Me.ChkContactImagePreserveAspectRatio = New System.Windows.Forms.CheckBox()
         Me.chkContactImageStoreThumbNail = New System.Windows.Forms.CheckBox()
@@ -260,8 +260,8 @@ Partial Public Class ContactForm
         Me.Document = New System.Drawing.Printing.PrintDocument()
         Me.PageSetup = New System.Windows.Forms.PageSetupDialog()
         Me.PrintDialogBox = New System.Windows.Forms.PrintDialog()
-        Me.TitleNoteTextBox = New System.Windows.Forms.TextBox()
-        Me.NoteGroup = New System.Windows.Forms.GroupBox()
+        Me.SummaryTextBox = New System.Windows.Forms.TextBox()
+        Me.SummaryOptionsGroupBox = New System.Windows.Forms.GroupBox()
         Me.CheckOptionFourth = New System.Windows.Forms.CheckBox()
         Me.CheckOptionThird = New System.Windows.Forms.CheckBox()
         Me.CheckOptionSecond = New System.Windows.Forms.CheckBox()
@@ -280,11 +280,11 @@ Partial Public Class ContactForm
         Me.ReportSelectCombo = New System.Windows.Forms.ComboBox()
         Me.ReportCombo = New System.Windows.Forms.ComboBox()
         Me.CategoryComboBox = New System.Windows.Forms.ComboBox()
-        Me.IncludeAttachmentsCheck = New System.Windows.Forms.CheckBox()
-        Me.IncludeTagsCheck = New System.Windows.Forms.CheckBox()
-        Me.IncludeArchivedCheck = New System.Windows.Forms.CheckBox()
-        Me.AddTagButton = New System.Windows.Forms.Button()
-        Me.RemoveTagButton = New System.Windows.Forms.Button()
+        Me.IncludePhoneNumberCheck = New System.Windows.Forms.CheckBox()
+        Me.IncludeStreetAddressCheck = New System.Windows.Forms.CheckBox()
+        Me.IncludeEmailAddressCheck = New System.Windows.Forms.CheckBox()
+        Me.ReportPreviewButton = New System.Windows.Forms.Button()
+        Me.ReportPrintButton = New System.Windows.Forms.Button()
         Me.ReportPrintDocument = New System.Drawing.Printing.PrintDocument()
         Me.ReportPrintDialog = New System.Windows.Forms.PrintDialog()
         Me.ReportPreviewDialog = New System.Windows.Forms.PrintPreviewDialog()
@@ -292,7 +292,7 @@ Partial Public Class ContactForm
         Me.AccountCombo = New System.Windows.Forms.ComboBox()
         Me.SubjectTextBox = New System.Windows.Forms.TextBox()
         Me.FindRecipientsGrid = New Global.Controls.SelectionGrid()
-        Me.RemoveButton = New System.Windows.Forms.Button()
+        Me.AddAllListedButton = New System.Windows.Forms.Button()
         Me.ComposeTabs = New System.Windows.Forms.TabControl()
         Me.ComposeTab = New System.Windows.Forms.TabPage()
         Me.AttachmentsTab = New System.Windows.Forms.TabPage()
@@ -335,21 +335,21 @@ Partial Public Class ContactForm
         Me.DefaultBackColorPicker = New ColorPicker()
         Me.TxtOptionsColorPreview = New System.Windows.Forms.TextBox()
         Me.BtnOptionsPreferencesUseDefaultColors = New System.Windows.Forms.Button()
-        Me.PageDownButton = New System.Windows.Forms.Button()
-        Me.PageUpButton = New System.Windows.Forms.Button()
+        Me.PreferencesSaveButton = New System.Windows.Forms.Button()
+        Me.PreferencesCancelButton = New System.Windows.Forms.Button()
         Me.RangeGroup = New System.Windows.Forms.GroupBox()
         Me.FromPageTextBox = New System.Windows.Forms.TextBox()
         Me.ToPageTextBox = New System.Windows.Forms.TextBox()
         Me.CopiesTextBox = New System.Windows.Forms.TextBox()
-        Me.CancelButton2 = New System.Windows.Forms.Button()
-        Me.PrintButton2 = New System.Windows.Forms.Button()
+        Me.UserSaveButton = New System.Windows.Forms.Button()
+        Me.UserCancelButton = New System.Windows.Forms.Button()
         Me.FilterGroup = New System.Windows.Forms.GroupBox()
         Me.SortByDateRadio = New System.Windows.Forms.RadioButton()
         Me.SortByTitleRadio = New System.Windows.Forms.RadioButton()
         Me.RadioFirst = New System.Windows.Forms.RadioButton()
         Me.OptionsGroup2 = New System.Windows.Forms.GroupBox()
         Me.ExportPathTextBox = New System.Windows.Forms.TextBox()
-        Me.ExportButton2 = New System.Windows.Forms.Button()
+        Me.ImportFileBrowseButton = New System.Windows.Forms.Button()
         Me.BrowseButton3 = New System.Windows.Forms.Button()
         Me.LabelFifth = New System.Windows.Forms.Label()
         Me.ImportFileDialog2 = New System.Windows.Forms.OpenFileDialog()
@@ -394,83 +394,83 @@ Partial Public Class ContactForm
         Me.TrayContextMenu.MenuItems.Add(Me.TrayOpenItem)
         Me.ExitMenuItem.Text = "Exit"
         Me.TrayContextMenu.MenuItems.Add(Me.ExitMenuItem)
-        Me.SendMenuItem.Text = "Hide"
-        Me.IconMenu.MenuItems.Add(Me.SendMenuItem)
-        Me.CancelMenuItem.Text = "Exit"
-        Me.IconMenu.MenuItems.Add(Me.CancelMenuItem)
-        Me.EditMenuItem.Text = "&File"
-        Me.MenuBar.MenuItems.Add(Me.EditMenuItem)
+        Me.FormHideMenuItem.Text = "Hide"
+        Me.IconMenu.MenuItems.Add(Me.FormHideMenuItem)
+        Me.FormExitMenuItem.Text = "Exit"
+        Me.IconMenu.MenuItems.Add(Me.FormExitMenuItem)
+        Me.FileMenu.Text = "&File"
+        Me.MenuBar.MenuItems.Add(Me.FileMenu)
         Me.FileMenuOpenItem.Text = "Recent &Contacts"
         Me.FileMenuOpenItem.Enabled = False
-        Me.EditMenuItem.MenuItems.Add(Me.FileMenuOpenItem)
+        Me.FileMenu.MenuItems.Add(Me.FileMenuOpenItem)
         Me.FileMenuSaveItem.Text = "Recent &Businesses"
         Me.FileMenuSaveItem.Enabled = False
-        Me.EditMenuItem.MenuItems.Add(Me.FileMenuSaveItem)
-        Me.EditMenuItem.MenuItems.Add("-")
-        Me.OpenMenuItem.Text = "E&xit"
-        Me.EditMenuItem.MenuItems.Add(Me.OpenMenuItem)
-        Me.WindowMenuItem.Text = "&Add"
-        Me.MenuBar.MenuItems.Add(Me.WindowMenuItem)
-        Me.ReportMenuItem.Text = "New &Contact"
-        Me.WindowMenuItem.MenuItems.Add(Me.ReportMenuItem)
-        Me.WindowMenuItem.MenuItems.Add("-")
-        Me.ExportMenuItem.Text = "&Address"
-        Me.ExportMenuItem.Enabled = False
-        Me.WindowMenuItem.MenuItems.Add(Me.ExportMenuItem)
-        Me.ImportMenuItem.Text = "&Phone Number"
-        Me.ImportMenuItem.Enabled = False
-        Me.WindowMenuItem.MenuItems.Add(Me.ImportMenuItem)
-        Me.PrintMenuItem2.Text = "&Email Address"
-        Me.PrintMenuItem2.Enabled = False
-        Me.WindowMenuItem.MenuItems.Add(Me.PrintMenuItem2)
-        Me.PrintPreviewMenuItem.Text = "&Note"
-        Me.PrintPreviewMenuItem.Enabled = False
-        Me.WindowMenuItem.MenuItems.Add(Me.PrintPreviewMenuItem)
+        Me.FileMenu.MenuItems.Add(Me.FileMenuSaveItem)
+        Me.FileMenu.MenuItems.Add("-")
+        Me.FileExitMenuItem.Text = "E&xit"
+        Me.FileMenu.MenuItems.Add(Me.FileExitMenuItem)
+        Me.AddMenu.Text = "&Add"
+        Me.MenuBar.MenuItems.Add(Me.AddMenu)
+        Me.AddContactMenuItem.Text = "New &Contact"
+        Me.AddMenu.MenuItems.Add(Me.AddContactMenuItem)
+        Me.AddMenu.MenuItems.Add("-")
+        Me.AddAddressMenuItem.Text = "&Address"
+        Me.AddAddressMenuItem.Enabled = False
+        Me.AddMenu.MenuItems.Add(Me.AddAddressMenuItem)
+        Me.AddPhoneNumberMenuItem.Text = "&Phone Number"
+        Me.AddPhoneNumberMenuItem.Enabled = False
+        Me.AddMenu.MenuItems.Add(Me.AddPhoneNumberMenuItem)
+        Me.AddEmailAddressMenuItem.Text = "&Email Address"
+        Me.AddEmailAddressMenuItem.Enabled = False
+        Me.AddMenu.MenuItems.Add(Me.AddEmailAddressMenuItem)
+        Me.AddNoteMenuItem.Text = "&Note"
+        Me.AddNoteMenuItem.Enabled = False
+        Me.AddMenu.MenuItems.Add(Me.AddNoteMenuItem)
         Me.RecentMenuItem.Text = "&View"
         Me.MenuBar.MenuItems.Add(Me.RecentMenuItem)
-        Me.NewMenuItem.Text = "Contact &Details"
-        Me.NewMenuItem.Enabled = False
-        Me.NewMenuItem.RadioCheck = True
-        Me.RecentMenuItem.MenuItems.Add(Me.NewMenuItem)
-        Me.EditMenuItem2.Text = "Contact &Tree"
-        Me.EditMenuItem2.Enabled = False
-        Me.EditMenuItem2.RadioCheck = True
-        Me.RecentMenuItem.MenuItems.Add(Me.EditMenuItem2)
+        Me.ViewContactDetailsMenuItem.Text = "Contact &Details"
+        Me.ViewContactDetailsMenuItem.Enabled = False
+        Me.ViewContactDetailsMenuItem.RadioCheck = True
+        Me.RecentMenuItem.MenuItems.Add(Me.ViewContactDetailsMenuItem)
+        Me.ViewContactTreeMenuItem.Text = "Contact &Tree"
+        Me.ViewContactTreeMenuItem.Enabled = False
+        Me.ViewContactTreeMenuItem.RadioCheck = True
+        Me.RecentMenuItem.MenuItems.Add(Me.ViewContactTreeMenuItem)
         Me.RecentMenuItem.MenuItems.Add("-")
-        Me.HelpMenuItem.Text = "&Address"
-        Me.HelpMenuItem.Enabled = False
-        Me.HelpMenuItem.RadioCheck = True
-        Me.RecentMenuItem.MenuItems.Add(Me.HelpMenuItem)
-        Me.AboutMenuItem.Text = "&Internet"
-        Me.AboutMenuItem.Enabled = False
-        Me.AboutMenuItem.RadioCheck = True
-        Me.RecentMenuItem.MenuItems.Add(Me.AboutMenuItem)
-        Me.ExitMenuItem2.Text = "&Misc"
-        Me.ExitMenuItem2.Enabled = False
-        Me.ExitMenuItem2.RadioCheck = True
-        Me.RecentMenuItem.MenuItems.Add(Me.ExitMenuItem2)
-        Me.SettingsMenuItem.Text = "I&mage"
-        Me.SettingsMenuItem.Enabled = False
-        Me.SettingsMenuItem.RadioCheck = True
-        Me.RecentMenuItem.MenuItems.Add(Me.SettingsMenuItem)
-        Me.ToolsMenuItem.Text = "&Notes"
-        Me.ToolsMenuItem.Enabled = False
-        Me.ToolsMenuItem.RadioCheck = True
-        Me.RecentMenuItem.MenuItems.Add(Me.ToolsMenuItem)
+        Me.ViewAddressMenuItem.Text = "&Address"
+        Me.ViewAddressMenuItem.Enabled = False
+        Me.ViewAddressMenuItem.RadioCheck = True
+        Me.RecentMenuItem.MenuItems.Add(Me.ViewAddressMenuItem)
+        Me.ViewInternetMenuItem.Text = "&Internet"
+        Me.ViewInternetMenuItem.Enabled = False
+        Me.ViewInternetMenuItem.RadioCheck = True
+        Me.RecentMenuItem.MenuItems.Add(Me.ViewInternetMenuItem)
+        Me.ViewMiscMenuItem.Text = "&Misc"
+        Me.ViewMiscMenuItem.Enabled = False
+        Me.ViewMiscMenuItem.RadioCheck = True
+        Me.RecentMenuItem.MenuItems.Add(Me.ViewMiscMenuItem)
+        Me.ViewImageMenuItem.Text = "I&mage"
+        Me.ViewImageMenuItem.Enabled = False
+        Me.ViewImageMenuItem.RadioCheck = True
+        Me.RecentMenuItem.MenuItems.Add(Me.ViewImageMenuItem)
+        Me.ViewNotesMenuItem.Text = "&Notes"
+        Me.ViewNotesMenuItem.Enabled = False
+        Me.ViewNotesMenuItem.RadioCheck = True
+        Me.RecentMenuItem.MenuItems.Add(Me.ViewNotesMenuItem)
         Me.ViewMenuItem.Text = "&Summary"
         Me.ViewMenuItem.Enabled = False
         Me.ViewMenuItem.RadioCheck = True
         Me.RecentMenuItem.MenuItems.Add(Me.ViewMenuItem)
-        Me.SaveMenuItem.Text = "&Print"
-        Me.MenuBar.MenuItems.Add(Me.SaveMenuItem)
-        Me.DeleteMenuItem.Text = "Contacts &Report"
-        Me.SaveMenuItem.MenuItems.Add(Me.DeleteMenuItem)
-        Me.ReplaceMenuItem.Text = "Contact &Image"
-        Me.ReplaceMenuItem.Enabled = False
-        Me.SaveMenuItem.MenuItems.Add(Me.ReplaceMenuItem)
-        Me.FindMenuItem.Text = "Contact &Summary"
-        Me.FindMenuItem.Enabled = False
-        Me.SaveMenuItem.MenuItems.Add(Me.FindMenuItem)
+        Me.PrintMenu.Text = "&Print"
+        Me.MenuBar.MenuItems.Add(Me.PrintMenu)
+        Me.PrintContactsReportMenuItem.Text = "Contacts &Report"
+        Me.PrintMenu.MenuItems.Add(Me.PrintContactsReportMenuItem)
+        Me.PrintContactImageMenuItem.Text = "Contact &Image"
+        Me.PrintContactImageMenuItem.Enabled = False
+        Me.PrintMenu.MenuItems.Add(Me.PrintContactImageMenuItem)
+        Me.PrintContactSummaryMenuItem.Text = "Contact &Summary"
+        Me.PrintContactSummaryMenuItem.Enabled = False
+        Me.PrintMenu.MenuItems.Add(Me.PrintContactSummaryMenuItem)
         Me.mnuMainMenuHelp.Text = "&Help"
         Me.MenuBar.MenuItems.Add(Me.mnuMainMenuHelp)
         Me.mnuMainHelpUserManual.Text = "&User Manual"
@@ -484,9 +484,9 @@ Partial Public Class ContactForm
         Me.MenuBar.MenuItems.Add(Me.MainMenuItem)
         Me.MenuItemSecond.Text = "&Generate Error"
         Me.MainMenuItem.MenuItems.Add(Me.MenuItemSecond)
-        Me.SitesTab.Name = "SitesTab"
-        Me.SitesTab.Text = "Search"
-        Me.MainTabs.TabPages.Add(Me.SitesTab)
+        Me.SearchTabPage.Name = "SearchTabPage"
+        Me.SearchTabPage.Text = "Search"
+        Me.MainTabs.TabPages.Add(Me.SearchTabPage)
         Me.GeneralPage.Name = "GeneralPage"
         Me.GeneralPage.Text = "Contacts"
         Me.MainTabs.TabPages.Add(Me.GeneralPage)
@@ -505,7 +505,7 @@ Partial Public Class ContactForm
         Me.SubTabs.Name = "SubTabs"
         Me.SubTabs.Location = New System.Drawing.Point(0, 0)
         Me.SubTabs.Size = New System.Drawing.Size(984, 608)
-        Me.SitesTab.Controls.Add(Me.SubTabs)
+        Me.SearchTabPage.Controls.Add(Me.SubTabs)
         Me.SettingsTab.Name = "SettingsTab"
         Me.SettingsTab.Text = "Contacts"
         Me.SubTabs.TabPages.Add(Me.SettingsTab)
@@ -528,12 +528,12 @@ Partial Public Class ContactForm
         Me.UrlInput.Location = New System.Drawing.Point(166, 8)
         Me.UrlInput.Size = New System.Drawing.Size(300, 20)
         Me.SettingsTab.Controls.Add(Me.UrlInput)
-        Me.SearchContactsButton.Name = "SearchContactsButton"
-        Me.SearchContactsButton.Text = "Add Contact"
-        Me.SearchContactsButton.Location = New System.Drawing.Point(474, 6)
-        Me.SearchContactsButton.Size = New System.Drawing.Size(110, 24)
-        Me.SearchContactsButton.BackColor = System.Drawing.Color.Silver
-        Me.SettingsTab.Controls.Add(Me.SearchContactsButton)
+        Me.AddContactButton.Name = "AddContactButton"
+        Me.AddContactButton.Text = "Add Contact"
+        Me.AddContactButton.Location = New System.Drawing.Point(474, 6)
+        Me.AddContactButton.Size = New System.Drawing.Size(110, 24)
+        Me.AddContactButton.BackColor = System.Drawing.Color.Silver
+        Me.SettingsTab.Controls.Add(Me.AddContactButton)
         Me.SearchContactsGrid.Name = "SearchContactsGrid"
         Me.SearchContactsGrid.Location = New System.Drawing.Point(8, 38)
         Me.SearchContactsGrid.Size = New System.Drawing.Size(960, 540)
@@ -548,12 +548,12 @@ Partial Public Class ContactForm
         Me.NameInput.Location = New System.Drawing.Point(166, 8)
         Me.NameInput.Size = New System.Drawing.Size(300, 20)
         Me.AboutTab.Controls.Add(Me.NameInput)
-        Me.SearchBusinessesButton.Name = "SearchBusinessesButton"
-        Me.SearchBusinessesButton.Text = "Add Business"
-        Me.SearchBusinessesButton.Location = New System.Drawing.Point(474, 6)
-        Me.SearchBusinessesButton.Size = New System.Drawing.Size(110, 24)
-        Me.SearchBusinessesButton.BackColor = System.Drawing.Color.Silver
-        Me.AboutTab.Controls.Add(Me.SearchBusinessesButton)
+        Me.AddBusinessButton.Name = "AddBusinessButton"
+        Me.AddBusinessButton.Text = "Add Business"
+        Me.AddBusinessButton.Location = New System.Drawing.Point(474, 6)
+        Me.AddBusinessButton.Size = New System.Drawing.Size(110, 24)
+        Me.AddBusinessButton.BackColor = System.Drawing.Color.Silver
+        Me.AboutTab.Controls.Add(Me.AddBusinessButton)
         Me.SearchBusinessesGrid.Name = "SearchBusinessesGrid"
         Me.SearchBusinessesGrid.Location = New System.Drawing.Point(8, 38)
         Me.SearchBusinessesGrid.Size = New System.Drawing.Size(960, 540)
@@ -595,13 +595,13 @@ Partial Public Class ContactForm
         Me.SearchButton2.BackColor = System.Drawing.Color.Silver
         Me.SearchButton2.Visible = False
         Me.SearchGroupBox.Controls.Add(Me.SearchButton2)
-        Me.ClearButton3.Name = "ClearButton3"
-        Me.ClearButton3.Text = "Load Contact"
-        Me.ClearButton3.Location = New System.Drawing.Point(126, 500)
-        Me.ClearButton3.Size = New System.Drawing.Size(110, 24)
-        Me.ClearButton3.BackColor = System.Drawing.Color.Silver
-        Me.ClearButton3.Visible = False
-        Me.SearchGroupBox.Controls.Add(Me.ClearButton3)
+        Me.LoadNoteContactButton.Name = "LoadNoteContactButton"
+        Me.LoadNoteContactButton.Text = "Load Contact"
+        Me.LoadNoteContactButton.Location = New System.Drawing.Point(126, 500)
+        Me.LoadNoteContactButton.Size = New System.Drawing.Size(110, 24)
+        Me.LoadNoteContactButton.BackColor = System.Drawing.Color.Silver
+        Me.LoadNoteContactButton.Visible = False
+        Me.SearchGroupBox.Controls.Add(Me.LoadNoteContactButton)
         Me.SortOrderCombo.Name = "SortOrderCombo"
         Me.SortOrderCombo.Location = New System.Drawing.Point(8, 8)
         Me.SortOrderCombo.Size = New System.Drawing.Size(150, 21)
@@ -638,9 +638,9 @@ Partial Public Class ContactForm
         Me.SitesPage.Name = "SitesPage"
         Me.SitesPage.Text = "Contact"
         Me.ListTabs.TabPages.Add(Me.SitesPage)
-        Me.LogPage.Name = "LogPage"
-        Me.LogPage.Text = "Contact Tree"
-        Me.ListTabs.TabPages.Add(Me.LogPage)
+        Me.ContactTreeTabPage.Name = "ContactTreeTabPage"
+        Me.ContactTreeTabPage.Text = "Contact Tree"
+        Me.ListTabs.TabPages.Add(Me.ContactTreeTabPage)
         Me.SiteGroup.Name = "SiteGroup"
         Me.SiteGroup.Text = "Contact"
         Me.SiteGroup.Location = New System.Drawing.Point(4, 0)
@@ -687,27 +687,27 @@ Partial Public Class ContactForm
         Me.AddButton2.Size = New System.Drawing.Size(80, 24)
         Me.AddButton2.BackColor = System.Drawing.Color.Silver
         Me.SiteGroup.Controls.Add(Me.AddButton2)
-        Me.HelpButton.Name = "HelpButton"
-        Me.HelpButton.Text = "Save"
-        Me.HelpButton.Location = New System.Drawing.Point(96, 160)
-        Me.HelpButton.Size = New System.Drawing.Size(80, 24)
-        Me.HelpButton.BackColor = System.Drawing.Color.Silver
-        Me.HelpButton.Visible = False
-        Me.SiteGroup.Controls.Add(Me.HelpButton)
-        Me.CloseButton.Name = "CloseButton"
-        Me.CloseButton.Text = "Cancel"
-        Me.CloseButton.Location = New System.Drawing.Point(184, 160)
-        Me.CloseButton.Size = New System.Drawing.Size(80, 24)
-        Me.CloseButton.BackColor = System.Drawing.Color.Silver
-        Me.CloseButton.Visible = False
-        Me.SiteGroup.Controls.Add(Me.CloseButton)
-        Me.BrowseButton4.Name = "BrowseButton4"
-        Me.BrowseButton4.Text = "Remove"
-        Me.BrowseButton4.Location = New System.Drawing.Point(272, 160)
-        Me.BrowseButton4.Size = New System.Drawing.Size(80, 24)
-        Me.BrowseButton4.BackColor = System.Drawing.Color.Silver
-        Me.BrowseButton4.Visible = False
-        Me.SiteGroup.Controls.Add(Me.BrowseButton4)
+        Me.ContactSaveButton.Name = "ContactSaveButton"
+        Me.ContactSaveButton.Text = "Save"
+        Me.ContactSaveButton.Location = New System.Drawing.Point(96, 160)
+        Me.ContactSaveButton.Size = New System.Drawing.Size(80, 24)
+        Me.ContactSaveButton.BackColor = System.Drawing.Color.Silver
+        Me.ContactSaveButton.Visible = False
+        Me.SiteGroup.Controls.Add(Me.ContactSaveButton)
+        Me.ContactCancelButton.Name = "ContactCancelButton"
+        Me.ContactCancelButton.Text = "Cancel"
+        Me.ContactCancelButton.Location = New System.Drawing.Point(184, 160)
+        Me.ContactCancelButton.Size = New System.Drawing.Size(80, 24)
+        Me.ContactCancelButton.BackColor = System.Drawing.Color.Silver
+        Me.ContactCancelButton.Visible = False
+        Me.SiteGroup.Controls.Add(Me.ContactCancelButton)
+        Me.ContactRemoveButton.Name = "ContactRemoveButton"
+        Me.ContactRemoveButton.Text = "Remove"
+        Me.ContactRemoveButton.Location = New System.Drawing.Point(272, 160)
+        Me.ContactRemoveButton.Size = New System.Drawing.Size(80, 24)
+        Me.ContactRemoveButton.BackColor = System.Drawing.Color.Silver
+        Me.ContactRemoveButton.Visible = False
+        Me.SiteGroup.Controls.Add(Me.ContactRemoveButton)
         Me.ApplyFilterButton.Name = "ApplyFilterButton"
         Me.ApplyFilterButton.Text = "Email To"
         Me.ApplyFilterButton.Location = New System.Drawing.Point(324, 102)
@@ -772,20 +772,20 @@ Partial Public Class ContactForm
         Me.FirstButton.BackColor = System.Drawing.Color.Silver
         Me.FirstButton.Visible = False
         Me.SitesPage.Controls.Add(Me.FirstButton)
-        Me.RefreshButton.Name = "RefreshButton"
-        Me.RefreshButton.Text = "Save"
-        Me.RefreshButton.Location = New System.Drawing.Point(554, 166)
-        Me.RefreshButton.Size = New System.Drawing.Size(60, 24)
-        Me.RefreshButton.BackColor = System.Drawing.Color.Silver
-        Me.RefreshButton.Visible = False
-        Me.SitesPage.Controls.Add(Me.RefreshButton)
-        Me.PrintButton.Name = "PrintButton"
-        Me.PrintButton.Text = "Cancel"
-        Me.PrintButton.Location = New System.Drawing.Point(618, 166)
-        Me.PrintButton.Size = New System.Drawing.Size(60, 24)
-        Me.PrintButton.BackColor = System.Drawing.Color.Silver
-        Me.PrintButton.Visible = False
-        Me.SitesPage.Controls.Add(Me.PrintButton)
+        Me.PhoneNumberSaveButton.Name = "PhoneNumberSaveButton"
+        Me.PhoneNumberSaveButton.Text = "Save"
+        Me.PhoneNumberSaveButton.Location = New System.Drawing.Point(554, 166)
+        Me.PhoneNumberSaveButton.Size = New System.Drawing.Size(60, 24)
+        Me.PhoneNumberSaveButton.BackColor = System.Drawing.Color.Silver
+        Me.PhoneNumberSaveButton.Visible = False
+        Me.SitesPage.Controls.Add(Me.PhoneNumberSaveButton)
+        Me.PhoneNumberCancelButton.Name = "PhoneNumberCancelButton"
+        Me.PhoneNumberCancelButton.Text = "Cancel"
+        Me.PhoneNumberCancelButton.Location = New System.Drawing.Point(618, 166)
+        Me.PhoneNumberCancelButton.Size = New System.Drawing.Size(60, 24)
+        Me.PhoneNumberCancelButton.BackColor = System.Drawing.Color.Silver
+        Me.PhoneNumberCancelButton.Visible = False
+        Me.SitesPage.Controls.Add(Me.PhoneNumberCancelButton)
         Me.SaveButton2.Name = "SaveButton2"
         Me.SaveButton2.Text = "Remove"
         Me.SaveButton2.Location = New System.Drawing.Point(682, 166)
@@ -811,21 +811,21 @@ Partial Public Class ContactForm
         Me.NotesTabControl.Location = New System.Drawing.Point(4, 200)
         Me.NotesTabControl.Size = New System.Drawing.Size(968, 378)
         Me.SitesPage.Controls.Add(Me.NotesTabControl)
-        Me.HistoryPage.Name = "HistoryPage"
-        Me.HistoryPage.Text = "Address"
-        Me.NotesTabControl.TabPages.Add(Me.HistoryPage)
-        Me.ReportPage.Name = "ReportPage"
-        Me.ReportPage.Text = "Internet"
-        Me.NotesTabControl.TabPages.Add(Me.ReportPage)
+        Me.AddressTabPage.Name = "AddressTabPage"
+        Me.AddressTabPage.Text = "Address"
+        Me.NotesTabControl.TabPages.Add(Me.AddressTabPage)
+        Me.InternetTabPage.Name = "InternetTabPage"
+        Me.InternetTabPage.Text = "Internet"
+        Me.NotesTabControl.TabPages.Add(Me.InternetTabPage)
         Me.AdvancedPage.Name = "AdvancedPage"
         Me.AdvancedPage.Text = "Misc"
         Me.NotesTabControl.TabPages.Add(Me.AdvancedPage)
         Me.TabPgPicture.Name = "TabPgPicture"
         Me.TabPgPicture.Text = "Image"
         Me.NotesTabControl.TabPages.Add(Me.TabPgPicture)
-        Me.DetailsTabPage2.Name = "DetailsTabPage2"
-        Me.DetailsTabPage2.Text = "Notes"
-        Me.NotesTabControl.TabPages.Add(Me.DetailsTabPage2)
+        Me.NotesTabPage.Name = "NotesTabPage"
+        Me.NotesTabPage.Text = "Notes"
+        Me.NotesTabControl.TabPages.Add(Me.NotesTabPage)
         Me.SecondTabPage.Name = "SecondTabPage"
         Me.SecondTabPage.Text = "Summary"
         Me.NotesTabControl.TabPages.Add(Me.SecondTabPage)
@@ -833,7 +833,7 @@ Partial Public Class ContactForm
         Me.DetailsGroupBox.Text = "Address"
         Me.DetailsGroupBox.Location = New System.Drawing.Point(4, 4)
         Me.DetailsGroupBox.Size = New System.Drawing.Size(600, 344)
-        Me.HistoryPage.Controls.Add(Me.DetailsGroupBox)
+        Me.AddressTabPage.Controls.Add(Me.DetailsGroupBox)
         Me.PromptTextBox.Name = "PromptTextBox"
         Me.PromptTextBox.Location = New System.Drawing.Point(8, 20)
         Me.PromptTextBox.Size = New System.Drawing.Size(188, 20)
@@ -899,12 +899,12 @@ Partial Public Class ContactForm
         Me.FooterTextBox2.Size = New System.Drawing.Size(188, 20)
         Me.FooterTextBox2.Enabled = False
         Me.DetailsGroupBox.Controls.Add(Me.FooterTextBox2)
-        Me.EnabledCheckBox.Name = "EnabledCheckBox"
-        Me.EnabledCheckBox.Text = "Mailing Address"
-        Me.EnabledCheckBox.Location = New System.Drawing.Point(204, 132)
-        Me.EnabledCheckBox.Size = New System.Drawing.Size(188, 20)
-        Me.EnabledCheckBox.Enabled = False
-        Me.DetailsGroupBox.Controls.Add(Me.EnabledCheckBox)
+        Me.MailingAddressCheckBox.Name = "MailingAddressCheckBox"
+        Me.MailingAddressCheckBox.Text = "Mailing Address"
+        Me.MailingAddressCheckBox.Location = New System.Drawing.Point(204, 132)
+        Me.MailingAddressCheckBox.Size = New System.Drawing.Size(188, 20)
+        Me.MailingAddressCheckBox.Enabled = False
+        Me.DetailsGroupBox.Controls.Add(Me.MailingAddressCheckBox)
         Me.PortInput.Name = "PortInput"
         Me.PortInput.Location = New System.Drawing.Point(8, 160)
         Me.PortInput.Size = New System.Drawing.Size(580, 100)
@@ -918,20 +918,20 @@ Partial Public Class ContactForm
         Me.LaunchButton.BackColor = System.Drawing.Color.Silver
         Me.LaunchButton.Visible = False
         Me.DetailsGroupBox.Controls.Add(Me.LaunchButton)
-        Me.ClearFilterButton.Name = "ClearFilterButton"
-        Me.ClearFilterButton.Text = "Save"
-        Me.ClearFilterButton.Location = New System.Drawing.Point(96, 306)
-        Me.ClearFilterButton.Size = New System.Drawing.Size(80, 24)
-        Me.ClearFilterButton.BackColor = System.Drawing.Color.Silver
-        Me.ClearFilterButton.Visible = False
-        Me.DetailsGroupBox.Controls.Add(Me.ClearFilterButton)
-        Me.ExportButton.Name = "ExportButton"
-        Me.ExportButton.Text = "Cancel"
-        Me.ExportButton.Location = New System.Drawing.Point(184, 306)
-        Me.ExportButton.Size = New System.Drawing.Size(80, 24)
-        Me.ExportButton.BackColor = System.Drawing.Color.Silver
-        Me.ExportButton.Visible = False
-        Me.DetailsGroupBox.Controls.Add(Me.ExportButton)
+        Me.AddressSaveButton.Name = "AddressSaveButton"
+        Me.AddressSaveButton.Text = "Save"
+        Me.AddressSaveButton.Location = New System.Drawing.Point(96, 306)
+        Me.AddressSaveButton.Size = New System.Drawing.Size(80, 24)
+        Me.AddressSaveButton.BackColor = System.Drawing.Color.Silver
+        Me.AddressSaveButton.Visible = False
+        Me.DetailsGroupBox.Controls.Add(Me.AddressSaveButton)
+        Me.AddressCancelButton.Name = "AddressCancelButton"
+        Me.AddressCancelButton.Text = "Cancel"
+        Me.AddressCancelButton.Location = New System.Drawing.Point(184, 306)
+        Me.AddressCancelButton.Size = New System.Drawing.Size(80, 24)
+        Me.AddressCancelButton.BackColor = System.Drawing.Color.Silver
+        Me.AddressCancelButton.Visible = False
+        Me.DetailsGroupBox.Controls.Add(Me.AddressCancelButton)
         Me.RefreshButton2.Name = "RefreshButton2"
         Me.RefreshButton2.Text = "Remove"
         Me.RefreshButton2.Location = New System.Drawing.Point(272, 306)
@@ -955,12 +955,12 @@ Partial Public Class ContactForm
         Me.PhoneNumberGrid.Name = "PhoneNumberGrid"
         Me.PhoneNumberGrid.Location = New System.Drawing.Point(610, 4)
         Me.PhoneNumberGrid.Size = New System.Drawing.Size(344, 344)
-        Me.HistoryPage.Controls.Add(Me.PhoneNumberGrid)
+        Me.AddressTabPage.Controls.Add(Me.PhoneNumberGrid)
         Me.PrimaryGroupBox.Name = "PrimaryGroupBox"
         Me.PrimaryGroupBox.Text = "Email"
         Me.PrimaryGroupBox.Location = New System.Drawing.Point(4, 4)
         Me.PrimaryGroupBox.Size = New System.Drawing.Size(470, 344)
-        Me.ReportPage.Controls.Add(Me.PrimaryGroupBox)
+        Me.InternetTabPage.Controls.Add(Me.PrimaryGroupBox)
         Me.DbGrdEmailAddresses.Name = "DbGrdEmailAddresses"
         Me.DbGrdEmailAddresses.Location = New System.Drawing.Point(8, 20)
         Me.DbGrdEmailAddresses.Size = New System.Drawing.Size(454, 200)
@@ -1020,7 +1020,7 @@ Partial Public Class ContactForm
         Me.HeaderGroup.Text = "Instant Messaging and Web"
         Me.HeaderGroup.Location = New System.Drawing.Point(480, 4)
         Me.HeaderGroup.Size = New System.Drawing.Size(474, 344)
-        Me.ReportPage.Controls.Add(Me.HeaderGroup)
+        Me.InternetTabPage.Controls.Add(Me.HeaderGroup)
         Me.StartDateMask.Name = "StartDateMask"
         Me.StartDateMask.Location = New System.Drawing.Point(8, 20)
         Me.StartDateMask.Size = New System.Drawing.Size(120, 20)
@@ -1032,25 +1032,25 @@ Partial Public Class ContactForm
         Me.HeaderTextBox.Size = New System.Drawing.Size(200, 20)
         Me.HeaderTextBox.Enabled = False
         Me.HeaderGroup.Controls.Add(Me.HeaderTextBox)
-        Me.PreviewButton.Name = "PreviewButton"
-        Me.PreviewButton.Text = "ICQ"
-        Me.PreviewButton.Location = New System.Drawing.Point(344, 18)
-        Me.PreviewButton.Size = New System.Drawing.Size(60, 24)
-        Me.PreviewButton.BackColor = System.Drawing.Color.Silver
-        Me.PreviewButton.Visible = False
-        Me.HeaderGroup.Controls.Add(Me.PreviewButton)
+        Me.IcqButton.Name = "IcqButton"
+        Me.IcqButton.Text = "ICQ"
+        Me.IcqButton.Location = New System.Drawing.Point(344, 18)
+        Me.IcqButton.Size = New System.Drawing.Size(60, 24)
+        Me.IcqButton.BackColor = System.Drawing.Color.Silver
+        Me.IcqButton.Visible = False
+        Me.HeaderGroup.Controls.Add(Me.IcqButton)
         Me.FilterTextBox4.Name = "FilterTextBox4"
         Me.FilterTextBox4.Location = New System.Drawing.Point(8, 48)
         Me.FilterTextBox4.Size = New System.Drawing.Size(328, 20)
         Me.FilterTextBox4.Enabled = False
         Me.HeaderGroup.Controls.Add(Me.FilterTextBox4)
-        Me.BrowseButton2.Name = "BrowseButton2"
-        Me.BrowseButton2.Text = "MSN"
-        Me.BrowseButton2.Location = New System.Drawing.Point(344, 46)
-        Me.BrowseButton2.Size = New System.Drawing.Size(60, 24)
-        Me.BrowseButton2.BackColor = System.Drawing.Color.Silver
-        Me.BrowseButton2.Visible = False
-        Me.HeaderGroup.Controls.Add(Me.BrowseButton2)
+        Me.MsnButton.Name = "MsnButton"
+        Me.MsnButton.Text = "MSN"
+        Me.MsnButton.Location = New System.Drawing.Point(344, 46)
+        Me.MsnButton.Size = New System.Drawing.Size(60, 24)
+        Me.MsnButton.BackColor = System.Drawing.Color.Silver
+        Me.MsnButton.Visible = False
+        Me.HeaderGroup.Controls.Add(Me.MsnButton)
         Me.txtInternetWebAddress1.Name = "txtInternetWebAddress1"
         Me.txtInternetWebAddress1.Location = New System.Drawing.Point(8, 76)
         Me.txtInternetWebAddress1.Size = New System.Drawing.Size(328, 20)
@@ -1068,13 +1068,13 @@ Partial Public Class ContactForm
         Me.MarginTextBox.Size = New System.Drawing.Size(328, 20)
         Me.MarginTextBox.Enabled = False
         Me.HeaderGroup.Controls.Add(Me.MarginTextBox)
-        Me.OkButton.Name = "OkButton"
-        Me.OkButton.Text = "Go"
-        Me.OkButton.Location = New System.Drawing.Point(344, 102)
-        Me.OkButton.Size = New System.Drawing.Size(60, 24)
-        Me.OkButton.BackColor = System.Drawing.Color.Silver
-        Me.OkButton.Visible = False
-        Me.HeaderGroup.Controls.Add(Me.OkButton)
+        Me.WebAddress2GoButton.Name = "WebAddress2GoButton"
+        Me.WebAddress2GoButton.Text = "Go"
+        Me.WebAddress2GoButton.Location = New System.Drawing.Point(344, 102)
+        Me.WebAddress2GoButton.Size = New System.Drawing.Size(60, 24)
+        Me.WebAddress2GoButton.BackColor = System.Drawing.Color.Silver
+        Me.WebAddress2GoButton.Visible = False
+        Me.HeaderGroup.Controls.Add(Me.WebAddress2GoButton)
         Me.TextFirst.Name = "TextFirst"
         Me.TextFirst.Location = New System.Drawing.Point(8, 132)
         Me.TextFirst.Size = New System.Drawing.Size(150, 20)
@@ -1109,27 +1109,27 @@ Partial Public Class ContactForm
         Me.IPAddressMap.Size = New System.Drawing.Size(60, 24)
         Me.IPAddressMap.BackColor = System.Drawing.Color.Silver
         Me.HeaderGroup.Controls.Add(Me.IPAddressMap)
-        Me.ResetButton2.Name = "ResetButton2"
-        Me.ResetButton2.Text = "IP"
-        Me.ResetButton2.Location = New System.Drawing.Point(200, 160)
-        Me.ResetButton2.Size = New System.Drawing.Size(60, 24)
-        Me.ResetButton2.BackColor = System.Drawing.Color.Silver
-        Me.ResetButton2.Visible = False
-        Me.HeaderGroup.Controls.Add(Me.ResetButton2)
-        Me.ClearButton2.Name = "ClearButton2"
-        Me.ClearButton2.Text = "Save"
-        Me.ClearButton2.Location = New System.Drawing.Point(8, 306)
-        Me.ClearButton2.Size = New System.Drawing.Size(80, 24)
-        Me.ClearButton2.BackColor = System.Drawing.Color.Silver
-        Me.ClearButton2.Visible = False
-        Me.HeaderGroup.Controls.Add(Me.ClearButton2)
-        Me.SelectAllButton.Name = "SelectAllButton"
-        Me.SelectAllButton.Text = "Cancel"
-        Me.SelectAllButton.Location = New System.Drawing.Point(96, 306)
-        Me.SelectAllButton.Size = New System.Drawing.Size(80, 24)
-        Me.SelectAllButton.BackColor = System.Drawing.Color.Silver
-        Me.SelectAllButton.Visible = False
-        Me.HeaderGroup.Controls.Add(Me.SelectAllButton)
+        Me.IpAddressButton.Name = "IpAddressButton"
+        Me.IpAddressButton.Text = "IP"
+        Me.IpAddressButton.Location = New System.Drawing.Point(200, 160)
+        Me.IpAddressButton.Size = New System.Drawing.Size(60, 24)
+        Me.IpAddressButton.BackColor = System.Drawing.Color.Silver
+        Me.IpAddressButton.Visible = False
+        Me.HeaderGroup.Controls.Add(Me.IpAddressButton)
+        Me.InternetSaveButton.Name = "InternetSaveButton"
+        Me.InternetSaveButton.Text = "Save"
+        Me.InternetSaveButton.Location = New System.Drawing.Point(8, 306)
+        Me.InternetSaveButton.Size = New System.Drawing.Size(80, 24)
+        Me.InternetSaveButton.BackColor = System.Drawing.Color.Silver
+        Me.InternetSaveButton.Visible = False
+        Me.HeaderGroup.Controls.Add(Me.InternetSaveButton)
+        Me.InternetCancelButton.Name = "InternetCancelButton"
+        Me.InternetCancelButton.Text = "Cancel"
+        Me.InternetCancelButton.Location = New System.Drawing.Point(96, 306)
+        Me.InternetCancelButton.Size = New System.Drawing.Size(80, 24)
+        Me.InternetCancelButton.BackColor = System.Drawing.Color.Silver
+        Me.InternetCancelButton.Visible = False
+        Me.HeaderGroup.Controls.Add(Me.InternetCancelButton)
         Me.GrpProfile.Name = "GrpProfile"
         Me.GrpProfile.Text = "Profile"
         Me.GrpProfile.Location = New System.Drawing.Point(4, 4)
@@ -1151,18 +1151,18 @@ Partial Public Class ContactForm
         Me.mskProfileDOBInception.Enabled = False
         Me.mskProfileDOBInception.Mask = "##/##/####"
         Me.GrpProfile.Controls.Add(Me.mskProfileDOBInception)
-        Me.PaperSizeCombo.Name = "PaperSizeCombo"
-        Me.PaperSizeCombo.Location = New System.Drawing.Point(8, 48)
-        Me.PaperSizeCombo.Size = New System.Drawing.Size(188, 21)
-        Me.PaperSizeCombo.Enabled = False
-        Me.PaperSizeCombo.Items.AddRange(New Object() {"Jan", "Feb", "Mar", "Apr", "May", "Jun", "Jul", "Aug", "Sep", "Oct", "Nov", "Dec"})
-        Me.GrpProfile.Controls.Add(Me.PaperSizeCombo)
-        Me.CopiesNumeric.Name = "CopiesNumeric"
-        Me.CopiesNumeric.Location = New System.Drawing.Point(204, 48)
-        Me.CopiesNumeric.Size = New System.Drawing.Size(188, 20)
-        Me.CopiesNumeric.Enabled = False
-        Me.CopiesNumeric.Maximum = 31
-        Me.GrpProfile.Controls.Add(Me.CopiesNumeric)
+        Me.AnniversaryMonthComboBox.Name = "AnniversaryMonthComboBox"
+        Me.AnniversaryMonthComboBox.Location = New System.Drawing.Point(8, 48)
+        Me.AnniversaryMonthComboBox.Size = New System.Drawing.Size(188, 21)
+        Me.AnniversaryMonthComboBox.Enabled = False
+        Me.AnniversaryMonthComboBox.Items.AddRange(New Object() {"Jan", "Feb", "Mar", "Apr", "May", "Jun", "Jul", "Aug", "Sep", "Oct", "Nov", "Dec"})
+        Me.GrpProfile.Controls.Add(Me.AnniversaryMonthComboBox)
+        Me.AnniversaryDayNumeric.Name = "AnniversaryDayNumeric"
+        Me.AnniversaryDayNumeric.Location = New System.Drawing.Point(204, 48)
+        Me.AnniversaryDayNumeric.Size = New System.Drawing.Size(188, 20)
+        Me.AnniversaryDayNumeric.Enabled = False
+        Me.AnniversaryDayNumeric.Maximum = 31
+        Me.GrpProfile.Controls.Add(Me.AnniversaryDayNumeric)
         Me.SelectionComboBox48.Name = "SelectionComboBox48"
         Me.SelectionComboBox48.Location = New System.Drawing.Point(400, 48)
         Me.SelectionComboBox48.Size = New System.Drawing.Size(188, 21)
@@ -1324,20 +1324,20 @@ Partial Public Class ContactForm
         Me.ButtonFifth.BackColor = System.Drawing.Color.Silver
         Me.ButtonFifth.Visible = False
         Me.FooterGroup.Controls.Add(Me.ButtonFifth)
-        Me.CancelButton3.Name = "CancelButton3"
-        Me.CancelButton3.Text = "Print"
-        Me.CancelButton3.Location = New System.Drawing.Point(516, 80)
-        Me.CancelButton3.Size = New System.Drawing.Size(80, 24)
-        Me.CancelButton3.BackColor = System.Drawing.Color.Silver
-        Me.CancelButton3.Visible = False
-        Me.FooterGroup.Controls.Add(Me.CancelButton3)
-        Me.PrintButton3.Name = "PrintButton3"
-        Me.PrintButton3.Text = "Options"
-        Me.PrintButton3.Location = New System.Drawing.Point(604, 80)
-        Me.PrintButton3.Size = New System.Drawing.Size(80, 24)
-        Me.PrintButton3.BackColor = System.Drawing.Color.Silver
-        Me.PrintButton3.Visible = False
-        Me.FooterGroup.Controls.Add(Me.PrintButton3)
+        Me.ImagePrintButton.Name = "ImagePrintButton"
+        Me.ImagePrintButton.Text = "Print"
+        Me.ImagePrintButton.Location = New System.Drawing.Point(516, 80)
+        Me.ImagePrintButton.Size = New System.Drawing.Size(80, 24)
+        Me.ImagePrintButton.BackColor = System.Drawing.Color.Silver
+        Me.ImagePrintButton.Visible = False
+        Me.FooterGroup.Controls.Add(Me.ImagePrintButton)
+        Me.ImageOptionsButton.Name = "ImageOptionsButton"
+        Me.ImageOptionsButton.Text = "Options"
+        Me.ImageOptionsButton.Location = New System.Drawing.Point(604, 80)
+        Me.ImageOptionsButton.Size = New System.Drawing.Size(80, 24)
+        Me.ImageOptionsButton.BackColor = System.Drawing.Color.Silver
+        Me.ImageOptionsButton.Visible = False
+        Me.FooterGroup.Controls.Add(Me.ImageOptionsButton)
         Me.cboContactImageSizeAdjust.Name = "cboContactImageSizeAdjust"
         Me.cboContactImageSizeAdjust.Location = New System.Drawing.Point(340, 112)
         Me.cboContactImageSizeAdjust.Size = New System.Drawing.Size(120, 21)
@@ -1398,7 +1398,7 @@ Partial Public Class ContactForm
         Me.SecondaryGroupBox.Text = "Notes"
         Me.SecondaryGroupBox.Location = New System.Drawing.Point(4, 4)
         Me.SecondaryGroupBox.Size = New System.Drawing.Size(950, 344)
-        Me.DetailsTabPage2.Controls.Add(Me.SecondaryGroupBox)
+        Me.NotesTabPage.Controls.Add(Me.SecondaryGroupBox)
         Me.DbGrdContactNotes.Name = "DbGrdContactNotes"
         Me.DbGrdContactNotes.Location = New System.Drawing.Point(8, 20)
         Me.DbGrdContactNotes.Size = New System.Drawing.Size(420, 316)
@@ -1460,37 +1460,37 @@ Partial Public Class ContactForm
         Me.BtnNotesPrint.BackColor = System.Drawing.Color.Silver
         Me.BtnNotesPrint.Visible = False
         Me.SecondaryGroupBox.Controls.Add(Me.BtnNotesPrint)
-        Me.TitleNoteTextBox.Name = "TitleNoteTextBox"
-        Me.TitleNoteTextBox.Location = New System.Drawing.Point(4, 4)
-        Me.TitleNoteTextBox.Size = New System.Drawing.Size(700, 344)
-        Me.TitleNoteTextBox.Multiline = True
-        Me.TitleNoteTextBox.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.SecondTabPage.Controls.Add(Me.TitleNoteTextBox)
-        Me.NoteGroup.Name = "NoteGroup"
-        Me.NoteGroup.Text = "Show"
-        Me.NoteGroup.Location = New System.Drawing.Point(710, 4)
-        Me.NoteGroup.Size = New System.Drawing.Size(244, 130)
-        Me.SecondTabPage.Controls.Add(Me.NoteGroup)
+        Me.SummaryTextBox.Name = "SummaryTextBox"
+        Me.SummaryTextBox.Location = New System.Drawing.Point(4, 4)
+        Me.SummaryTextBox.Size = New System.Drawing.Size(700, 344)
+        Me.SummaryTextBox.Multiline = True
+        Me.SummaryTextBox.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.SecondTabPage.Controls.Add(Me.SummaryTextBox)
+        Me.SummaryOptionsGroupBox.Name = "SummaryOptionsGroupBox"
+        Me.SummaryOptionsGroupBox.Text = "Show"
+        Me.SummaryOptionsGroupBox.Location = New System.Drawing.Point(710, 4)
+        Me.SummaryOptionsGroupBox.Size = New System.Drawing.Size(244, 130)
+        Me.SecondTabPage.Controls.Add(Me.SummaryOptionsGroupBox)
         Me.CheckOptionFourth.Name = "CheckOptionFourth"
         Me.CheckOptionFourth.Text = "Contact Groups"
         Me.CheckOptionFourth.Location = New System.Drawing.Point(8, 20)
         Me.CheckOptionFourth.Size = New System.Drawing.Size(220, 20)
-        Me.NoteGroup.Controls.Add(Me.CheckOptionFourth)
+        Me.SummaryOptionsGroupBox.Controls.Add(Me.CheckOptionFourth)
         Me.CheckOptionThird.Name = "CheckOptionThird"
         Me.CheckOptionThird.Text = "Default Address"
         Me.CheckOptionThird.Location = New System.Drawing.Point(8, 46)
         Me.CheckOptionThird.Size = New System.Drawing.Size(220, 20)
-        Me.NoteGroup.Controls.Add(Me.CheckOptionThird)
+        Me.SummaryOptionsGroupBox.Controls.Add(Me.CheckOptionThird)
         Me.CheckOptionSecond.Name = "CheckOptionSecond"
         Me.CheckOptionSecond.Text = "Phone Numbers"
         Me.CheckOptionSecond.Location = New System.Drawing.Point(8, 72)
         Me.CheckOptionSecond.Size = New System.Drawing.Size(220, 20)
-        Me.NoteGroup.Controls.Add(Me.CheckOptionSecond)
+        Me.SummaryOptionsGroupBox.Controls.Add(Me.CheckOptionSecond)
         Me.CheckOptionFirst.Name = "CheckOptionFirst"
         Me.CheckOptionFirst.Text = "Email Addresses"
         Me.CheckOptionFirst.Location = New System.Drawing.Point(8, 98)
         Me.CheckOptionFirst.Size = New System.Drawing.Size(220, 20)
-        Me.NoteGroup.Controls.Add(Me.CheckOptionFirst)
+        Me.SummaryOptionsGroupBox.Controls.Add(Me.CheckOptionFirst)
         Me.BtnContactSummaryCopyToClipboard.Name = "BtnContactSummaryCopyToClipboard"
         Me.BtnContactSummaryCopyToClipboard.Text = "Copy to Clipboard"
         Me.BtnContactSummaryCopyToClipboard.Location = New System.Drawing.Point(710, 140)
@@ -1506,23 +1506,23 @@ Partial Public Class ContactForm
         Me.FilterTextBox2.Name = "FilterTextBox2"
         Me.FilterTextBox2.Location = New System.Drawing.Point(8, 8)
         Me.FilterTextBox2.Size = New System.Drawing.Size(300, 20)
-        Me.LogPage.Controls.Add(Me.FilterTextBox2)
+        Me.ContactTreeTabPage.Controls.Add(Me.FilterTextBox2)
         Me.btnTreeViewContactGroupsExpandAll.Name = "btnTreeViewContactGroupsExpandAll"
         Me.btnTreeViewContactGroupsExpandAll.Text = "Expand All"
         Me.btnTreeViewContactGroupsExpandAll.Location = New System.Drawing.Point(316, 6)
         Me.btnTreeViewContactGroupsExpandAll.Size = New System.Drawing.Size(100, 24)
         Me.btnTreeViewContactGroupsExpandAll.BackColor = System.Drawing.Color.Silver
-        Me.LogPage.Controls.Add(Me.btnTreeViewContactGroupsExpandAll)
+        Me.ContactTreeTabPage.Controls.Add(Me.btnTreeViewContactGroupsExpandAll)
         Me.btnTreeViewContactGroupsCollapseAll.Name = "btnTreeViewContactGroupsCollapseAll"
         Me.btnTreeViewContactGroupsCollapseAll.Text = "Collapse All"
         Me.btnTreeViewContactGroupsCollapseAll.Location = New System.Drawing.Point(424, 6)
         Me.btnTreeViewContactGroupsCollapseAll.Size = New System.Drawing.Size(100, 24)
         Me.btnTreeViewContactGroupsCollapseAll.BackColor = System.Drawing.Color.Silver
-        Me.LogPage.Controls.Add(Me.btnTreeViewContactGroupsCollapseAll)
+        Me.ContactTreeTabPage.Controls.Add(Me.btnTreeViewContactGroupsCollapseAll)
         Me.SettingsTree.Name = "SettingsTree"
         Me.SettingsTree.Location = New System.Drawing.Point(8, 38)
         Me.SettingsTree.Size = New System.Drawing.Size(960, 540)
-        Me.LogPage.Controls.Add(Me.SettingsTree)
+        Me.ContactTreeTabPage.Controls.Add(Me.SettingsTree)
         Me.ReportTabs.Name = "ReportTabs"
         Me.ReportTabs.Location = New System.Drawing.Point(0, 0)
         Me.ReportTabs.Size = New System.Drawing.Size(984, 608)
@@ -1543,35 +1543,35 @@ Partial Public Class ContactForm
         Me.CategoryComboBox.Size = New System.Drawing.Size(150, 21)
         Me.CategoryComboBox.Items.AddRange(New Object() {"First Name", "Last Name", "Order Added"})
         Me.ReportTab.Controls.Add(Me.CategoryComboBox)
-        Me.IncludeAttachmentsCheck.Name = "IncludeAttachmentsCheck"
-        Me.IncludeAttachmentsCheck.Text = "Phone Number"
-        Me.IncludeAttachmentsCheck.Location = New System.Drawing.Point(8, 40)
-        Me.IncludeAttachmentsCheck.Size = New System.Drawing.Size(150, 20)
-        Me.IncludeAttachmentsCheck.Checked = True
-        Me.ReportTab.Controls.Add(Me.IncludeAttachmentsCheck)
-        Me.IncludeTagsCheck.Name = "IncludeTagsCheck"
-        Me.IncludeTagsCheck.Text = "Street Address"
-        Me.IncludeTagsCheck.Location = New System.Drawing.Point(166, 40)
-        Me.IncludeTagsCheck.Size = New System.Drawing.Size(150, 20)
-        Me.IncludeTagsCheck.Checked = True
-        Me.ReportTab.Controls.Add(Me.IncludeTagsCheck)
-        Me.IncludeArchivedCheck.Name = "IncludeArchivedCheck"
-        Me.IncludeArchivedCheck.Text = "Email Address"
-        Me.IncludeArchivedCheck.Location = New System.Drawing.Point(324, 40)
-        Me.IncludeArchivedCheck.Size = New System.Drawing.Size(150, 20)
-        Me.ReportTab.Controls.Add(Me.IncludeArchivedCheck)
-        Me.AddTagButton.Name = "AddTagButton"
-        Me.AddTagButton.Text = "Preview"
-        Me.AddTagButton.Location = New System.Drawing.Point(8, 70)
-        Me.AddTagButton.Size = New System.Drawing.Size(90, 24)
-        Me.AddTagButton.BackColor = System.Drawing.Color.Silver
-        Me.ReportTab.Controls.Add(Me.AddTagButton)
-        Me.RemoveTagButton.Name = "RemoveTagButton"
-        Me.RemoveTagButton.Text = "Print"
-        Me.RemoveTagButton.Location = New System.Drawing.Point(106, 70)
-        Me.RemoveTagButton.Size = New System.Drawing.Size(90, 24)
-        Me.RemoveTagButton.BackColor = System.Drawing.Color.Silver
-        Me.ReportTab.Controls.Add(Me.RemoveTagButton)
+        Me.IncludePhoneNumberCheck.Name = "IncludePhoneNumberCheck"
+        Me.IncludePhoneNumberCheck.Text = "Phone Number"
+        Me.IncludePhoneNumberCheck.Location = New System.Drawing.Point(8, 40)
+        Me.IncludePhoneNumberCheck.Size = New System.Drawing.Size(150, 20)
+        Me.IncludePhoneNumberCheck.Checked = True
+        Me.ReportTab.Controls.Add(Me.IncludePhoneNumberCheck)
+        Me.IncludeStreetAddressCheck.Name = "IncludeStreetAddressCheck"
+        Me.IncludeStreetAddressCheck.Text = "Street Address"
+        Me.IncludeStreetAddressCheck.Location = New System.Drawing.Point(166, 40)
+        Me.IncludeStreetAddressCheck.Size = New System.Drawing.Size(150, 20)
+        Me.IncludeStreetAddressCheck.Checked = True
+        Me.ReportTab.Controls.Add(Me.IncludeStreetAddressCheck)
+        Me.IncludeEmailAddressCheck.Name = "IncludeEmailAddressCheck"
+        Me.IncludeEmailAddressCheck.Text = "Email Address"
+        Me.IncludeEmailAddressCheck.Location = New System.Drawing.Point(324, 40)
+        Me.IncludeEmailAddressCheck.Size = New System.Drawing.Size(150, 20)
+        Me.ReportTab.Controls.Add(Me.IncludeEmailAddressCheck)
+        Me.ReportPreviewButton.Name = "ReportPreviewButton"
+        Me.ReportPreviewButton.Text = "Preview"
+        Me.ReportPreviewButton.Location = New System.Drawing.Point(8, 70)
+        Me.ReportPreviewButton.Size = New System.Drawing.Size(90, 24)
+        Me.ReportPreviewButton.BackColor = System.Drawing.Color.Silver
+        Me.ReportTab.Controls.Add(Me.ReportPreviewButton)
+        Me.ReportPrintButton.Name = "ReportPrintButton"
+        Me.ReportPrintButton.Text = "Print"
+        Me.ReportPrintButton.Location = New System.Drawing.Point(106, 70)
+        Me.ReportPrintButton.Size = New System.Drawing.Size(90, 24)
+        Me.ReportPrintButton.BackColor = System.Drawing.Color.Silver
+        Me.ReportTab.Controls.Add(Me.ReportPrintButton)
         Me.AccountCombo.Name = "AccountCombo"
         Me.AccountCombo.Location = New System.Drawing.Point(8, 8)
         Me.AccountCombo.Size = New System.Drawing.Size(150, 21)
@@ -1586,12 +1586,12 @@ Partial Public Class ContactForm
         Me.FindRecipientsGrid.Location = New System.Drawing.Point(8, 38)
         Me.FindRecipientsGrid.Size = New System.Drawing.Size(560, 540)
         Me.RecipientsTab.Controls.Add(Me.FindRecipientsGrid)
-        Me.RemoveButton.Name = "RemoveButton"
-        Me.RemoveButton.Text = "Add All Listed"
-        Me.RemoveButton.Location = New System.Drawing.Point(474, 6)
-        Me.RemoveButton.Size = New System.Drawing.Size(94, 24)
-        Me.RemoveButton.BackColor = System.Drawing.Color.Silver
-        Me.RecipientsTab.Controls.Add(Me.RemoveButton)
+        Me.AddAllListedButton.Name = "AddAllListedButton"
+        Me.AddAllListedButton.Text = "Add All Listed"
+        Me.AddAllListedButton.Location = New System.Drawing.Point(474, 6)
+        Me.AddAllListedButton.Size = New System.Drawing.Size(94, 24)
+        Me.AddAllListedButton.BackColor = System.Drawing.Color.Silver
+        Me.RecipientsTab.Controls.Add(Me.AddAllListedButton)
         Me.ComposeTabs.Name = "ComposeTabs"
         Me.ComposeTabs.Location = New System.Drawing.Point(576, 38)
         Me.ComposeTabs.Size = New System.Drawing.Size(400, 500)
@@ -1786,20 +1786,20 @@ Partial Public Class ContactForm
         Me.BtnOptionsPreferencesUseDefaultColors.Size = New System.Drawing.Size(140, 24)
         Me.BtnOptionsPreferencesUseDefaultColors.BackColor = System.Drawing.Color.Silver
         Me.GroupFifth.Controls.Add(Me.BtnOptionsPreferencesUseDefaultColors)
-        Me.PageDownButton.Name = "PageDownButton"
-        Me.PageDownButton.Text = "Save"
-        Me.PageDownButton.Location = New System.Drawing.Point(4, 326)
-        Me.PageDownButton.Size = New System.Drawing.Size(80, 24)
-        Me.PageDownButton.BackColor = System.Drawing.Color.Silver
-        Me.PageDownButton.Visible = False
-        Me.TabPgOptionsPreferences.Controls.Add(Me.PageDownButton)
-        Me.PageUpButton.Name = "PageUpButton"
-        Me.PageUpButton.Text = "Cancel"
-        Me.PageUpButton.Location = New System.Drawing.Point(92, 326)
-        Me.PageUpButton.Size = New System.Drawing.Size(80, 24)
-        Me.PageUpButton.BackColor = System.Drawing.Color.Silver
-        Me.PageUpButton.Visible = False
-        Me.TabPgOptionsPreferences.Controls.Add(Me.PageUpButton)
+        Me.PreferencesSaveButton.Name = "PreferencesSaveButton"
+        Me.PreferencesSaveButton.Text = "Save"
+        Me.PreferencesSaveButton.Location = New System.Drawing.Point(4, 326)
+        Me.PreferencesSaveButton.Size = New System.Drawing.Size(80, 24)
+        Me.PreferencesSaveButton.BackColor = System.Drawing.Color.Silver
+        Me.PreferencesSaveButton.Visible = False
+        Me.TabPgOptionsPreferences.Controls.Add(Me.PreferencesSaveButton)
+        Me.PreferencesCancelButton.Name = "PreferencesCancelButton"
+        Me.PreferencesCancelButton.Text = "Cancel"
+        Me.PreferencesCancelButton.Location = New System.Drawing.Point(92, 326)
+        Me.PreferencesCancelButton.Size = New System.Drawing.Size(80, 24)
+        Me.PreferencesCancelButton.BackColor = System.Drawing.Color.Silver
+        Me.PreferencesCancelButton.Visible = False
+        Me.TabPgOptionsPreferences.Controls.Add(Me.PreferencesCancelButton)
         Me.RangeGroup.Name = "RangeGroup"
         Me.RangeGroup.Text = "User Name and Password"
         Me.RangeGroup.Location = New System.Drawing.Point(4, 4)
@@ -1818,20 +1818,20 @@ Partial Public Class ContactForm
         Me.CopiesTextBox.Size = New System.Drawing.Size(220, 20)
         Me.CopiesTextBox.PasswordChar = "*"c
         Me.RangeGroup.Controls.Add(Me.CopiesTextBox)
-        Me.CancelButton2.Name = "CancelButton2"
-        Me.CancelButton2.Text = "Save"
-        Me.CancelButton2.Location = New System.Drawing.Point(8, 76)
-        Me.CancelButton2.Size = New System.Drawing.Size(80, 24)
-        Me.CancelButton2.BackColor = System.Drawing.Color.Silver
-        Me.CancelButton2.Visible = False
-        Me.RangeGroup.Controls.Add(Me.CancelButton2)
-        Me.PrintButton2.Name = "PrintButton2"
-        Me.PrintButton2.Text = "Cancel"
-        Me.PrintButton2.Location = New System.Drawing.Point(96, 76)
-        Me.PrintButton2.Size = New System.Drawing.Size(80, 24)
-        Me.PrintButton2.BackColor = System.Drawing.Color.Silver
-        Me.PrintButton2.Visible = False
-        Me.RangeGroup.Controls.Add(Me.PrintButton2)
+        Me.UserSaveButton.Name = "UserSaveButton"
+        Me.UserSaveButton.Text = "Save"
+        Me.UserSaveButton.Location = New System.Drawing.Point(8, 76)
+        Me.UserSaveButton.Size = New System.Drawing.Size(80, 24)
+        Me.UserSaveButton.BackColor = System.Drawing.Color.Silver
+        Me.UserSaveButton.Visible = False
+        Me.RangeGroup.Controls.Add(Me.UserSaveButton)
+        Me.UserCancelButton.Name = "UserCancelButton"
+        Me.UserCancelButton.Text = "Cancel"
+        Me.UserCancelButton.Location = New System.Drawing.Point(96, 76)
+        Me.UserCancelButton.Size = New System.Drawing.Size(80, 24)
+        Me.UserCancelButton.BackColor = System.Drawing.Color.Silver
+        Me.UserCancelButton.Visible = False
+        Me.RangeGroup.Controls.Add(Me.UserCancelButton)
         Me.FilterGroup.Name = "FilterGroup"
         Me.FilterGroup.Text = "Import From"
         Me.FilterGroup.Location = New System.Drawing.Point(4, 4)
@@ -1861,13 +1861,13 @@ Partial Public Class ContactForm
         Me.ExportPathTextBox.Location = New System.Drawing.Point(8, 20)
         Me.ExportPathTextBox.Size = New System.Drawing.Size(464, 20)
         Me.OptionsGroup2.Controls.Add(Me.ExportPathTextBox)
-        Me.ExportButton2.Name = "ExportButton2"
-        Me.ExportButton2.Text = "Select File"
-        Me.ExportButton2.Location = New System.Drawing.Point(8, 76)
-        Me.ExportButton2.Size = New System.Drawing.Size(96, 24)
-        Me.ExportButton2.BackColor = System.Drawing.Color.Silver
-        Me.ExportButton2.Visible = False
-        Me.OptionsGroup2.Controls.Add(Me.ExportButton2)
+        Me.ImportFileBrowseButton.Name = "ImportFileBrowseButton"
+        Me.ImportFileBrowseButton.Text = "Select File"
+        Me.ImportFileBrowseButton.Location = New System.Drawing.Point(8, 76)
+        Me.ImportFileBrowseButton.Size = New System.Drawing.Size(96, 24)
+        Me.ImportFileBrowseButton.BackColor = System.Drawing.Color.Silver
+        Me.ImportFileBrowseButton.Visible = False
+        Me.OptionsGroup2.Controls.Add(Me.ImportFileBrowseButton)
         Me.BrowseButton3.Name = "BrowseButton3"
         Me.BrowseButton3.Text = "Import"
         Me.BrowseButton3.Location = New System.Drawing.Point(112, 76)
@@ -1966,11 +1966,11 @@ Partial Public Class ContactForm
     End Sub
 
 	Friend WithEvents MenuBar As System.Windows.Forms.MainMenu
-	Friend WithEvents SitesTab As System.Windows.Forms.TabPage
+	Friend WithEvents SearchTabPage As System.Windows.Forms.TabPage
 	Friend WithEvents SettingsTab As System.Windows.Forms.TabPage
 	Friend WithEvents AboutTab As System.Windows.Forms.TabPage
-	Friend WithEvents EditMenuItem As System.Windows.Forms.MenuItem
-	Friend WithEvents OpenMenuItem As System.Windows.Forms.MenuItem
+	Friend WithEvents FileMenu As System.Windows.Forms.MenuItem
+	Friend WithEvents FileExitMenuItem As System.Windows.Forms.MenuItem
 	Friend WithEvents StatusLine As System.Windows.Forms.StatusBar
 	Friend WithEvents SiteSelector As System.Windows.Forms.ComboBox
 	Friend WithEvents UrlInput As System.Windows.Forms.TextBox
@@ -1979,9 +1979,9 @@ Partial Public Class ContactForm
 	Friend WithEvents ListTabs As System.Windows.Forms.TabControl
 	Friend WithEvents SitesPage As System.Windows.Forms.TabPage
 	Friend WithEvents OptionsPage As System.Windows.Forms.TabPage
-	Friend WithEvents LogPage As System.Windows.Forms.TabPage
-	Friend WithEvents HistoryPage As System.Windows.Forms.TabPage
-	Friend WithEvents ReportPage As System.Windows.Forms.TabPage
+	Friend WithEvents ContactTreeTabPage As System.Windows.Forms.TabPage
+	Friend WithEvents AddressTabPage As System.Windows.Forms.TabPage
+	Friend WithEvents InternetTabPage As System.Windows.Forms.TabPage
 	Friend WithEvents TitleLabel As System.Windows.Forms.Label
 	Friend WithEvents HeaderLabel As System.Windows.Forms.Label
 	Friend WithEvents CategoryBox As System.Windows.Forms.ComboBox
@@ -2000,7 +2000,7 @@ Partial Public Class ContactForm
 	Friend WithEvents ProtocolBox As System.Windows.Forms.ComboBox
 	Friend WithEvents EncodingBox As System.Windows.Forms.ComboBox
 	Friend WithEvents PathInput As System.Windows.Forms.TextBox
-	Friend WithEvents BrowseButton4 As System.Windows.Forms.Button
+	Friend WithEvents ContactRemoveButton As System.Windows.Forms.Button
 	Friend WithEvents ModeBox As System.Windows.Forms.ComboBox
 	Friend WithEvents LanguageBox As System.Windows.Forms.ComboBox
 	Friend WithEvents DeleteButton As System.Windows.Forms.Button

@@ -477,7 +477,7 @@ Partial Public Class ContactForm
 	End Sub
 
 	'CLOSE THIS WINDOW
-	Private Sub OnQuitClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenMenuItem.Click
+	Private Sub OnQuitClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileExitMenuItem.Click
 		' Setting this makes OnFormClosing treat the close as a real quit and ask for
 		' confirmation, rather than just hiding the window.
 		ExitRequested = True
@@ -485,10 +485,10 @@ Partial Public Class ContactForm
 	End Sub
 
 	'ADD BUTTON CLICK
-	Private Sub OnNewContactClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportMenuItem.Click
+	Private Sub OnNewContactClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddContactMenuItem.Click
 		MainTabs.SelectedTab = GeneralPage
 		ListTabs.SelectedTab = SitesPage
-		NotesTabControl.SelectedTab = HistoryPage
+		NotesTabControl.SelectedTab = AddressTabPage
 		BeginAddContact(sender, e)
 		With Me
 			.ActiveControl = FolderBox
@@ -496,7 +496,7 @@ Partial Public Class ContactForm
 	End Sub
 
 	'ADD MAILING ADDRESS
-	Private Sub OnAddAddressClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportMenuItem.Click
+	Private Sub OnAddAddressClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddAddressMenuItem.Click
 		' A StopTicks value of zero is treated here as no current contact, so no address can be
 		' added.
 		If SharedState.StopTicks = 0 Then
@@ -504,7 +504,7 @@ Partial Public Class ContactForm
 		Else
 			MainTabs.SelectedTab = GeneralPage
 			ListTabs.SelectedTab = SitesPage
-			NotesTabControl.SelectedTab = HistoryPage
+			NotesTabControl.SelectedTab = AddressTabPage
 			AddNewAddress(sender, e)
 			With Me
 				'USE CURSOR TO SET FOCUS PROGRAMMATICALLY SO USER CAN BEGIN TYPING IMMEDIATELY
@@ -514,13 +514,13 @@ Partial Public Class ContactForm
 	End Sub
 
 	'PHONE ADD
-	Private Sub OnAddPhoneClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportMenuItem.Click
+	Private Sub OnAddPhoneClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddPhoneNumberMenuItem.Click
 		If SharedState.StopTicks = 0 Then
 			MsgBox("You must Add or select a Contact to add a Phone Number.")
 		Else
 			MainTabs.SelectedTab = GeneralPage
 			ListTabs.SelectedTab = SitesPage
-			NotesTabControl.SelectedTab = HistoryPage
+			NotesTabControl.SelectedTab = AddressTabPage
 			BeginAddPhoneNumber(sender, e)
 			With Me
 				'USE CURSOR TO SET FOCUS PROGRAMMATICALLY SO USER CAN BEGIN TYPING IMMEDIATELY
@@ -530,14 +530,14 @@ Partial Public Class ContactForm
 	End Sub
 
 	'MENU ITEM > EMAIL ADDRESS ADD CLICK
-	Private Sub OnAddEmailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintMenuItem2.Click
+	Private Sub OnAddEmailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddEmailAddressMenuItem.Click
 		If SharedState.StopTicks = 0 Then
 			MsgBox("You must Add or select a Contact to add an Email Address.")
 		Else
 			MainTabs.SelectedTab = GeneralPage
 			ListTabs.SelectedTab = SitesPage
-			' The e-mail shortcut opens ReportPage, unlike the address and phone shortcuts.
-			NotesTabControl.SelectedTab = ReportPage
+			' The e-mail shortcut opens InternetTabPage, unlike the address and phone shortcuts.
+			NotesTabControl.SelectedTab = InternetTabPage
 			AddNewEmailAddress(sender, e)
 			With Me
 				'USE CURSOR TO SET FOCUS PROGRAMMATICALLY SO USER CAN BEGIN TYPING IMMEDIATELY

@@ -544,13 +544,13 @@ Partial Public Class ContactForm
             ' ClipText leaves out the mask's literals and prompt characters, so only entered
             ' characters count.
             If Len(StartDateMask.ClipText) > 0 Then
-                PreviewButton.Visible = True
+                IcqButton.Visible = True
             Else
-                PreviewButton.Visible = False
+                IcqButton.Visible = False
             End If
 
         Else
-            PreviewButton.Visible = False
+            IcqButton.Visible = False
         End If
 
         Dim MSNRow As DataRow
@@ -558,13 +558,13 @@ Partial Public Class ContactForm
         If Not MSNRow Is Nothing Then
             Me.FilterTextBox4.Text = "" & MSNRow("MSNMessengerNickName")
             If Len(Me.FilterTextBox4.Text) > 0 Then
-                BrowseButton2.Visible = True
+                MsnButton.Visible = True
             Else
-                BrowseButton2.Visible = False
+                MsnButton.Visible = False
             End If
 
         Else
-            BrowseButton2.Visible = False
+            MsnButton.Visible = False
 
         End If
 
@@ -589,13 +589,13 @@ Partial Public Class ContactForm
             MarginTextBox.Text = "" & WebAddrRow("WebAddress")
 
             If Len(MarginTextBox.Text) > 0 Then
-                OkButton.Visible = True
+                WebAddress2GoButton.Visible = True
             Else
-                OkButton.Visible = False
+                WebAddress2GoButton.Visible = False
             End If
 
         Else
-            OkButton.Visible = False
+            WebAddress2GoButton.Visible = False
         End If
 
         Dim IPAddrRow As DataRow

@@ -54,7 +54,7 @@ Partial Public Class ContactForm
     Friend WithEvents CaptionLabel34 As System.Windows.Forms.Label
     Friend WithEvents NoteTextBox35 As System.Windows.Forms.TextBox
     Friend WithEvents CaptionLabel36 As System.Windows.Forms.Label
-    Friend WithEvents DetailsTabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents NotesTabPage As System.Windows.Forms.TabPage
     Friend WithEvents CommandButton38 As System.Windows.Forms.Button
     Friend WithEvents CommandButton39 As System.Windows.Forms.Button
     Friend WithEvents SettingsTree As System.Windows.Forms.TreeView
@@ -62,7 +62,7 @@ Partial Public Class ContactForm
     Friend WithEvents FilterTextBox2 As System.Windows.Forms.TextBox
     Friend WithEvents CaptionLabel43 As System.Windows.Forms.Label
     Friend WithEvents CaptionLabel44 As System.Windows.Forms.Label
-    Friend WithEvents EnabledCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents MailingAddressCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents CommandButton46 As System.Windows.Forms.Button
     Friend WithEvents CommandButton47 As System.Windows.Forms.Button
     Friend WithEvents SelectionComboBox48 As System.Windows.Forms.ComboBox

@@ -50,8 +50,8 @@ Partial Public Class ContactForm
     ''' directly but blocks the form while it runs.
     ''' </summary>
     Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
-    Friend WithEvents SendMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents CancelMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents FormHideMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents FormExitMenuItem As System.Windows.Forms.MenuItem
 
     Friend WithEvents RecipientsTab As System.Windows.Forms.TabPage
     Friend WithEvents AccountCombo As System.Windows.Forms.ComboBox
@@ -65,7 +65,7 @@ Partial Public Class ContactForm
     Friend WithEvents BccRecipientsGrid As Global.Controls.SelectionGrid
     Friend WithEvents AddCcButton As System.Windows.Forms.Button
     Friend WithEvents AddBccButton As System.Windows.Forms.Button
-    Friend WithEvents RemoveButton As System.Windows.Forms.Button
+    Friend WithEvents AddAllListedButton As System.Windows.Forms.Button
     Friend WithEvents ReportPrintDocument As System.Drawing.Printing.PrintDocument
     Friend WithEvents ReportPrintDialog As System.Windows.Forms.PrintDialog
     Friend WithEvents ReportPreviewDialog As System.Windows.Forms.PrintPreviewDialog

@@ -10,7 +10,7 @@ Imports System.Data.OleDb, System.Data.OleDb.OleDbDataReader, System.Data.OleDb.
 Partial Public Class ContactForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub PrintContactImageClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton3.Click
+    Private Sub PrintContactImageClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImagePrintButton.Click
 
         ' Stops before any dialog opens when no printer is installed.
         If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
@@ -67,7 +67,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub OnImagePrintOptionsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton3.Click
+    Private Sub OnImagePrintOptionsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImageOptionsButton.Click
     End Sub
 
     Private Sub ShowPictureForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFifth.Click

@@ -10,9 +10,9 @@ Partial Public Class ContactForm
 	Friend WithEvents SubtitleLabel As System.Windows.Forms.Label
 	Friend WithEvents PathLabel As System.Windows.Forms.Label
 	Friend WithEvents SizeLabel As System.Windows.Forms.Label
-	Friend WithEvents BrowseButton2 As System.Windows.Forms.Button
-	Friend WithEvents PreviewButton As System.Windows.Forms.Button
-	Friend WithEvents OkButton As System.Windows.Forms.Button
+	Friend WithEvents MsnButton As System.Windows.Forms.Button
+	Friend WithEvents IcqButton As System.Windows.Forms.Button
+	Friend WithEvents WebAddress2GoButton As System.Windows.Forms.Button
 	Friend WithEvents MarginTextBox As System.Windows.Forms.TextBox
 	Friend WithEvents HeaderTextBox As System.Windows.Forms.TextBox
 	''' <summary>
@@ -21,14 +21,14 @@ Partial Public Class ContactForm
 	''' </summary>
 	Friend WithEvents StartDateMask As AxMSMask.AxMaskEdBox
 	Friend WithEvents EndDateMask As AxMSMask.AxMaskEdBox
-	Friend WithEvents ResetButton2 As System.Windows.Forms.Button
-	Friend WithEvents CopiesNumeric As System.Windows.Forms.NumericUpDown
-	Friend WithEvents PaperSizeCombo As System.Windows.Forms.ComboBox
+	Friend WithEvents IpAddressButton As System.Windows.Forms.Button
+	Friend WithEvents AnniversaryDayNumeric As System.Windows.Forms.NumericUpDown
+	Friend WithEvents AnniversaryMonthComboBox As System.Windows.Forms.ComboBox
 	Friend WithEvents FooterTextBox2 As System.Windows.Forms.TextBox
 	Friend WithEvents OrientationCombo As System.Windows.Forms.ComboBox
 	Friend WithEvents ShowHeaderCheck As System.Windows.Forms.CheckBox
-	Friend WithEvents SelectAllButton As System.Windows.Forms.Button
-	Friend WithEvents ClearButton2 As System.Windows.Forms.Button
+	Friend WithEvents InternetCancelButton As System.Windows.Forms.Button
+	Friend WithEvents InternetSaveButton As System.Windows.Forms.Button
 	Friend WithEvents FilterTextBox4 As System.Windows.Forms.TextBox
 
 	Friend WithEvents MarginsGroup As System.Windows.Forms.GroupBox
@@ -50,16 +50,16 @@ Partial Public Class ContactForm
 	Friend WithEvents PrinterCombo As System.Windows.Forms.ComboBox
 	Friend WithEvents ToPageTextBox As System.Windows.Forms.TextBox
 	Friend WithEvents CopiesTextBox As System.Windows.Forms.TextBox
-	Friend WithEvents PrintButton2 As System.Windows.Forms.Button
-	Friend WithEvents CancelButton2 As System.Windows.Forms.Button
+	Friend WithEvents UserCancelButton As System.Windows.Forms.Button
+	Friend WithEvents UserSaveButton As System.Windows.Forms.Button
 	Friend WithEvents HelpButton2 As System.Windows.Forms.Button
 	Friend WithEvents SetupButton As System.Windows.Forms.Button
 	Friend WithEvents PrinterLabel As System.Windows.Forms.Label
 	Friend WithEvents NameTextBox2 As System.Windows.Forms.TextBox
 	Friend WithEvents SourceCombo As System.Windows.Forms.ComboBox
 	Friend WithEvents PropertiesButton As System.Windows.Forms.Button
-	Friend WithEvents PageUpButton As System.Windows.Forms.Button
-	Friend WithEvents PageDownButton As System.Windows.Forms.Button
+	Friend WithEvents PreferencesCancelButton As System.Windows.Forms.Button
+	Friend WithEvents PreferencesSaveButton As System.Windows.Forms.Button
 	Friend WithEvents ScaleCombo As System.Windows.Forms.ComboBox
 	Friend WithEvents ScaleLabel As System.Windows.Forms.Label
 	''' <summary>

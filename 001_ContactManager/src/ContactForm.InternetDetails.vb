@@ -364,10 +364,10 @@ Partial Public Class ContactForm
             ' later changes leave the mode and buttons as they are.
             SharedState.InternetEditMode = 2
             ' Activate Apply Button.
-            Me.ClearButton2.Text = "Apply"
-            Me.ClearButton2.Visible = True
+            Me.InternetSaveButton.Text = "Apply"
+            Me.InternetSaveButton.Visible = True
             ' Activate Cancel Button.
-            Me.SelectAllButton.Visible = True
+            Me.InternetCancelButton.Visible = True
             ' New Header.
             Me.StatusLine.Text = "Editing Misc. Internet Data"
         ElseIf SharedState.InternetEditMode = 1 Then
@@ -394,9 +394,9 @@ Partial Public Class ContactForm
         If Sender.Name = Me.MarginTextBox.Name Then
             ' The same rule for the second address and its own button.
             If Len(Me.MarginTextBox.Text) > 0 Then
-                Me.OkButton.Visible = True
+                Me.WebAddress2GoButton.Visible = True
             Else
-                Me.OkButton.Visible = False
+                Me.WebAddress2GoButton.Visible = False
             End If
         End If
 
@@ -420,7 +420,7 @@ Partial Public Class ContactForm
         Me.StatusLine.Text = "Web-Site Loaded"
     End Sub
 
-    Private Sub OpenSecondWebAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
+    Private Sub OpenSecondWebAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebAddress2GoButton.Click
         Helpers.ShellOpen(Me.MarginTextBox.Text)
         Me.StatusLine.Text = "Web-Site Loaded"
     End Sub
@@ -441,7 +441,7 @@ Partial Public Class ContactForm
     ''' Saves only when in edit mode with a change pending; in every case the buttons are hidden and
     ''' both flags reset, so a click with nothing changed just leaves edit mode.
     ''' </summary>
-    Private Sub OnSaveInternetClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClearButton2.Click
+    Private Sub OnSaveInternetClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles InternetSaveButton.Click
         ' Only Operate if there is changed data & in Edit Mode.
         If SharedState.InternetEditMode = 2 And SharedState.IsInternetChanged Then
             ' User is clicking Save After Edit or New data.
@@ -452,10 +452,10 @@ Partial Public Class ContactForm
         End If
 
         ' Turn OFF the Apply Button.
-        Me.ClearButton2.Visible = False
+        Me.InternetSaveButton.Visible = False
 
         ' Turn OFF the Abort Button.
-        Me.SelectAllButton.Visible = False
+        Me.InternetCancelButton.Visible = False
 
         ' Reset The Data Changed Flag.
         SharedState.IsInternetChanged = False
@@ -467,7 +467,7 @@ Partial Public Class ContactForm
         Me.ActiveControl = Me.HeaderGroup
     End Sub
 
-    Private Sub OnCancelInternetClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectAllButton.Click
+    Private Sub OnCancelInternetClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles InternetCancelButton.Click
 
         ' Resrore Back into Original Value.
         Call DisableInternetFields()
@@ -485,8 +485,8 @@ Partial Public Class ContactForm
         SharedState.InternetEditMode = 0
 
         ' Disable Apply Controls.
-        Me.ClearButton2.Visible = False
-        Me.SelectAllButton.Visible = False
+        Me.InternetSaveButton.Visible = False
+        Me.InternetCancelButton.Visible = False
 
         ' Restore Focus to Link Button.
         Me.ActiveControl = Me.HeaderGroup

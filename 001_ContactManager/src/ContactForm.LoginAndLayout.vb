@@ -36,8 +36,8 @@ Partial Public Class ContactForm
                 FooterGroup.Height = FooterGroup.Height - 7
                 DbGrdContactNotes.Height = DbGrdContactNotes.Height - 7
                 SecondaryGroupBox.Height = SecondaryGroupBox.Height - 7
-                TitleNoteTextBox.Height = TitleNoteTextBox.Height - 7
-                NoteGroup.Top = NoteGroup.Top - 7
+                SummaryTextBox.Height = SummaryTextBox.Height - 7
+                SummaryOptionsGroupBox.Top = SummaryOptionsGroupBox.Top - 7
                 ComposeTabs.Height = ComposeTabs.Height - 7
                 CcRecipientsGrid.Height = CcRecipientsGrid.Height - 7
                 BccRecipientsGrid.Height = BccRecipientsGrid.Height - 7

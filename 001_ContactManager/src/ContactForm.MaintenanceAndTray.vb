@@ -190,11 +190,11 @@ Partial Public Class ContactForm
         Me.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub HideToTray(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SendMenuItem.Click
+    Private Sub HideToTray(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FormHideMenuItem.Click
         Me.Hide()
     End Sub
 
-    Private Sub QuitFromTrayMenu(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelMenuItem.Click
+    Private Sub QuitFromTrayMenu(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FormExitMenuItem.Click
         ExitRequested = True
         Me.Close()
     End Sub

@@ -11,7 +11,7 @@ Partial Public Class ContactForm
     Friend WithEvents SearchTextBox4 As System.Windows.Forms.TextBox
     Friend WithEvents SearchButton2 As System.Windows.Forms.Button
     Friend WithEvents SearchGroupBox As System.Windows.Forms.GroupBox
-    Friend WithEvents ClearButton3 As System.Windows.Forms.Button
+    Friend WithEvents LoadNoteContactButton As System.Windows.Forms.Button
     Friend WithEvents SearchLabel2 As System.Windows.Forms.Label
     Friend WithEvents TitleLabel4 As System.Windows.Forms.Label
     Friend WithEvents TitleTextBox2 As System.Windows.Forms.TextBox
@@ -26,8 +26,8 @@ Partial Public Class ContactForm
     Friend WithEvents DetailTextBox As System.Windows.Forms.TextBox
     Friend WithEvents NoteLabel3 As System.Windows.Forms.Label
     Friend WithEvents NoteCaptionLabel As System.Windows.Forms.Label
-    Friend WithEvents PrintButton3 As System.Windows.Forms.Button
-    Friend WithEvents CancelButton3 As System.Windows.Forms.Button
+    Friend WithEvents ImageOptionsButton As System.Windows.Forms.Button
+    Friend WithEvents ImagePrintButton As System.Windows.Forms.Button
     ''' <summary>
     ''' ShowDialog throws unless Document or PrinterSettings has been set first. The same holds for
     ''' PageSetupOptions, which also accepts PageSettings.
@@ -43,7 +43,7 @@ Partial Public Class ContactForm
     Friend WithEvents ContentPanel As System.Windows.Forms.Panel
     Friend WithEvents SortByDateRadio As System.Windows.Forms.RadioButton
     Friend WithEvents SortByTitleRadio As System.Windows.Forms.RadioButton
-    Friend WithEvents ExportButton2 As System.Windows.Forms.Button
+    Friend WithEvents ImportFileBrowseButton As System.Windows.Forms.Button
     Friend WithEvents ExportLabel As System.Windows.Forms.Label
     Friend WithEvents ExportPathTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ExportProgress As System.Windows.Forms.ProgressBar
@@ -57,36 +57,36 @@ Partial Public Class ContactForm
     Friend WithEvents OptionsGroup2 As System.Windows.Forms.GroupBox
     Friend WithEvents FilterGroup As System.Windows.Forms.GroupBox
     Friend WithEvents SortGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents IncludeArchivedCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents IncludeTagsCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents IncludeAttachmentsCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents IncludeEmailAddressCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents IncludeStreetAddressCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents IncludePhoneNumberCheck As System.Windows.Forms.CheckBox
     Friend WithEvents CategoryComboBox As System.Windows.Forms.ComboBox
     Friend WithEvents CategoryLabel2 As System.Windows.Forms.Label
-    Friend WithEvents AddTagButton As System.Windows.Forms.Button
-    Friend WithEvents RemoveTagButton As System.Windows.Forms.Button
-    Friend WithEvents EditMenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents ReportPreviewButton As System.Windows.Forms.Button
+    Friend WithEvents ReportPrintButton As System.Windows.Forms.Button
+    Friend WithEvents ViewContactTreeMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents ViewMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents HelpMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents AboutMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents ExitMenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents SettingsMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents ToolsMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents ReportMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents ExportMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents ImportMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents PrintMenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents PrintPreviewMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ViewAddressMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ViewInternetMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ViewMiscMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ViewImageMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ViewNotesMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents AddContactMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents AddAddressMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents AddPhoneNumberMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents AddEmailAddressMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents AddNoteMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents RecentMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents WindowMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents NewMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents AddMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents ViewContactDetailsMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents OpenMenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents SaveMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents FindMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents ReplaceMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents DeleteMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents PrintMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents PrintContactSummaryMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents PrintContactImageMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents PrintContactsReportMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents NotesTabControl As System.Windows.Forms.TabControl
     Friend WithEvents FirstTabPage As System.Windows.Forms.TabPage
     Friend WithEvents SecondTabPage As System.Windows.Forms.TabPage
-    Friend WithEvents TitleNoteTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents NoteGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents SummaryTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents SummaryOptionsGroupBox As System.Windows.Forms.GroupBox
 End Class 'ContactForm

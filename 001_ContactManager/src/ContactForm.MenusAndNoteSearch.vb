@@ -3,7 +3,7 @@ Partial Public Class ContactForm
 
 #Region "   Menu Options and Header Button Click events"
 
-    Private Sub AddNoteClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPreviewMenuItem.Click
+    Private Sub AddNoteClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddNoteMenuItem.Click
         ' A StopTicks value of 0 is taken to mean no contact is added or selected, so no note page
         ' is opened.
         If SharedState.StopTicks = 0 Then
@@ -16,7 +16,7 @@ Partial Public Class ContactForm
         ' All three tab levels are set, because a page inside a TabControl is only visible when
         ' every enclosing tab is selected.
         ListTabs.SelectedTab = SitesPage
-        NotesTabControl.SelectedTab = DetailsTabPage2
+        NotesTabControl.SelectedTab = NotesTabPage
         Call StartNewNote(sender, e)
         'Show the First Name textbox
         ActiveControl = txtContactNote
@@ -87,20 +87,20 @@ Partial Public Class ContactForm
         End If
     End Sub
 
-    Private Sub SelectContactsTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles NewMenuItem.Click
+    Private Sub SelectContactsTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewContactDetailsMenuItem.Click
         'Basic Detail
 
-        Helpers.CheckMenuItem(0, 1, RecentMenuItem, NewMenuItem)
+        Helpers.CheckMenuItem(0, 1, RecentMenuItem, ViewContactDetailsMenuItem)
         MainTabs.SelectedTab = GeneralPage
         ListTabs.SelectedTab = SitesPage
     End Sub
 
-    Private Sub ShowContactsByGroup(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditMenuItem2.Click
+    Private Sub ShowContactsByGroup(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewContactTreeMenuItem.Click
         'View Contacts by Subgroups
 
-        Helpers.CheckMenuItem(0, 1, RecentMenuItem, EditMenuItem2)
+        Helpers.CheckMenuItem(0, 1, RecentMenuItem, ViewContactTreeMenuItem)
         MainTabs.SelectedTab = GeneralPage
-        ListTabs.SelectedTab = LogPage
+        ListTabs.SelectedTab = ContactTreeTabPage
         StatusLine.Text = "View Contacts by their association to Groups and SubGroups"
         ' Nothing is searched unless both texts are non-empty. The node key is the two texts
         ' joined by one space; for example, "Family" and "Cousins" give "Family Cousins".
@@ -111,47 +111,47 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub ShowContactAddressTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpMenuItem.Click
+    Private Sub ShowContactAddressTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewAddressMenuItem.Click
         'Attach Contact Address(es)
 
-        Helpers.CheckMenuItem(3, 8, RecentMenuItem, HelpMenuItem)
+        Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewAddressMenuItem)
         MainTabs.SelectedTab = GeneralPage
         ListTabs.SelectedTab = SitesPage
-        NotesTabControl.SelectedTab = HistoryPage
+        NotesTabControl.SelectedTab = AddressTabPage
     End Sub
 
-    Private Sub ShowContactInternetTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutMenuItem.Click
+    Private Sub ShowContactInternetTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewInternetMenuItem.Click
         'Internet Info
 
-        Helpers.CheckMenuItem(3, 8, RecentMenuItem, AboutMenuItem)
+        Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewInternetMenuItem)
         MainTabs.SelectedTab = GeneralPage
         ListTabs.SelectedTab = SitesPage
-        NotesTabControl.SelectedTab = ReportPage
+        NotesTabControl.SelectedTab = InternetTabPage
     End Sub
 
-    Private Sub ShowContactMiscTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitMenuItem2.Click
+    Private Sub ShowContactMiscTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewMiscMenuItem.Click
         'Misc Info
-        Helpers.CheckMenuItem(3, 8, RecentMenuItem, ExitMenuItem2)
+        Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewMiscMenuItem)
         MainTabs.SelectedTab = GeneralPage
         ListTabs.SelectedTab = SitesPage
         NotesTabControl.SelectedTab = AdvancedPage
     End Sub
 
-    Private Sub ShowContactImageTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles SettingsMenuItem.Click
+    Private Sub ShowContactImageTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewImageMenuItem.Click
         'Attach Image
 
-        Helpers.CheckMenuItem(3, 8, RecentMenuItem, SettingsMenuItem)
+        Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewImageMenuItem)
         MainTabs.SelectedTab = GeneralPage
         ListTabs.SelectedTab = SitesPage
         NotesTabControl.SelectedTab = TabPgPicture
     End Sub
 
-    Private Sub ShowContactNotesTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolsMenuItem.Click
+    Private Sub ShowContactNotesTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewNotesMenuItem.Click
         'Contact Notes
-        Helpers.CheckMenuItem(3, 8, RecentMenuItem, ToolsMenuItem)
+        Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewNotesMenuItem)
         MainTabs.SelectedTab = GeneralPage
         ListTabs.SelectedTab = SitesPage
-        NotesTabControl.SelectedTab = DetailsTabPage2
+        NotesTabControl.SelectedTab = NotesTabPage
     End Sub
 
     Private Sub ShowContactSummaryTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewMenuItem.Click
@@ -164,15 +164,15 @@ Partial Public Class ContactForm
         ActiveControl = CheckOptionFourth
     End Sub
 
-    Private Sub OnPrintContactSummaryMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FindMenuItem.Click
+    Private Sub OnPrintContactSummaryMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintContactSummaryMenuItem.Click
         OnPrintSummaryClick(sender, e)
     End Sub
 
-    Private Sub OnPrintContactImageMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReplaceMenuItem.Click
+    Private Sub OnPrintContactImageMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintContactImageMenuItem.Click
         PrintContactImageClick(sender, e)
     End Sub
 
-    Private Sub CheckPrintersAndShowPrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteMenuItem.Click
+    Private Sub CheckPrintersAndShowPrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintContactsReportMenuItem.Click
         ' This is checked before switching pages, so the report page is never opened with no
         ' printer installed.
         If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
@@ -194,7 +194,7 @@ Partial Public Class ContactForm
 
         Select Case MainTabs.SelectedTab.Name
             ' Tabs with no Case here leave the status text and focus as they were.
-            Case SitesTab.Name
+            Case SearchTabPage.Name
                 StatusLine.Text = "Search for Contacts, Businesses, Web Pages"
                 ActiveControl = UrlInput
             Case GeneralPage.Name
@@ -241,11 +241,11 @@ Partial Public Class ContactForm
 
         Select Case ListTabs.SelectedTab.Name
             Case SitesPage.Name
-                Helpers.CheckMenuItem(0, 1, RecentMenuItem, NewMenuItem)
+                Helpers.CheckMenuItem(0, 1, RecentMenuItem, ViewContactDetailsMenuItem)
                 StatusLine.Text = "Contact main information"
                 ActiveControl = StatusLine
-            Case LogPage.Name
-                Helpers.CheckMenuItem(0, 1, RecentMenuItem, EditMenuItem2)
+            Case ContactTreeTabPage.Name
+                Helpers.CheckMenuItem(0, 1, RecentMenuItem, ViewContactTreeMenuItem)
                 StatusLine.Text = "View Contacts by their association to Groups and SubGroups"
                 If DescriptionInput.Text.Length > 0 And FolderInput.Text.Length > 0 Then
                     FindAndSelectNode(DescriptionInput.Text & " " & FolderInput.Text)
@@ -258,28 +258,28 @@ Partial Public Class ContactForm
         'The Contact Detail tab was selected - select the correct Sub-Tab
 
         Select Case NotesTabControl.SelectedTab.Name
-            Case HistoryPage.Name
+            Case AddressTabPage.Name
                 'Address
-                Helpers.CheckMenuItem(3, 8, RecentMenuItem, HelpMenuItem)
+                Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewAddressMenuItem)
                 StatusLine.Text = "Contact Address information"
-            Case ReportPage.Name
+            Case InternetTabPage.Name
                 'Internet
-                Helpers.CheckMenuItem(3, 8, RecentMenuItem, AboutMenuItem)
+                Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewInternetMenuItem)
                 Call Helpers.LogAppMessage(4)
                 StatusLine.Text = "Internet related information"
             Case AdvancedPage.Name
                 'Misc
-                Helpers.CheckMenuItem(3, 8, RecentMenuItem, ExitMenuItem2)
+                Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewMiscMenuItem)
                 Call Helpers.LogAppMessage(3)
                 StatusLine.Text = "Miscellaneous and Personal information about the contact"
             Case TabPgPicture.Name
                 'Image
-                Helpers.CheckMenuItem(3, 8, RecentMenuItem, SettingsMenuItem)
+                Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewImageMenuItem)
                 Call Helpers.LogAppMessage(5)
                 StatusLine.Text = "Attach an image file to the contact"
-            Case DetailsTabPage2.Name
+            Case NotesTabPage.Name
                 'Notes
-                Helpers.CheckMenuItem(3, 8, RecentMenuItem, ToolsMenuItem)
+                Helpers.CheckMenuItem(3, 8, RecentMenuItem, ViewNotesMenuItem)
                 StatusLine.Text = "Contact Notes"
                 Call Helpers.LogAppMessage(6)
                 ActiveControl = txtContactNotesSearchFor
@@ -467,7 +467,7 @@ Partial Public Class ContactForm
         ' Column 0 is the hidden ContactNote_ID, so this loads the note for the clicked row.
         ShowNoteDetails(CLng(NotesGrid2.Item(NotesGrid2.CurrentRowIndex, 0)))
 
-        ClearButton3.Visible = True
+        LoadNoteContactButton.Visible = True
         If Len(SearchTextBox4.Text) > 0 Then
             TitleTextBox2.HideSelection = False
             If Me.FindNextMatch(TitleTextBox2, _searchPosition, SearchTextBox4.Text) = True Then

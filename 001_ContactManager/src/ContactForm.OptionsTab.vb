@@ -379,7 +379,7 @@ Partial Public Class ContactForm
         ' button is hidden, it moves to X 8.
         BrowseButton3.Location = bypoint
 
-        ExportButton2.Visible = True
+        ImportFileBrowseButton.Visible = True
         Helpers.LogAppMessage(800)
 
         LabelFifth.Text = "Click the 'Select File' button to locate the Outlook Express export file."
@@ -397,7 +397,7 @@ Partial Public Class ContactForm
         bypoint.Y = 76
         BrowseButton3.Location = bypoint
 
-        ExportButton2.Visible = False
+        ImportFileBrowseButton.Visible = False
         BrowseButton3.Visible = True
     End Sub
 
@@ -415,12 +415,12 @@ Partial Public Class ContactForm
         bypoint.X = 112
         bypoint.Y = 76
         BrowseButton3.Location = bypoint
-        ExportButton2.Visible = False
+        ImportFileBrowseButton.Visible = False
         Helpers.LogAppMessage(801)
         LabelFifth.Text = "Click the 'Select File' button to locate the Eudora Express export file."
     End Sub
 
-    Private Sub BrowseImportFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportButton2.Click
+    Private Sub BrowseImportFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportFileBrowseButton.Click
         ExportPathTextBox.Text = ""
         BrowseButton3.Visible = False
         ' Reset clears FileName, so a cancelled dialog leaves it empty instead of repeating the

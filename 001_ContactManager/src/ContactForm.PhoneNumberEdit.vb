@@ -135,8 +135,8 @@ Partial Public Class ContactForm
                 Catch ex As Exception
                 End Try
             End If
-            RefreshButton.Visible = True
-            PrintButton.Visible = True
+            PhoneNumberSaveButton.Visible = True
+            PhoneNumberCancelButton.Visible = True
             FirstButton.Visible = False
             DeleteButton.Visible = False
             SaveButton2.Visible = False
@@ -149,7 +149,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub SavePhoneNumber(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshButton.Click
+    Private Sub SavePhoneNumber(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PhoneNumberSaveButton.Click
 
         ' 1 is a new number and 2 is a change to an existing one. IsPhoneNumberChanged decides whether
         ' anything is written. A new number without it is simply discarded.
@@ -170,8 +170,8 @@ Partial Public Class ContactForm
         End If
         SharedState.IsPhoneNumberChanged = 0
 
-        RefreshButton.Visible = False
-        PrintButton.Visible = False
+        PhoneNumberSaveButton.Visible = False
+        PhoneNumberCancelButton.Visible = False
         ' The row count drives button visibility. DeleteButton (set default) only appears when
         ' there is more than one number to choose from.
         SharedState.PhoneNumberCount = LoadContactPhoneNumbers(SharedState.StopTicks)
@@ -199,7 +199,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub CancelPhoneNumberEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
+    Private Sub CancelPhoneNumberEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PhoneNumberCancelButton.Click
 
         DisablePhoneNumberInputs()
         ClearPhoneNumberInputs()
@@ -223,9 +223,9 @@ Partial Public Class ContactForm
         SharedState.IsPhoneNumberChanged = 0
         SharedState.PhoneNumberEditMode = 0
         ' Restores the caption of the save button.
-        RefreshButton.Text = "Save"
-        RefreshButton.Visible = False
-        PrintButton.Visible = False
+        PhoneNumberSaveButton.Text = "Save"
+        PhoneNumberSaveButton.Visible = False
+        PhoneNumberCancelButton.Visible = False
         FirstButton.Visible = True
 
         ' Remove and assign need at least one number, and set default needs two.

@@ -29,9 +29,9 @@ Partial Public Class ContactForm
             Try : mskProfileDOBInception.CtlText = "" & SharedState.SortRow.Item("DOBInception") : Catch ex As Exception : End Try
             ' & binds looser than -, so month 3 gives "0" & 2, which is index 2; a null or
             ' out-of-range month is ignored.
-            Try : PaperSizeCombo.SelectedIndex = 0 & SharedState.SortRow.Item("AnniversaryMonth") - 1 : Catch ex As Exception : End Try
+            Try : AnniversaryMonthComboBox.SelectedIndex = 0 & SharedState.SortRow.Item("AnniversaryMonth") - 1 : Catch ex As Exception : End Try
             ' The day must lie within the control's Minimum and Maximum, or the assignment throws.
-            CopiesNumeric.Value = 0 & SharedState.SortRow.Item("AnniversaryDay")
+            AnniversaryDayNumeric.Value = 0 & SharedState.SortRow.Item("AnniversaryDay")
 
             cboProfileGender.Text = "" & SharedState.SortRow.Item("Gender")
             txtProfileHeight.Text = "" & SharedState.SortRow.Item("Height")

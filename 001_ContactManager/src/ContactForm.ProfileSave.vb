@@ -7,7 +7,7 @@ Partial Public Class ContactForm
         ' Put this right here so people don't have to scroll as far
         '   Also, Only insert new records into AnniversaryTypes, EyeColors, etc. if there is an actual entry filled in
         If Not (txtProfilePseudonym.Tag = False And PathTextBox.Tag = False And mskProfileDOBInception.Tag = False And _
-                PaperSizeCombo.Tag = False And CopiesNumeric.Tag = False And SelectionComboBox48.Tag = False And _
+                AnniversaryMonthComboBox.Tag = False And AnniversaryDayNumeric.Tag = False And SelectionComboBox48.Tag = False And _
                 cboProfileGender.Tag = False And _
                 cboProfileEyeColor.Tag = False And cboProfileHairColor.Tag = False And txtProfileHeight.Tag = False And _
                 txtProfileWeight.Tag = False And cboProfileMajorInterest.Tag = False And cboProfileFavoriteFood.Tag = False And _
@@ -343,9 +343,9 @@ Partial Public Class ContactForm
                 End Try
             End If
 
-            If PaperSizeCombo.Tag = True Then
+            If AnniversaryMonthComboBox.Tag = True Then
                 Dim Month As String
-                Month = PaperSizeCombo.Text
+                Month = AnniversaryMonthComboBox.Text
                 ' Only the three-letter abbreviations Jan to Dec map to 1 to 12. Any other text
                 ' leaves AnniversaryMonth unchanged.
                 Select Case Month
@@ -376,10 +376,10 @@ Partial Public Class ContactForm
                 End Select
             End If
 
-            If CopiesNumeric.Tag = True Then
+            If AnniversaryDayNumeric.Tag = True Then
                 ' The control's Value is stored as the anniversary day as it stands. Its range
                 ' comes from the control's Minimum and Maximum.
-                DR_Profile("AnniversaryDay") = CopiesNumeric.Value
+                DR_Profile("AnniversaryDay") = AnniversaryDayNumeric.Value
             End If
             If SelectionComboBox48.Tag = True Then
                 ' PageNumber was set by the AnniversaryType lookup above, even when the value is
@@ -475,8 +475,8 @@ Partial Public Class ContactForm
             txtProfilePseudonym.Tag = False
             PathTextBox.Tag = False
             mskProfileDOBInception.Tag = False
-            PaperSizeCombo.Tag = False
-            CopiesNumeric.Tag = False
+            AnniversaryMonthComboBox.Tag = False
+            AnniversaryDayNumeric.Tag = False
             SelectionComboBox48.Tag = False
             cboProfileGender.Tag = False
             cboProfileEyeColor.Tag = False

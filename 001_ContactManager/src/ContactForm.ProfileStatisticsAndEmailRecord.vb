@@ -28,7 +28,7 @@ Partial Public Class ContactForm
             MsgBox("Update Failed:" & vbNewLine & excpt.Message)
         End Try
     End Sub
-    Private Sub OnProfileFieldChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.TextChanged, PathTextBox.TextChanged, txtProfileHeight.TextChanged, txtProfileWeight.TextChanged, cboProfileEyeColor.TextChanged, cboProfileHairColor.TextChanged, cboProfileEducation.TextChanged, cboProfileMajorInterest.TextChanged, cboProfileFavoriteFood.TextChanged, cboProfileGender.TextChanged, txtProfilePseudonym.TextChanged, mskProfileDOBInception.Change, cboProfileProfession.TextChanged, CopiesNumeric.TextChanged, CopiesNumeric.ValueChanged, PaperSizeCombo.TextChanged, ScaleCombo.TextChanged
+    Private Sub OnProfileFieldChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.TextChanged, PathTextBox.TextChanged, txtProfileHeight.TextChanged, txtProfileWeight.TextChanged, cboProfileEyeColor.TextChanged, cboProfileHairColor.TextChanged, cboProfileEducation.TextChanged, cboProfileMajorInterest.TextChanged, cboProfileFavoriteFood.TextChanged, cboProfileGender.TextChanged, txtProfilePseudonym.TextChanged, mskProfileDOBInception.Change, cboProfileProfession.TextChanged, AnniversaryDayNumeric.TextChanged, AnniversaryDayNumeric.ValueChanged, AnniversaryMonthComboBox.TextChanged, ScaleCombo.TextChanged
         ' Programmatic fills happen while controls are disabled; only user typing in an enabled
         ' control starts editing.
         If Not sender.Enabled Then Exit Sub
@@ -53,11 +53,11 @@ Partial Public Class ContactForm
         ' Tag True marks this control as changed since the last save.
         sender.Tag = True
     End Sub
-    Private Sub HighlightControlOnEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.Enter, PathTextBox.Enter, txtProfileHeight.Enter, txtProfileWeight.Enter, cboProfileEyeColor.Enter, cboProfileHairColor.Enter, cboProfileEducation.Enter, cboProfileMajorInterest.Enter, cboProfileFavoriteFood.Enter, cboProfileGender.Enter, txtProfilePseudonym.Enter, mskProfileDOBInception.Enter, cboProfileProfession.Enter, CopiesNumeric.Enter, PaperSizeCombo.Enter, ScaleCombo.Enter
+    Private Sub HighlightControlOnEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.Enter, PathTextBox.Enter, txtProfileHeight.Enter, txtProfileWeight.Enter, cboProfileEyeColor.Enter, cboProfileHairColor.Enter, cboProfileEducation.Enter, cboProfileMajorInterest.Enter, cboProfileFavoriteFood.Enter, cboProfileGender.Enter, txtProfilePseudonym.Enter, mskProfileDOBInception.Enter, cboProfileProfession.Enter, AnniversaryDayNumeric.Enter, AnniversaryMonthComboBox.Enter, ScaleCombo.Enter
         sender.ForeColor = Color.DarkBlue
         sender.BackColor = Color.White
     End Sub
-    Private Sub RestoreControlColorsOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.Leave, PathTextBox.Leave, txtProfileHeight.Leave, txtProfileWeight.Leave, cboProfileEyeColor.Leave, cboProfileHairColor.Leave, cboProfileEducation.Leave, cboProfileMajorInterest.Leave, cboProfileFavoriteFood.Leave, cboProfileGender.Leave, txtProfilePseudonym.Leave, mskProfileDOBInception.Leave, cboProfileProfession.Leave, CopiesNumeric.Leave, PaperSizeCombo.Leave, ScaleCombo.Leave
+    Private Sub RestoreControlColorsOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionComboBox48.Leave, PathTextBox.Leave, txtProfileHeight.Leave, txtProfileWeight.Leave, cboProfileEyeColor.Leave, cboProfileHairColor.Leave, cboProfileEducation.Leave, cboProfileMajorInterest.Leave, cboProfileFavoriteFood.Leave, cboProfileGender.Leave, txtProfilePseudonym.Leave, mskProfileDOBInception.Leave, cboProfileProfession.Leave, AnniversaryDayNumeric.Leave, AnniversaryMonthComboBox.Leave, ScaleCombo.Leave
         sender.ForeColor = AppSettings.DefaultTextColor
         sender.BackColor = AppSettings.DefaultBackgroundColor
     End Sub
@@ -124,8 +124,8 @@ Partial Public Class ContactForm
         txtProfilePseudonym.Enabled = False
         PathTextBox.Enabled = False
         mskProfileDOBInception.Enabled = False
-        PaperSizeCombo.Enabled = False
-        CopiesNumeric.Enabled = False
+        AnniversaryMonthComboBox.Enabled = False
+        AnniversaryDayNumeric.Enabled = False
         SelectionComboBox48.Enabled = False
         cboProfileGender.Enabled = False
         cboProfileEyeColor.Enabled = False
@@ -144,8 +144,8 @@ Partial Public Class ContactForm
         txtProfilePseudonym.Enabled = True
         PathTextBox.Enabled = True
         mskProfileDOBInception.Enabled = True
-        PaperSizeCombo.Enabled = True
-        CopiesNumeric.Enabled = True
+        AnniversaryMonthComboBox.Enabled = True
+        AnniversaryDayNumeric.Enabled = True
         SelectionComboBox48.Enabled = True
         cboProfileGender.Enabled = True
         cboProfileEyeColor.Enabled = True
@@ -165,8 +165,8 @@ Partial Public Class ContactForm
         PathTextBox.Text = ""
         ' The empty mask pattern stands for a blank date.
         mskProfileDOBInception.CtlText = "__/__/____"
-        PaperSizeCombo.Text = ""
-        CopiesNumeric.Value = 0
+        AnniversaryMonthComboBox.Text = ""
+        AnniversaryDayNumeric.Value = 0
         SelectionComboBox48.Text = ""
         cboProfileGender.Text = ""
         cboProfileEyeColor.Text = ""
@@ -179,7 +179,7 @@ Partial Public Class ContactForm
         cboProfileProfession.Text = ""
         ScaleCombo.Text = ""
         ' Selection is cleared after the text so no list item stays selected.
-        PaperSizeCombo.SelectedIndex = -1
+        AnniversaryMonthComboBox.SelectedIndex = -1
         SelectionComboBox48.SelectedIndex = -1
         cboProfileGender.SelectedIndex = -1
         cboProfileEyeColor.SelectedIndex = -1

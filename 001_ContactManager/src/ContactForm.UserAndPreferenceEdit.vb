@@ -4,17 +4,17 @@ Imports System.Data.OleDb
 Partial Public Class ContactForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnEmailAddressCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles IncludeArchivedCheck.CheckedChanged
+    Private Sub OnEmailAddressCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles IncludeEmailAddressCheck.CheckedChanged
 
-        If IncludeArchivedCheck.Checked = True Then
+        If IncludeEmailAddressCheck.Checked = True Then
             ShowEmailAddress = True
             ' add the email address item to the comboboxes
             CategoryComboBox.Items.Insert(2, "Email Address")
             ' First Name and Last Name conditions
-            If IncludeAttachmentsCheck.Checked = True Then
-                If IncludeTagsCheck.Checked = True Then
+            If IncludePhoneNumberCheck.Checked = True Then
+                If IncludeStreetAddressCheck.Checked = True Then
                     ShowFirstName = False    'used by the FirstName checkbox to set the sort names back to Spouse, Last Name because FirstName checkbox is being turned off
-                    IncludeTagsCheck.Checked = False
+                    IncludeStreetAddressCheck.Checked = False
                 End If
             End If
         Else
@@ -48,14 +48,14 @@ Partial Public Class ContactForm
         If SharedState.IsUserLoaded And Not SharedState.IsUserChanged And SharedState.UserEditMode = 0 Then
             SharedState.IsUserChanged = True
             SharedState.UserEditMode = 2
-            CancelButton2.Visible = True
-            PrintButton2.Visible = True
+            UserSaveButton.Visible = True
+            UserCancelButton.Visible = True
             StatusLine.Text = "Editing User"
         End If
     End Sub
 
 
-    Private Sub SaveUser(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton2.Click
+    Private Sub SaveUser(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UserSaveButton.Click
         If SharedState.UserEditMode = 2 Then
             If TrySaveUserRecord() = True Then
                 LoadUserFields()
@@ -69,8 +69,8 @@ Partial Public Class ContactForm
                 Else
                     MsgBox("You will be prompted to enter the username and password the next time you start " & AppSettings.SettingText01)
                 End If
-                CancelButton2.Visible = False
-                PrintButton2.Visible = False
+                UserSaveButton.Visible = False
+                UserCancelButton.Visible = False
                 SharedState.IsUserChanged = False
                 SharedState.IsUserLoaded = True
                 SharedState.UserEditMode = 0
@@ -80,7 +80,7 @@ Partial Public Class ContactForm
             Me.ActiveControl = StatusLine
         End If
     End Sub
-    Private Sub CancelUserEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton2.Click
+    Private Sub CancelUserEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UserCancelButton.Click
 
         If SharedState.UserEditMode = 2 Then
             LoadUserFields()
@@ -88,8 +88,8 @@ Partial Public Class ContactForm
             Me.ActiveControl = StatusLine
             StatusLine.Text = "Changes to User were cancelled"
         End If
-        CancelButton2.Visible = False
-        PrintButton2.Visible = False
+        UserSaveButton.Visible = False
+        UserCancelButton.Visible = False
     End Sub
     Private Function TrySaveUserRecord() As Boolean
 
@@ -169,8 +169,8 @@ Partial Public Class ContactForm
         If SharedState.ArePreferencesLoaded And Not SharedState.ArePreferencesChanged And SharedState.PreferencesEditMode = 0 Then
             SharedState.ArePreferencesChanged = True
             SharedState.PreferencesEditMode = 2
-            PageDownButton.Visible = True      'display save button
-            PageUpButton.Visible = True      'display cancel button
+            PreferencesSaveButton.Visible = True      'display save button
+            PreferencesCancelButton.Visible = True      'display cancel button
             StatusLine.Text = "Editing Preferences"
             SavedForeColor = AppSettings.DefaultTextColor            '"original fore colour"
             SavedBackColor = AppSettings.DefaultBackgroundColor            '"original back colour"
@@ -184,15 +184,15 @@ Partial Public Class ContactForm
         End If
 
     End Sub
-    Private Sub SavePreferences(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageDownButton.Click
+    Private Sub SavePreferences(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreferencesSaveButton.Click
         If SharedState.PreferencesEditMode = 2 Then
             SaveContactPreferences()
             LoadPreferences()
             SaveColorPreferences()
             LoadColorPreferences()
             RefreshPreferenceControls()
-            PageDownButton.Visible = False
-            PageUpButton.Visible = False
+            PreferencesSaveButton.Visible = False
+            PreferencesCancelButton.Visible = False
             SharedState.ArePreferencesChanged = False
             SharedState.ArePreferencesLoaded = True
             SharedState.PreferencesEditMode = 0
@@ -200,7 +200,7 @@ Partial Public Class ContactForm
             ' check if we came here from the first-start prompt; if so, go back to the
             ' Search tab once the settings are saved
             If SharedState.IsFirstRunSetup = True Then
-                MainTabs.SelectedTab = SitesTab
+                MainTabs.SelectedTab = SearchTabPage
                 SharedState.IsFirstRunSetup = False
                 MsgBox("Your Preferences were saved.")
             Else
@@ -210,7 +210,7 @@ Partial Public Class ContactForm
         End If
     End Sub
 
-    Private Sub CancelPreferencesEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageUpButton.Click
+    Private Sub CancelPreferencesEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreferencesCancelButton.Click
 
 
         If SharedState.PreferencesEditMode = 2 Then
@@ -231,8 +231,8 @@ Partial Public Class ContactForm
             TxtOptionsColorPreview.ForeColor = AppSettings.DefaultTextColor
             TxtOptionsColorPreview.BackColor = AppSettings.DefaultBackgroundColor
         End If
-        PageDownButton.Visible = False
-        PageUpButton.Visible = False
+        PreferencesSaveButton.Visible = False
+        PreferencesCancelButton.Visible = False
     End Sub
     Private Sub SaveContactPreferences()
         ' ****

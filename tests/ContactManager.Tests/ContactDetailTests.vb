@@ -39,8 +39,8 @@ Public Class ContactDetailTests
             form.MainTabs.SelectedTab = form.GeneralPage
             form.AddButton2.PerformClick()
             form.DescriptionInput.Text = "Ann"
-            form.HelpButton.PerformClick()
-            form.NotesTabControl.SelectedTab = form.HistoryPage
+            form.ContactSaveButton.PerformClick()
+            form.NotesTabControl.SelectedTab = form.AddressTabPage
 
             form.LaunchButton.PerformClick()
             form.PromptTextBox.Text = "12"
@@ -50,7 +50,7 @@ Public Class ContactDetailTests
             form.MainComboBox.Text = "Ontario"
             form.TimeoutBox.Text = "Canada"
             form.ComboFirst.Text = "Home"
-            form.ClearFilterButton.PerformClick()
+            form.AddressSaveButton.PerformClick()
             Assert.Equal("New Address was Added", form.StatusLine.Text)
 
             form.LaunchButton.PerformClick()
@@ -58,7 +58,7 @@ Public Class ContactDetailTests
             form.QuaternaryComboBox.Text = "King St"
             form.SecondaryComboBox.Text = "Toronto"
             form.ComboFirst.Text = "Work"
-            form.ClearFilterButton.PerformClick()
+            form.AddressSaveButton.PerformClick()
             Assert.Equal("12 Main St, Toronto|7 King St, Toronto", Column(form.PhoneNumberGrid, "StreetAddress"))
             Assert.True(form.ExportButton3.Visible)
             ' The first address became the contact's default; new place names went into their lookups.
@@ -75,7 +75,7 @@ Public Class ContactDetailTests
             ClickRow(form.PhoneNumberGrid, 0)
             form.MainComboBox.Text = "Quebec"
             form.FooterTextBox2.Text = "Head office"
-            form.ClearFilterButton.PerformClick()
+            form.AddressSaveButton.PerformClick()
             Assert.Equal("Canada", install.Scalar(Data, "SELECT Country FROM ProvinceState JOIN Country USING (Country_ID) WHERE ProvinceState = 'Quebec'"))
 
             ' Picked from the grid, edited and cancelled, edited and saved, made the default.
@@ -84,15 +84,15 @@ Public Class ContactDetailTests
             Assert.Equal("King St", form.QuaternaryComboBox.Text)
             form.PromptTextBox.Text = "9"
             Assert.Equal("Editing Address", form.StatusLine.Text)
-            Assert.Equal("Apply", form.ClearFilterButton.Text)
-            form.ExportButton.PerformClick()
+            Assert.Equal("Apply", form.AddressSaveButton.Text)
+            form.AddressCancelButton.PerformClick()
             Assert.Equal("Editing of Address was Cancelled", form.StatusLine.Text)
             ' The cancelled address is shown again, not the one picked before it.
             Assert.Equal("7 King St", form.PromptTextBox.Text & " " & form.QuaternaryComboBox.Text)
             ClickRow(form.PhoneNumberGrid, 1)
             Assert.Equal("7", form.PromptTextBox.Text)
             form.CaptionTextBox.Text = "3"
-            form.ClearFilterButton.PerformClick()
+            form.AddressSaveButton.PerformClick()
             Assert.Equal("Changes to Address were Saved", form.StatusLine.Text)
             Assert.Equal("#3-7 King St, Toronto", Column(form.PhoneNumberGrid, "StreetAddress").Split("|"c)(1))
             ' Only what was edited is written: the location name saved before is not written again.
@@ -124,7 +124,7 @@ Public Class ContactDetailTests
         Using install As New Install()
             install.Sql("Users.mdb", "UPDATE Preferences SET AreaCode = '416', PhoneNumberDesc = 'Home', CallBetStartHr = 9, CallBetStartMin = 0, CallBetStartAm = 1;")
             install.Sql(Data, "INSERT INTO Addresses (Contact_ID, StreetNumber, AddressDesc) VALUES (1, '12', 'Home'), (1, '7', 'Work');")
-            Dim form As ContactForm = OpenAnn(install, Function(f) f.HistoryPage, 1)
+            Dim form As ContactForm = OpenAnn(install, Function(f) f.AddressTabPage, 1)
 
             ' A new number starts from the preferences: area code, description, call-between time.
             form.FirstButton.PerformClick()
@@ -136,13 +136,13 @@ Public Class ContactDetailTests
             form.TextSecond.Text &= "555-0101"
             form.PathInput.Text = "12"
             form.EndDateMaskBox.CtlText = "17:30"
-            form.RefreshButton.PerformClick()
+            form.PhoneNumberSaveButton.PerformClick()
             Assert.Equal("New Phone Number Saved", form.StatusLine.Text)
 
             form.FirstButton.PerformClick()
             form.TextSecond.Text = "(905) 555-0102"
             form.ComboFourth.Text = "Work"
-            form.RefreshButton.PerformClick()
+            form.PhoneNumberSaveButton.PerformClick()
             Assert.Equal("(416) 555-0101|(905) 555-0102", Column(form.ContactPhoneNumbersGrid, "PhoneNumber"))
             Assert.Equal("9:00 am|9:00 am", Column(form.ContactPhoneNumbersGrid, "CallBetStart"))
             ' An hour over 12 is a PM time.
@@ -155,13 +155,13 @@ Public Class ContactDetailTests
             Assert.Equal("(905) 555-0102", form.TextSecond.Text)
             form.PathInput.Text = "7"
             Assert.Equal("Editing Phone Number", form.StatusLine.Text)
-            Assert.Equal("Apply", form.RefreshButton.Text)
-            form.PrintButton.PerformClick()
+            Assert.Equal("Apply", form.PhoneNumberSaveButton.Text)
+            form.PhoneNumberCancelButton.PerformClick()
             Assert.Equal("Aborted changes to Phone Number", form.StatusLine.Text)
             Assert.Equal("", install.Scalar(Data, "SELECT PhoneExt FROM PhoneNumbers WHERE PhoneNumber_ID = 2"))
             ClickRow(form.ContactPhoneNumbersGrid, 0)
             form.TextSecond.Text = "(416) 555-0109"
-            form.RefreshButton.PerformClick()
+            form.PhoneNumberSaveButton.PerformClick()
             Assert.Equal("Changes to Phone Number Saved", form.StatusLine.Text)
             Assert.Equal("(416) 555-0109|(905) 555-0102", Column(form.ContactPhoneNumbersGrid, "PhoneNumber"))
             ' The search list shows the contact's number as edited.
@@ -169,7 +169,7 @@ Public Class ContactDetailTests
             ' A change of the AM/PM box alone is saved.
             ClickRow(form.ContactPhoneNumbersGrid, 0)
             form.EncodingBox.Text = "PM"
-            form.RefreshButton.PerformClick()
+            form.PhoneNumberSaveButton.PerformClick()
             Assert.Equal("9:00 pm|9:00 am", Column(form.ContactPhoneNumbersGrid, "CallBetStart"))
 
             ' Made the default, then related to the second address picked in the address grid.
@@ -211,7 +211,7 @@ Public Class ContactDetailTests
             form.MainTabs.SelectedTab = form.GeneralPage
             form.ListTabs.SelectedTab = form.SitesPage
             Assert.True(form.LoadContact(1))
-            form.NotesTabControl.SelectedTab = form.HistoryPage
+            form.NotesTabControl.SelectedTab = form.AddressTabPage
             ClickRow(form.ContactPhoneNumbersGrid, 1)
             Dialogs.Answer(DialogResult.Yes)
             form.DeleteButton.PerformClick()
@@ -221,7 +221,7 @@ Public Class ContactDetailTests
             Assert.True(form.LoadContact(2))
             form.FirstButton.PerformClick()
             form.TextSecond.Text = "555-0103"
-            form.RefreshButton.PerformClick()
+            form.PhoneNumberSaveButton.PerformClick()
             Assert.Equal("2|3", install.Scalar(Data, "SELECT group_concat(PhoneNumber_ID, '|') FROM Contacts"))
         End Using
     End Sub
@@ -229,7 +229,7 @@ Public Class ContactDetailTests
     <Fact>
     Public Sub EmailAddressesAreAddedEditedMadeDefaultAndRemoved()
         Using install As New Install()
-            Dim form As ContactForm = OpenAnn(install, Function(f) f.ReportPage)
+            Dim form As ContactForm = OpenAnn(install, Function(f) f.InternetTabPage)
 
             form.Button4.PerformClick()
             Assert.Equal("Add new Email Address", form.StatusLine.Text)
@@ -290,7 +290,7 @@ Public Class ContactDetailTests
         ' A contact stored without a default (OpenAnn opens contact 1, Bob) is given one.
         Using install As New Install()
             install.Sql(Data, "INSERT INTO Contacts (FirstName) VALUES ('Bob'); INSERT INTO EmailAddress (Contact_ID, EmailAddress) VALUES (1, 'bob@lee.test'), (1, 'bob@work.test');")
-            Dim form As ContactForm = OpenAnn(install, Function(f) f.ReportPage)
+            Dim form As ContactForm = OpenAnn(install, Function(f) f.InternetTabPage)
             ClickRow(form.DbGrdEmailAddresses, 1)
             Dialogs.Answer(DialogResult.Yes)
             form.CommandButton58.PerformClick()
@@ -301,11 +301,11 @@ Public Class ContactDetailTests
     <Fact>
     Public Sub InternetAndImDataAreAppliedCancelledAndTheWebAddressesOpen()
         Using install As New Install()
-            Dim form As ContactForm = OpenAnn(install, Function(f) f.ReportPage)
+            Dim form As ContactForm = OpenAnn(install, Function(f) f.InternetTabPage)
 
             form.StartDateMask.CtlText = "123456789"
             Assert.Equal("Editing Misc. Internet Data", form.StatusLine.Text)
-            Assert.Equal("Apply", form.ClearButton2.Text)
+            Assert.Equal("Apply", form.InternetSaveButton.Text)
             form.HeaderTextBox.Text = "annie"
             form.FilterTextBox4.Text = "ann.lee"
             form.txtInternetWebAddress1.Text = "http://example.org/ann"
@@ -313,7 +313,7 @@ Public Class ContactDetailTests
             form.TextFirst.Text = "127.0.0.1"
             form.EndDateMask.CtlText = "8080"
             form.ComboSecond.Text = "Home"
-            form.ClearButton2.PerformClick()
+            form.InternetSaveButton.PerformClick()
             Assert.Equal("Changes to Misc. Internet Saved", form.StatusLine.Text)
             Assert.Equal("123456789 annie ann.lee http://example.org/ann http://example.org/work 127.0.0.1:8080 Home", install.Scalar(Data,
                 "SELECT ICQNumber || ' ' || ICQNickName || ' ' || MSNMessengerNickName || ' ' || w1.WebAddress || ' ' || w2.WebAddress || ' ' || IPAddress || ':' || IPPort || ' ' || IPAddressDesc FROM Contacts c " &
@@ -322,15 +322,15 @@ Public Class ContactDetailTests
             ' Cancel goes back to what was applied.
             form.HeaderTextBox.Text = "nan"
             form.EndDateMask.CtlText = "21"
-            form.SelectAllButton.PerformClick()
+            form.InternetCancelButton.PerformClick()
             Assert.Equal("Aborted changes to Misc. Internet", form.StatusLine.Text)
             Assert.Equal("annie", form.HeaderTextBox.Text)
             Assert.Equal("8080", form.EndDateMask.ClipText)
-            Assert.False(form.ClearButton2.Visible)
+            Assert.False(form.InternetSaveButton.Visible)
 
             ' The web-address buttons open the addresses; the IP buttons are not done yet.
             form.btnInternetWebAddressSurfTo1.PerformClick()
-            form.OkButton.PerformClick()
+            form.WebAddress2GoButton.PerformClick()
             Assert.Equal("Web-Site Loaded", form.StatusLine.Text)
             Assert.Equal({"http://example.org/ann", "http://example.org/work"}, Opened(install, 2))
             For Each ipButton As Button In {form.btnInternetIPAddressPing, form.IPAddressCopy, form.IPAddressMap}
@@ -342,16 +342,16 @@ Public Class ContactDetailTests
             form.LoadContact(1)
             Assert.Equal("123456789", form.StartDateMask.CtlText)
             Assert.Equal("http://example.org/work", form.MarginTextBox.Text)
-            Assert.True(form.PreviewButton.Visible)
-            Assert.True(form.BrowseButton2.Visible)
+            Assert.True(form.IcqButton.Visible)
+            Assert.True(form.MsnButton.Visible)
 
             ' A contact added now goes back to its own data, which is none.
             form.AddButton2.PerformClick()
             form.DescriptionInput.Text = "Bob"
-            form.HelpButton.PerformClick()
-            form.NotesTabControl.SelectedTab = form.ReportPage
+            form.ContactSaveButton.PerformClick()
+            form.NotesTabControl.SelectedTab = form.InternetTabPage
             form.txtInternetWebAddress1.Text = "http://example.org/bob"
-            form.SelectAllButton.PerformClick()
+            form.InternetCancelButton.PerformClick()
             Assert.Equal("", form.txtInternetWebAddress1.Text)
         End Using
     End Sub
@@ -360,7 +360,7 @@ Public Class ContactDetailTests
     Public Sub AProfileIsSavedEditedWithNewLookupEntriesAndCancelled()
         Using install As New Install()
             install.Sql(Data, "INSERT INTO Addresses (Contact_ID, StreetNumber) VALUES (1, '12'), (1, '7');")
-            Dim form As ContactForm = OpenAnn(install, Function(f) f.HistoryPage, 1)
+            Dim form As ContactForm = OpenAnn(install, Function(f) f.AddressTabPage, 1)
             ClickRow(form.PhoneNumberGrid, 1)
             form.NotesTabControl.SelectedTab = form.AdvancedPage
 
@@ -373,8 +373,8 @@ Public Class ContactDetailTests
             Assert.Equal("1-2", form.PathTextBox.Text)
             Assert.Equal("2", install.Scalar("Users.mdb", "SELECT LastContactID FROM SystemParameters"))
             form.mskProfileDOBInception.CtlText = "02/01/1990"
-            form.PaperSizeCombo.SelectedItem = "Mar"
-            form.CopiesNumeric.Value = 14
+            form.AnniversaryMonthComboBox.SelectedItem = "Mar"
+            form.AnniversaryDayNumeric.Value = 14
             form.SelectionComboBox48.Text = "Wedding"
             form.cboProfileGender.Text = "Female"
             form.cboProfileEyeColor.Text = "Hazel"
@@ -414,8 +414,8 @@ Public Class ContactDetailTests
             ' Opened again, the contact shows the profile saved.
             form.LoadContact(1)
             Assert.Equal("02/01/1990", form.mskProfileDOBInception.CtlText)
-            Assert.Equal("Mar", form.PaperSizeCombo.Text)
-            Assert.Equal(14D, form.CopiesNumeric.Value)
+            Assert.Equal("Mar", form.AnniversaryMonthComboBox.Text)
+            Assert.Equal(14D, form.AnniversaryDayNumeric.Value)
             Assert.Equal("Green", form.cboProfileEyeColor.Text)
         End Using
     End Sub
@@ -423,7 +423,7 @@ Public Class ContactDetailTests
     <Fact>
     Public Sub TheCallTimerCountsMinutesIntoHoursInTheCaptionUntilItIsReset()
         Using install As New Install()
-            Dim form As ContactForm = OpenAnn(install, Function(f) f.HistoryPage)
+            Dim form As ContactForm = OpenAnn(install, Function(f) f.AddressTabPage)
             Dim tick As Reflection.MethodInfo = GetType(ContactForm).GetMethod("OnTimerTick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Assert.Equal("321-Contact.Net", form.Text)
 
@@ -455,17 +455,17 @@ Public Class ContactDetailTests
     Public Sub EmptyEntriesAreNotSavedAndAnInvalidBirthDateIsRefused()
         Using install As New Install()
             install.Sql("Users.mdb", "UPDATE Preferences SET AreaCode = '416';")
-            Dim form As ContactForm = OpenAnn(install, Function(f) f.HistoryPage)
+            Dim form As ContactForm = OpenAnn(install, Function(f) f.AddressTabPage)
 
             ' Add, then Save with nothing typed: the prefilled entries alone are not saved.
             form.LaunchButton.PerformClick()
-            form.ClearFilterButton.PerformClick()
+            form.AddressSaveButton.PerformClick()
             Assert.True(form.LaunchButton.Visible)
             form.FirstButton.PerformClick()
             Assert.Equal("(416) ", form.TextSecond.Text)
-            form.RefreshButton.PerformClick()
+            form.PhoneNumberSaveButton.PerformClick()
             Assert.Equal("", form.TextSecond.Text)
-            form.NotesTabControl.SelectedTab = form.ReportPage
+            form.NotesTabControl.SelectedTab = form.InternetTabPage
             form.Button4.PerformClick()
             form.CommandButton57.PerformClick()
             Assert.True(form.Button4.Visible)

@@ -16,7 +16,7 @@ Public Class EvaluationTests
             Dialogs.StartWatching()
             Dim form As ContactForm = install.Start()
             Dialogs.Shown.Clear()
-            form.ReportMenuItem.PerformClick()
+            form.AddContactMenuItem.PerformClick()
             Assert.Equal({"Add Contact functionality disabled until you register 321-Contact.Net."}, Dialogs.Shown)
             Assert.Equal("31", install.Scalar("321-ContactMDX.mdb", "SELECT COUNT(*) FROM EvalDates"))
         End Using

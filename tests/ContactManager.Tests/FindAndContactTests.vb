@@ -57,7 +57,7 @@ Public Class FindAndContactTests
     End Function
 
     Private Shared Sub ShowContactSearch(ByVal form As ContactForm)
-        form.MainTabs.SelectedTab = form.SitesTab
+        form.MainTabs.SelectedTab = form.SearchTabPage
         form.SubTabs.SelectedTab = form.SettingsTab
         Application.DoEvents()
     End Sub
@@ -125,7 +125,7 @@ Public Class FindAndContactTests
             Assert.Equal("1 Contact found", form.StatusLine.Text)
 
             ' Enter opens the contact on its details page, even when the tree page was showing.
-            form.ListTabs.SelectedTab = form.LogPage
+            form.ListTabs.SelectedTab = form.ContactTreeTabPage
             PressKey(form, "OnContactSearchTextKeyPress", form.UrlInput, Keys.Return)
             Assert.Equal("Day", form.FolderInput.Text)
             Assert.Same(form.SitesPage, form.ListTabs.SelectedTab)
@@ -148,19 +148,19 @@ Public Class FindAndContactTests
     Public Sub SearchingBusinessesFiltersByNameAndEnterOrAClickOpensTheBusiness()
         Using install As New Install()
             Dim form As ContactForm = StartWithContacts(install)
-            form.MainTabs.SelectedTab = form.SitesTab
+            form.MainTabs.SelectedTab = form.SearchTabPage
             form.SubTabs.SelectedTab = form.AboutTab
             Application.DoEvents()
             Assert.Equal(2, form.SearchBusinessesGrid.DataSource.Rows.Count)
             form.NameInput.Text = "Ze"
             Assert.Equal("1 Contact found", form.StatusLine.Text)
-            form.ListTabs.SelectedTab = form.LogPage
+            form.ListTabs.SelectedTab = form.ContactTreeTabPage
             PressKey(form, "OnSearchBusinessesGridKeyPress", form.SearchBusinessesGrid, Keys.Return)
             Assert.Equal("Zenith Labs", form.FilterTextBox.Text)
             Assert.Equal("Cy", form.DescriptionInput.Text)
             Assert.Same(form.SitesPage, form.ListTabs.SelectedTab)
 
-            form.MainTabs.SelectedTab = form.SitesTab
+            form.MainTabs.SelectedTab = form.SearchTabPage
             ' Enter on a search that matches nothing opens no business.
             form.NameInput.Text = "zz"
             PressKey(form, "OnBusinessSearchTextKeyPress", form.NameInput, Keys.Return)
@@ -181,7 +181,7 @@ Public Class FindAndContactTests
     Public Sub SearchingNotesShowsTheNoteHighlightsEachMatchInTurnAndOpensItsContact()
         Using install As New Install()
             Dim form As ContactForm = StartWithContacts(install)
-            form.MainTabs.SelectedTab = form.SitesTab
+            form.MainTabs.SelectedTab = form.SearchTabPage
             form.SubTabs.SelectedTab = form.SettingsTab2
             Application.DoEvents()
             form.SearchTextBox4.Focus()
@@ -203,9 +203,9 @@ Public Class FindAndContactTests
             Assert.Equal({note.IndexOf("Ann likes"), note.IndexOf("Ann in"), 4}, starts)
             Assert.Equal(3, form.TitleTextBox2.SelectionLength)
 
-            form.ClearButton3.PerformClick()
+            form.LoadNoteContactButton.PerformClick()
             Assert.Equal("Lee", form.FolderInput.Text)
-            Assert.Same(form.DetailsTabPage2, form.NotesTabControl.SelectedTab)
+            Assert.Same(form.NotesTabPage, form.NotesTabControl.SelectedTab)
             Assert.Equal(note, form.txtContactNote.Text)
             Assert.Equal("ann", form.txtContactNotesSearchFor.Text)
             Assert.Equal({"&0 Ann Lee"}, MenuTexts(form.FileMenuOpenItem))
@@ -214,7 +214,7 @@ Public Class FindAndContactTests
             form.CommandButton64.PerformClick()
             form.txtContactNote.Text = "Ann paints boats."
             form.CommandButton66.PerformClick()
-            form.MainTabs.SelectedTab = form.SitesTab
+            form.MainTabs.SelectedTab = form.SearchTabPage
             TypeText(form.SearchTextBox4, "boats")
             Assert.Equal("1 Note found", form.StatusLine.Text)
         End Using
@@ -224,7 +224,7 @@ Public Class FindAndContactTests
     Public Sub NotesAreFoundByTheirContactsNameWhichIsTheBusinessNameWhenThereIsOne()
         Using install As New Install()
             Dim form As ContactForm = StartWithContacts(install)
-            form.MainTabs.SelectedTab = form.SitesTab
+            form.MainTabs.SelectedTab = form.SearchTabPage
             form.SubTabs.SelectedTab = form.SettingsTab2
             Application.DoEvents()
             TypeText(form.SearchTextBox4, "tools")
@@ -285,7 +285,7 @@ Public Class FindAndContactTests
             form.FileMenuOpenItem.MenuItems(0).PerformClick()
             Assert.Equal("", form.DescriptionInput.Text)
             Assert.False(form.DescriptionInput.Enabled)
-            Assert.False(form.NewMenuItem.Enabled)
+            Assert.False(form.ViewContactDetailsMenuItem.Enabled)
         End Using
     End Sub
 
@@ -294,7 +294,7 @@ Public Class FindAndContactTests
         Using install As New Install()
             Dim form As ContactForm = StartWithContacts(install)
             form.MainTabs.SelectedTab = form.GeneralPage
-            form.ListTabs.SelectedTab = form.LogPage
+            form.ListTabs.SelectedTab = form.ContactTreeTabPage
             Application.DoEvents()
             Dim tree As TreeView = form.SettingsTree
             form.btnTreeViewContactGroupsExpandAll.PerformClick()
@@ -314,7 +314,7 @@ Public Class FindAndContactTests
             Assert.Same(form.SitesPage, form.ListTabs.SelectedTab)
 
             ' A click on a group opens nothing; a click on a contact opens it.
-            form.ListTabs.SelectedTab = form.LogPage
+            form.ListTabs.SelectedTab = form.ContactTreeTabPage
             Application.DoEvents()
             Dim group As Rectangle = tree.Nodes(0).Bounds
             Invoke(form, "OnContactTreeMouseClick", tree, New MouseEventArgs(MouseButtons.Left, 1, group.X + 2, group.Y + 2, 0))
@@ -334,19 +334,19 @@ Public Class FindAndContactTests
             install.Sql("Users.mdb", "UPDATE Preferences SET ContactGroup_ID = 2, ContactSubGroup_ID = 2, AreaCode = '416';")
             Dim form As ContactForm = StartWithContacts(install)
             Dialogs.Shown.Clear()
-            form.ReportMenuItem.PerformClick()
+            form.AddContactMenuItem.PerformClick()
             Assert.Contains(Dialogs.Shown, Function(s) s.StartsWith("Add a Contact"))
             Assert.Equal("Work", form.LanguageBox.Text)
             Assert.Equal("Sales", form.ModeBox.Text)
             Assert.Equal("(416) ", form.TextSecond.Text)
             Assert.Equal(1, form.NotesTabControl.TabPages.Count)
-            Assert.False(form.ListTabs.TabPages.Contains(form.LogPage))
-            Assert.True(form.HelpButton.Visible)
+            Assert.False(form.ListTabs.TabPages.Contains(form.ContactTreeTabPage))
+            Assert.True(form.ContactSaveButton.Visible)
 
             form.FolderBox.Text = "Dr."
             form.DescriptionInput.Text = "Eve"
             form.FolderInput.Text = "Stone"
-            form.HelpButton.PerformClick()
+            form.ContactSaveButton.PerformClick()
             Assert.Equal("New Contact was Added", form.StatusLine.Text)
             Assert.Equal("Eve|Stone|Dr.|Work|Sales", install.Scalar(Data, "SELECT c.FirstName || '|' || c.LastName || '|' || s.Salutation || '|' || g.ContactGroup || '|' || sg.ContactSubGroup FROM Contacts c JOIN Salutations s USING (Salutation_ID) JOIN ContactGroup g USING (ContactGroup_ID) JOIN ContactSubGroup sg USING (ContactSubGroup_ID) WHERE c.LastName = 'Stone'"))
             Assert.Equal("1", install.Scalar(Data, "SELECT COUNT(*) FROM Contacts c JOIN ContactStatistics s USING (ContactStatistic_ID) WHERE c.LastName = 'Stone' AND s.DateAdded IS NOT NULL"))
@@ -362,22 +362,22 @@ Public Class FindAndContactTests
         Using install As New Install()
             Dim form As ContactForm = StartWithContacts(install)
             ShowContactSearch(form)
-            form.SearchContactsButton.PerformClick()
-            Assert.True(form.HelpButton.Visible)
-            form.CloseButton.PerformClick()
+            form.AddContactButton.PerformClick()
+            Assert.True(form.ContactSaveButton.Visible)
+            form.ContactCancelButton.PerformClick()
             Assert.Equal("New Contact Add was Cancelled", form.StatusLine.Text)
 
-            form.MainTabs.SelectedTab = form.SitesTab
+            form.MainTabs.SelectedTab = form.SearchTabPage
             form.SubTabs.SelectedTab = form.AboutTab
-            form.SearchBusinessesButton.PerformClick()
+            form.AddBusinessButton.PerformClick()
             Assert.Same(form.GeneralPage, form.MainTabs.SelectedTab)
-            form.HelpButton.PerformClick()
+            form.ContactSaveButton.PerformClick()
             Assert.Equal("4", install.Scalar(Data, "SELECT COUNT(*) FROM Contacts"))
             Assert.True(form.AddButton2.Visible)
 
             form.AddButton2.PerformClick()
             form.FilterTextBox.Text = "Quill Press"
-            form.HelpButton.PerformClick()
+            form.ContactSaveButton.PerformClick()
             Assert.Equal("Quill Press", install.Scalar(Data, "SELECT BusinessName FROM Contacts WHERE Contact_ID = 5"))
             Assert.Equal(3, form.SearchBusinessesGrid.DataSource.Rows.Count)
         End Using
@@ -391,7 +391,7 @@ Public Class FindAndContactTests
             form.MainTabs.SelectedTab = form.GeneralPage
             form.AddButton2.PerformClick()
             Assert.Equal({"Add Contact functionality disabled until you register 321-Contact.Net."}, Dialogs.Shown)
-            Assert.False(form.HelpButton.Visible)
+            Assert.False(form.ContactSaveButton.Visible)
         End Using
     End Sub
 
@@ -406,12 +406,12 @@ Public Class FindAndContactTests
             Assert.Equal("Never", form.lblStatisticsLastDateModifiedDisplay.Text)
 
             form.FolderInput.Text = "Leigh"
-            Assert.Equal("Apply", form.HelpButton.Text)
+            Assert.Equal("Apply", form.ContactSaveButton.Text)
             Assert.Equal("Editing Contact", form.StatusLine.Text)
             Assert.False(form.btnCallTimerStartStop.Visible)
             form.LanguageBox.Text = "Friends"
             form.ModeBox.Text = "Book club"
-            form.HelpButton.PerformClick()
+            form.ContactSaveButton.PerformClick()
             Assert.Equal("Changes to Contact were Saved", form.StatusLine.Text)
             Assert.Equal("Ann|Leigh|Friends|Book club|3", install.Scalar(Data, "SELECT c.FirstName || '|' || c.LastName || '|' || g.ContactGroup || '|' || sg.ContactSubGroup || '|' || sg.ContactGroup_ID FROM Contacts c JOIN ContactGroup g USING (ContactGroup_ID) JOIN ContactSubGroup sg USING (ContactSubGroup_ID) WHERE c.Contact_ID = 1"))
             Assert.Equal("1", install.Scalar(Data, "SELECT COUNT(*) FROM ContactStatistics WHERE ContactStatistic_ID = 1 AND DateLastModified IS NOT NULL AND TimesAccessed = 5"))
@@ -431,18 +431,18 @@ Public Class FindAndContactTests
             ClickRow(form, form.SearchContactsGrid, 1, "OnContactGridMouseDown")
             form.DescriptionInput.Text = "Robert"
             form.FilterTextBox.Text = "Acme Inc"
-            form.CloseButton.PerformClick()
+            form.ContactCancelButton.PerformClick()
             Assert.Equal("Changes to Contact were Cancelled", form.StatusLine.Text)
             Assert.Equal("Bob", form.DescriptionInput.Text)
             Assert.Equal("Acme Tools", form.FilterTextBox.Text)
-            Assert.Equal("Save", form.HelpButton.Text)
-            Assert.False(form.HelpButton.Visible)
+            Assert.Equal("Save", form.ContactSaveButton.Text)
+            Assert.False(form.ContactSaveButton.Visible)
             Assert.True(form.btnCallTimerStartStop.Visible)
             Assert.Equal("Bob|Acme Tools", install.Scalar(Data, "SELECT FirstName || '|' || BusinessName FROM Contacts WHERE Contact_ID = 2"))
 
             ' The next change starts a new edit of the same contact.
             form.DescriptionInput.Text = "Rob"
-            form.HelpButton.PerformClick()
+            form.ContactSaveButton.PerformClick()
             Assert.Equal("Rob", install.Scalar(Data, "SELECT FirstName FROM Contacts WHERE Contact_ID = 2"))
         End Using
     End Sub
@@ -464,12 +464,12 @@ Public Class FindAndContactTests
             ClickRow(form, form.SearchContactsGrid, 1, "OnContactGridMouseDown")
             Dialogs.Shown.Clear()
             Dialogs.Answer(DialogResult.No)
-            form.BrowseButton4.PerformClick()
+            form.ContactRemoveButton.PerformClick()
             Assert.Equal({"Permanently Remove Bob Ray (Acme Tools) from 321-Contact.Net?"}, Dialogs.Shown)
             Assert.Equal("4", install.Scalar(Data, "SELECT COUNT(*) FROM Contacts"))
 
             Dialogs.Answer(DialogResult.Yes)
-            form.BrowseButton4.PerformClick()
+            form.ContactRemoveButton.PerformClick()
             Assert.Equal("Removed Contact: Bob Ray (Acme Tools)", form.StatusLine.Text)
             For Each table As String In {"Contacts", "Addresses", "PhoneNumbers", "EmailAddress", "ICQ", "IPAddress", "MSNMessenger", "WebAddress", "ContactProfile", "ContactNotes"}
                 Assert.Equal(table & " 0", table & " " & install.Scalar(Data, "SELECT COUNT(*) FROM " & table & " WHERE Contact_ID = 2"))
@@ -480,7 +480,7 @@ Public Class FindAndContactTests
             Assert.Equal(3, CType(form.SearchContactsGrid.DataSource, DataTable).DefaultView.Count)
             Assert.Equal(1, CType(form.SearchBusinessesGrid.DataSource, DataTable).DefaultView.Count)
             Assert.Equal({"Cy Day"}, form.SettingsTree.Nodes(1).Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
-            Assert.False(form.BrowseButton4.Visible)
+            Assert.False(form.ContactRemoveButton.Visible)
             Assert.Equal("", form.DescriptionInput.Text)
         End Using
     End Sub

@@ -36,7 +36,7 @@ Public Class MailAndWebTests
         Dialogs.StartWatching()
         Dim form As ContactForm = install.Start()
         ClickCell(form.SearchContactsGrid, RowOf(form.SearchContactsGrid, "ContactFirstName", firstName), 1)
-        form.NotesTabControl.SelectedTab = form.ReportPage
+        form.NotesTabControl.SelectedTab = form.InternetTabPage
         Return form
     End Function
 
@@ -82,7 +82,7 @@ Public Class MailAndWebTests
             Assert.Equal({"ann.work@example.org", "ann@example.org", "bob@acme.example", "cy@example.net", "di@example.net"}, CType(find.DataSource, DataTable).DefaultView.Cast(Of DataRowView).Select(Function(r) CStr(r("EmailAddress"))))
             form.SubjectTextBox.Text = "ann"
             Assert.Equal("2 Contacts found", form.StatusLine.Text)
-            form.RemoveButton.PerformClick()
+            form.AddAllListedButton.PerformClick()
             Assert.Equal("Added 2 recipient(s) to the Cc Recipients List", form.StatusLine.Text)
 
             form.SubjectTextBox.Text = ""
@@ -243,7 +243,7 @@ Public Class MailAndWebTests
     Private Shared Function OpenWebPages(ByVal install As Install) As ContactForm
         Dialogs.StartWatching()
         Dim form As ContactForm = install.Start()
-        form.MainTabs.SelectedTab = form.SitesTab
+        form.MainTabs.SelectedTab = form.SearchTabPage
         form.SubTabs.SelectedTab = form.DetailsTabPage
         Return form
     End Function

@@ -191,11 +191,11 @@ Public Class MainWindowTests
             Dialogs.StartWatching()
             Dim form As ContactForm = install.Start()
             form.LoadContact(1)
-            For Each item In {New With {.Menu = form.HelpMenuItem, .Page = form.HistoryPage}, New With {.Menu = form.AboutMenuItem, .Page = form.ReportPage},
-                              New With {.Menu = form.ExitMenuItem2, .Page = form.AdvancedPage}, New With {.Menu = form.SettingsMenuItem, .Page = form.TabPgPicture},
-                              New With {.Menu = form.ToolsMenuItem, .Page = form.DetailsTabPage2}, New With {.Menu = form.ViewMenuItem, .Page = form.SecondTabPage}}
-                form.EditMenuItem2.PerformClick()
-                Assert.Same(form.LogPage, form.ListTabs.SelectedTab)
+            For Each item In {New With {.Menu = form.ViewAddressMenuItem, .Page = form.AddressTabPage}, New With {.Menu = form.ViewInternetMenuItem, .Page = form.InternetTabPage},
+                              New With {.Menu = form.ViewMiscMenuItem, .Page = form.AdvancedPage}, New With {.Menu = form.ViewImageMenuItem, .Page = form.TabPgPicture},
+                              New With {.Menu = form.ViewNotesMenuItem, .Page = form.NotesTabPage}, New With {.Menu = form.ViewMenuItem, .Page = form.SecondTabPage}}
+                form.ViewContactTreeMenuItem.PerformClick()
+                Assert.Same(form.ContactTreeTabPage, form.ListTabs.SelectedTab)
                 item.Menu.PerformClick()
                 Assert.Same(form.GeneralPage, form.MainTabs.SelectedTab)
                 Assert.Same(form.SitesPage, form.ListTabs.SelectedTab)
@@ -214,10 +214,10 @@ Public Class MainWindowTests
             form.LoadContact(1)
             For Each click In {New With {.Tabs = form.MainTabs, .Page = form.LogTabPage, .Hint = "Application Options and Preferences"},
                                New With {.Tabs = form.MainTabs2, .Page = form.TabPgOptionsUsers, .Hint = "Password-Protect 321-Contact.Net"},
-                               New With {.Tabs = form.MainTabs, .Page = form.SitesTab, .Hint = "Search for Contacts, Businesses, Web Pages"},
+                               New With {.Tabs = form.MainTabs, .Page = form.SearchTabPage, .Hint = "Search for Contacts, Businesses, Web Pages"},
                                New With {.Tabs = form.SubTabs, .Page = form.AboutTab, .Hint = "Search for Business Contacts by Business Name, Email Address, Contact Group/Sub-Group"},
                                New With {.Tabs = form.MainTabs, .Page = form.GeneralPage, .Hint = "View Contact information"},
-                               New With {.Tabs = form.ListTabs, .Page = form.LogPage, .Hint = "View Contacts by their association to Groups and SubGroups"},
+                               New With {.Tabs = form.ListTabs, .Page = form.ContactTreeTabPage, .Hint = "View Contacts by their association to Groups and SubGroups"},
                                New With {.Tabs = form.ListTabs, .Page = form.SitesPage, .Hint = "Contact main information"},
                                New With {.Tabs = form.NotesTabControl, .Page = form.SecondTabPage, .Hint = "Summary of Contact information"}}
                 click.Tabs.SelectedTab = click.Page
@@ -235,15 +235,15 @@ Public Class MainWindowTests
             Dialogs.StartWatching()
             Dim form As ContactForm = install.Start()
             Dialogs.Shown.Clear()
-            form.SendMenuItem.PerformClick()
+            form.FormHideMenuItem.PerformClick()
             Assert.False(form.Visible)
             Assert.True(form.TrayIcon.Visible)
             form.TrayOpenItem.PerformClick()
             Assert.True(form.Visible)
-            form.SendMenuItem.PerformClick()
+            form.FormHideMenuItem.PerformClick()
             Raise(form.TrayIcon, "OnDoubleClick")
             Assert.True(form.Visible)
-            form.SendMenuItem.PerformClick()
+            form.FormHideMenuItem.PerformClick()
             Raise(form.TrayIcon, "OnClick")
             Assert.True(form.Visible)
 
@@ -268,13 +268,13 @@ Public Class MainWindowTests
             form.TrayOpenItem.PerformClick()
 
             Dialogs.Answer(DialogResult.No)
-            form.OpenMenuItem.PerformClick()
+            form.FileExitMenuItem.PerformClick()
             Assert.True(form.Visible)
             Assert.Equal(1.0, form.Opacity)
 
             form.SetBounds(30, 40, 900, 650)
             Dialogs.Answer(DialogResult.Yes)
-            form.OpenMenuItem.PerformClick()
+            form.FileExitMenuItem.PerformClick()
             Assert.False(form.IsDisposed)
             WaitFor(Function() form.IsDisposed)
             Assert.True(form.IsDisposed)

@@ -28,8 +28,8 @@ Public Class MessageAndOptionTests
             form.MainTabs2.SelectedTab = form.TabPgOptionsPreferences
             form.DefaultForeColorPicker.SelectedItem = "Red"
             Assert.Equal(Color.Red, form.TxtOptionsColorPreview.ForeColor)
-            Assert.True(form.PageDownButton.Visible, SharedState.ArePreferencesLoaded & " " & SharedState.ArePreferencesChanged & " " & SharedState.PreferencesEditMode & " " & form.DefaultForeColorPicker.Enabled & " " & form.StatusLine.Text)
-            form.PageDownButton.PerformClick()
+            Assert.True(form.PreferencesSaveButton.Visible, SharedState.ArePreferencesLoaded & " " & SharedState.ArePreferencesChanged & " " & SharedState.PreferencesEditMode & " " & form.DefaultForeColorPicker.Enabled & " " & form.StatusLine.Text)
+            form.PreferencesSaveButton.PerformClick()
             Assert.Equal("Changes to Preferences were Saved", form.StatusLine.Text)
             form.TrayIcon.Dispose()
             form.Dispose()

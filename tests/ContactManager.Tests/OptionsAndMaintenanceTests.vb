@@ -69,7 +69,7 @@ Public Class OptionsAndMaintenanceTests
             form.SecondRecipientCombo.Text = "AM"
             form.mskOptionsPreferencesCTEnd.CtlText = "05:30"
             form.FilterCombo.Text = "First Name"
-            form.PageDownButton.PerformClick()
+            form.PreferencesSaveButton.PerformClick()
 
             Assert.Equal("Changes to Preferences were Saved", form.StatusLine.Text)
             Assert.Equal("Home|Mobile|416|14:0 PM|5:30 AM|First Name", install.Scalar("Users.mdb",
@@ -83,9 +83,9 @@ Public Class OptionsAndMaintenanceTests
             ' The contact page's own AM/PM box is not the preferences' one.
             Assert.Equal("", form.ProtocolBox.Text)
 
-            form.MainTabs.SelectedTab = form.SitesTab
+            form.MainTabs.SelectedTab = form.SearchTabPage
             form.SubTabs.SelectedTab = form.SettingsTab
-            form.SearchContactsButton.PerformClick()
+            form.AddContactButton.PerformClick()
             Assert.Equal({"Friends", "Golf", "(416) ", "Mobile", "14:00", "PM", "05:30", "AM", "Toronto", "Ontario", "Canada", "Home"},
                 {form.LanguageBox.Text, form.ModeBox.Text, form.TextSecond.Text, form.ComboFourth.Text, form.StartDateMaskBox.CtlText, form.EncodingBox.Text,
                  form.EndDateMaskBox.CtlText, form.ProtocolBox.Text, form.SecondaryComboBox.Text, form.MainComboBox.Text, form.TimeoutBox.Text, form.ComboFirst.Text})
@@ -102,7 +102,7 @@ Public Class OptionsAndMaintenanceTests
             form.ComboBox9.Text = "Work"
             form.DefaultForeColorPicker.SelectedItem = "Blue"
             Assert.Equal(Color.Blue, form.TxtOptionsColorPreview.ForeColor)
-            form.PageUpButton.PerformClick()
+            form.PreferencesCancelButton.PerformClick()
             Assert.Equal("Changes to Preferences were cancelled", form.StatusLine.Text)
             Assert.Equal({"", "Red"}, {form.ComboBox9.Text, CStr(form.DefaultForeColorPicker.SelectedItem)})
             Assert.Equal(Color.Red, form.TxtOptionsColorPreview.ForeColor)
@@ -110,7 +110,7 @@ Public Class OptionsAndMaintenanceTests
 
             form.BtnOptionsPreferencesUseDefaultColors.PerformClick()
             Assert.Equal({"Black", "LightSteelBlue"}, {CStr(form.DefaultForeColorPicker.SelectedItem), CStr(form.DefaultBackColorPicker.SelectedItem)})
-            form.PageDownButton.PerformClick()
+            form.PreferencesSaveButton.PerformClick()
             Assert.Equal({Color.Black, Color.LightSteelBlue}, {form.UrlInput.ForeColor, form.UrlInput.BackColor})
             Dim saved As New DataSet()
             saved.ReadXml(IO.Path.Combine(install.Folder, "UserPreferences.xml"))
@@ -125,7 +125,7 @@ Public Class OptionsAndMaintenanceTests
             form.ToPageTextBox.Text = "alice"
             form.CopiesTextBox.Text = "s3cret"
             form.FromPageTextBox.Text = "Alice Smith"
-            form.CancelButton2.PerformClick()
+            form.UserSaveButton.PerformClick()
             Assert.Contains("You will be prompted to enter the username and password the next time you start 321-Contact.Net", Dialogs.Shown)
             Assert.Equal("Changes to User were Saved", form.StatusLine.Text)
             Assert.Equal("alice|s3cret|Alice Smith", install.Scalar("321-ContactMDX.mdb", "SELECT UserName || '|' || UserPassword || '|' || UserFullName FROM Users"))
@@ -146,12 +146,12 @@ Public Class OptionsAndMaintenanceTests
         Using install As New Install()
             Dim form As ContactForm = StartOn(install, Function(f) f.TabPgOptionsUsers)
             form.ToPageTextBox.Text = ""
-            form.CancelButton2.PerformClick()
+            form.UserSaveButton.PerformClick()
             form.ToPageTextBox.Text = "bob"
-            form.CancelButton2.PerformClick()
+            form.UserSaveButton.PerformClick()
             form.ToPageTextBox.Text = "default"
             form.FromPageTextBox.Text = "Home PC"
-            form.CancelButton2.PerformClick()
+            form.UserSaveButton.PerformClick()
             Assert.Equal({"User Name field must be filled in." & vbCrLf & "To disable password protection specify 'default' for the User Name and leave the password field empty.",
                           "You must specify a password in the Password field.",
                           "Password protection is disabled. The changes will be applied the next time you start 321-Contact.Net"}, Dialogs.Shown)
@@ -177,7 +177,7 @@ Public Class OptionsAndMaintenanceTests
 
             form.RadioFirst.PerformClick()
             Assert.Equal("Import from Eudora: Importing from Eudora is not available in this version. ", Dialogs.Shown(1).Substring(0, Dialogs.Shown(1).IndexOf(". ") + 2))
-            Assert.False(form.ExportButton2.Visible Or form.BrowseButton3.Visible)
+            Assert.False(form.ImportFileBrowseButton.Visible Or form.BrowseButton3.Visible)
             Assert.Equal("0", install.Scalar("321-ContactMDX.mdb", "SELECT COUNT(*) FROM Contacts"))
         End Using
     End Sub
@@ -195,7 +195,7 @@ Public Class OptionsAndMaintenanceTests
                                form.ImportFileDialog2.FileName = csv
                                f.DialogResult = DialogResult.OK
                            End Sub)
-            form.ExportButton2.PerformClick()
+            form.ImportFileBrowseButton.PerformClick()
             Assert.Equal(csv, form.ExportPathTextBox.Text)
             Assert.Equal("Click the 'Import' to begin the import process.", form.LabelFifth.Text)
 

@@ -102,7 +102,7 @@ Public Class PicturesNotesPrintingTests
             ' Bob, added now, gets a thumbnail row of his own: Ann's stays hers.
             form.AddButton2.PerformClick()
             form.DescriptionInput.Text = "Bob"
-            form.HelpButton.PerformClick()
+            form.ContactSaveButton.PerformClick()
             form.NotesTabControl.SelectedTab = form.TabPgPicture
             Choose(form, png)
             form.btnContactImageInsert.PerformClick()
@@ -192,7 +192,7 @@ Public Class PicturesNotesPrintingTests
             Assert.True(SharedWindowRegistry.ImageZoomWindow.DefaultSizeButton.Visible)
             SharedWindowRegistry.ImageZoomWindow.Close()
 
-            Dim page As String = Printed(Sub() form.CancelButton3.PerformClick())
+            Dim page As String = Printed(Sub() form.ImagePrintButton.PerformClick())
             Assert.Contains("Contact Picture", page)
             Assert.Contains(Now.Date.ToLongDateString(), page)
             ' The picture prints with what was chosen in the print window.
@@ -203,7 +203,7 @@ Public Class PicturesNotesPrintingTests
     <Fact>
     Public Sub NotesAreAddedEditedCancelledAndDeleted()
         Using install As New Install()
-            Dim form As ContactForm = OpenAnn(install, Function(f) f.DetailsTabPage2)
+            Dim form As ContactForm = OpenAnn(install, Function(f) f.NotesTabPage)
             For Each text As String In {"Met at the fair", "Called about lunch"}
                 form.CommandButton64.PerformClick()
                 form.txtContactNote.Text = text
@@ -238,7 +238,7 @@ Public Class PicturesNotesPrintingTests
     Public Sub NotesAreFoundByTheirTextWithEachMatchHighlightedAndPrinted()
         Using install As New Install()
             install.Sql(Data, "INSERT INTO ContactNotes (Contact_ID, ContactNote, DateTimeAdded) VALUES (1, 'Likes tea. Tea at four, tea at six.', '2026-01-02 10:00:00'), (1, 'Birthday in May', '2026-01-01 10:00:00');")
-            Dim form As ContactForm = OpenAnn(install, Function(f) f.DetailsTabPage2)
+            Dim form As ContactForm = OpenAnn(install, Function(f) f.NotesTabPage)
             form.txtContactNotesSearchFor.Text = "tea"
             Assert.Equal("1 Contact Note found", form.StatusLine.Text)
             Assert.Equal(1, CType(form.DbGrdContactNotes.DataSource, DataTable).DefaultView.Count)
@@ -284,12 +284,12 @@ Public Class PicturesNotesPrintingTests
             Dim form As ContactForm = OpenAnn(install, Function(f) f.SecondTabPage)
             form.CheckOptionSecond.Checked = True
             form.CheckOptionFirst.Checked = True
-            Assert.Equal("Ann Lee" & vbNewLine & vbNewLine & "555-0101 (Home)" & vbNewLine & vbNewLine & "ann@example.org" & vbNewLine, form.TitleNoteTextBox.Text)
+            Assert.Equal("Ann Lee" & vbNewLine & vbNewLine & "555-0101 (Home)" & vbNewLine & vbNewLine & "ann@example.org" & vbNewLine, form.SummaryTextBox.Text)
             form.CheckOptionSecond.Checked = False
-            Assert.Equal("Ann Lee" & vbNewLine & vbNewLine & "ann@example.org" & vbNewLine, form.TitleNoteTextBox.Text)
+            Assert.Equal("Ann Lee" & vbNewLine & vbNewLine & "ann@example.org" & vbNewLine, form.SummaryTextBox.Text)
 
             form.BtnContactSummaryCopyToClipboard.PerformClick()
-            Assert.Equal(form.TitleNoteTextBox.Text, Xclip("-o -t UTF8_STRING"))
+            Assert.Equal(form.SummaryTextBox.Text, Xclip("-o -t UTF8_STRING"))
 
             Dim page As String = Printed(Sub() form.BtnContactSummaryPrint.PerformClick())
             Assert.Contains("Contact Summary, ", page)
@@ -308,15 +308,15 @@ Public Class PicturesNotesPrintingTests
             install.Sql(Data, rows.ToString())
             Dialogs.StartWatching()
             Dim form As ContactForm = install.Start()
-            form.DeleteMenuItem.PerformClick()
+            form.PrintContactsReportMenuItem.PerformClick()
             Assert.Same(form.HelpTabPage, form.MainTabs.SelectedTab)
             Assert.Same(form.ReportTab, form.ReportTabs.SelectedTab)
 
             form.ReportSelectCombo.SelectedItem = "Friends"
-            form.IncludeAttachmentsCheck.Checked = True
+            form.IncludePhoneNumberCheck.Checked = True
             form.CategoryComboBox.Text = "Last Name"
             ' Printed without a preview first.
-            Dim report As String = Printed(Sub() form.RemoveTagButton.PerformClick())
+            Dim report As String = Printed(Sub() form.ReportPrintButton.PerformClick())
             Dim pages As String() = report.Split(ControlChars.FormFeed).Where(Function(p) p.Trim().Length > 0).ToArray()
             Assert.Equal(2, pages.Length)
             ' (Mono's GDI+ puts printed text at 100/72 of its place: the page number falls off the
@@ -334,13 +334,13 @@ Public Class PicturesNotesPrintingTests
                                previewed = If(infos Is Nothing, 0, infos.Length)
                                f.Close()
                            End Sub)
-            form.AddTagButton.PerformClick()
+            form.ReportPreviewButton.PerformClick()
             Assert.Equal(2, previewed)
 
             ' A group with no contacts gives no report.
             install.Sql(Data, "DELETE FROM Contacts WHERE ContactGroup_ID = 2;")
             form.ReportSelectCombo.SelectedItem = "Work"
-            form.AddTagButton.PerformClick()
+            form.ReportPreviewButton.PerformClick()
             Assert.StartsWith("No Contacts exist that match your criteria.", Dialogs.Shown.Last())
         End Using
     End Sub
