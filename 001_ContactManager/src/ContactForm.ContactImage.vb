@@ -398,8 +398,7 @@ Partial Public Class ContactForm
 
         ' IsVisible is cleared only after the redraw above has used it.
         SharedState.IsVisible = False
-        Dim ctlform As Form = Me
-        ctlform.ActiveControl = StatusLine
+        Me.ActiveControl = StatusLine
 
         StatusLine.Text = "Inserted Image " & SharedState.ImportPath & "\" & SharedState.ExportPath
 

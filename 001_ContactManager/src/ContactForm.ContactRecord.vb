@@ -486,7 +486,7 @@ Partial Public Class ContactForm
                 ' After an insert, the email table is reloaded keyed on EmailAddress_ID.
                 Helpers.LoadTableWithAdapter(SharedState.MainConnection, SharedState.QueueAdapter, SharedState.QueueCommandBuilder, SharedState.QueueDataSet, "EmailAddress", "", Nothing, "EmailAddress_ID", True)
             Catch ex As Exception
-                MsgBox(ex.Message.ToString)
+                MsgBox(ex.Message)
             End Try
 
             ''Update the drop down list

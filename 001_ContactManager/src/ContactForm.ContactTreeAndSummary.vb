@@ -595,7 +595,7 @@ Partial Public Class ContactForm
         f2 = New Font("Verdana", 10, FontStyle.Bold)
         f1 = New Font("Verdana", 10, GraphicsUnit.Point)
         ' The date uses the current culture's long date format.
-        str = "Contact Summary, " & Now.ToLongDateString.ToString
+        str = "Contact Summary, " & Now.ToLongDateString
 
         If Len(Me.DescriptionInput.Text) > 0 Then strCompleteAddress = strCompleteAddress & Me.DescriptionInput.Text
         If Len(Me.FolderInput.Text) > 0 Then

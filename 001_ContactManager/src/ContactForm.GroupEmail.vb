@@ -487,7 +487,7 @@ Partial Public Class ContactForm
 
     Private Sub FindKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SubjectTextBox.KeyPress
         ' Enter is marked handled so it performs no further action.
-        If e.KeyChar.ToString() = vbCr Then
+        If e.KeyChar = vbCr Then
             e.Handled = True
         ElseIf e.KeyChar = Chr(System.Windows.Forms.Keys.Escape) Then
             ' Clearing the text raises TextChanged, which removes the filter.
@@ -497,7 +497,7 @@ Partial Public Class ContactForm
     End Sub
 
     Private Sub FindRecipientsGridKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles FindRecipientsGrid.KeyPress
-        If e.KeyChar.ToString() = vbCr Then
+        If e.KeyChar = vbCr Then
             e.Handled = True
         ElseIf e.KeyChar = Chr(System.Windows.Forms.Keys.Escape) Then
             ' Escape in the grid also clears the search text, which resets the filter.

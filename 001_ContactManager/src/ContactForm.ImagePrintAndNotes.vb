@@ -255,7 +255,7 @@ Partial Public Class ContactForm
 
         End If
 
-        objData("ContactNote") = CType(txtContactNote.Text, String)
+        objData("ContactNote") = txtContactNote.Text
         ' StopTicks is used as the current contact's ID, here and when notes are reloaded.
         objData("Contact_ID") = SharedState.StopTicks
 
@@ -385,7 +385,7 @@ Partial Public Class ContactForm
         Dim x As Object = 100, y As Object = 60
         Dim font10Bold As Font = New Font("Verdana", 10, FontStyle.Bold)
         Dim font10 As Font = New Font("Verdana", 10, GraphicsUnit.Point)
-        Dim firstLine As String = "Contact Note, " & Now.Date.ToLongDateString().ToString()
+        Dim firstLine As String = "Contact Note, " & Now.Date.ToLongDateString()
         Dim secondLine As String = ""
 
         ' Builds "Description Folder, Filter" with separators only between parts that are present.

@@ -12,7 +12,7 @@ Partial Public Class ContactForm
     Private Sub RestoreBackup(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonTwelfth.Click
         ' Appending the Text to a string turns Nothing into a zero-length string, so a missing
         ' folder and a blank one are both rejected.
-        If Len(CStr("") & TextSixth.Text) = 0 Then
+        If Len("" & TextSixth.Text) = 0 Then
             MsgBox("You must select the location where the backup files are stored.", MsgBoxStyle.OkOnly)
             Exit Sub
         End If

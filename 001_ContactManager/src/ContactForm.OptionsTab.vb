@@ -570,7 +570,7 @@ Partial Public Class ContactForm
                 ' lcurrline is raised once for the first data line and once after every later
                 ' read, including the final read that returns Nothing. It therefore ends one above
                 ' the data line count: three data lines give 4, which is stored as 3.
-                _dateAddedTicks = CLng(lcurrline - 1)
+                _dateAddedTicks = lcurrline - 1
 
                 Return dtCSV
 

@@ -344,11 +344,9 @@ Partial Public Class ContactForm
             End If
 
             If AnniversaryMonthComboBox.Tag = True Then
-                Dim Month As String
-                Month = AnniversaryMonthComboBox.Text
                 ' Only the three-letter abbreviations Jan to Dec map to 1 to 12. Any other text
                 ' leaves AnniversaryMonth unchanged.
-                Select Case Month
+                Select Case AnniversaryMonthComboBox.Text
                     Case "Jan"
                         DR_Profile("AnniversaryMonth") = 1
                     Case "Feb"

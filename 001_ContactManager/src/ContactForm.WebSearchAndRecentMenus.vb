@@ -131,9 +131,8 @@ Partial Public Class ContactForm
         Else
             StatusLine.Text = CatalogDataSet.Tables("WebSites").DefaultView.Count.ToString & " Web Sites found"
         End If
-        Dim frmSearchWebPages As Form = Me
         ' Focus goes back to the search box so typing can continue after a sort choice.
-        frmSearchWebPages.ActiveControl = SearchTextBox3
+        Me.ActiveControl = SearchTextBox3
     End Sub
 
     Private Sub ApplySearchOnTextChanged(ByVal sender As Object, _
@@ -168,14 +167,10 @@ Partial Public Class ContactForm
     Private Sub RemoveSelectedLink(ByVal sender As Object, _
                                    ByVal e As EventArgs) Handles mnuContextWebSearchUrlRemove.Click
 
-        Dim gleichbedeutend As DialogResult
-
         ' A search that matches nothing leaves no link to remove.
         If SearchWebPagesGrid.VisibleRowCount = 0 Then Exit Sub
-        gleichbedeutend = MessageBox.Show("Are you sure you want to Remove the selected link?", _
-                                           "Remove Link", MessageBoxButtons.YesNo)
-
-        If gleichbedeutend = DialogResult.No Then Exit Sub
+        If MessageBox.Show("Are you sure you want to Remove the selected link?", _
+                                           "Remove Link", MessageBoxButtons.YesNo) = DialogResult.No Then Exit Sub
 
         ' Dir returns an empty string when the catalog file does not exist, so Kill only runs on a
         ' file that is there.

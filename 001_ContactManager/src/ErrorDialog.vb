@@ -89,7 +89,7 @@ Public Class ErrorDialog
 
             ' The date and the time of day are kept apart. The report puts them back together
             ' as "date, time".
-            .ErrorDate = CDate(Today.ToShortDateString)
+            .ErrorDate = Today
             .ErrorTime = CDate(Now.TimeOfDay.ToString)
             .MachineName = System.Environment.MachineName
             .UserName = System.Environment.UserName
@@ -105,7 +105,7 @@ Public Class ErrorDialog
 
 Load_Err:
         If Debugger.IsAttached Then
-            MsgBox("Error Trap : " & ErrorToString() & " " & CStr(Err.Number))
+            MsgBox("Error Trap : " & ErrorToString() & " " & Err.Number)
             Debugger.Break()
             Err.Clear()
             Resume
@@ -113,7 +113,7 @@ Load_Err:
 
         sMessage = "Error in Load_Err " &
                 vbCrLf & "Form =" & Me.Name &
-                vbCrLf & "Procedure = Form_Load" & vbCrLf & CStr(Err.Number) &
+                vbCrLf & "Procedure = Form_Load" & vbCrLf & Err.Number &
                 " " & Err.Description &
                 vbCrLf & "Do you wish to Retry?"
 
@@ -806,7 +806,7 @@ Load_Err:
             nvCol.Add("N/A", "")
         End If
 
-        For iKey = 0 To CInt(nvCol.Count - 1)
+        For iKey = 0 To nvCol.Count - 1
 
             ' The row whose key equals sHiliteKey is drawn in red with an asterisk. With the
             ' default empty key, only a row with an empty name would match.

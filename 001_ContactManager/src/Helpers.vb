@@ -684,8 +684,8 @@ Module Helpers
         If booPreserveAspect Then
             '** Tall images may have ratios over 1, and wide images may have ratios
             '** under 1.  (0.75 for example)
-            dImageAspectRatio = CDbl(imgImage.Height / imgImage.Width)
-            dBoxAspectRatio = CDbl(iHeight / iWidth)
+            dImageAspectRatio = imgImage.Height / imgImage.Width
+            dBoxAspectRatio = iHeight / iWidth
 
             If dImageAspectRatio >= dBoxAspectRatio Then
                 iImageX = CInt(iWidth * (dBoxAspectRatio / dImageAspectRatio))
@@ -721,11 +721,11 @@ Module Helpers
             ' Landscape images are fitted to iWidth alone, and others to iHeight alone. Example:
             ' 640x480 with iWidth 200 gives 200x150, and 480x640 with iHeight 200 gives 150x200.
             If imgImage.Width > imgImage.Height Then
-                dImageAspectRatio = CDbl(imgImage.Height / imgImage.Width)
+                dImageAspectRatio = imgImage.Height / imgImage.Width
                 srfNewSize.Width = iWidth
                 srfNewSize.Height = Int(iWidth * dImageAspectRatio)
             Else
-                dImageAspectRatio = CDbl(imgImage.Width / imgImage.Height)
+                dImageAspectRatio = imgImage.Width / imgImage.Height
                 srfNewSize.Width = Int(iHeight * dImageAspectRatio)
                 srfNewSize.Height = iHeight
             End If

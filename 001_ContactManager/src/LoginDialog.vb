@@ -19,16 +19,15 @@ Public Class LoginDialog
 
     Private Sub TryLogin()
         Dim myUserDataRow As DataRow
-        Dim mfrm As Form = Me
         If UserNameBox.Text.Length = 0 Then
             MsgBox("You must enter your User Name")
-            mfrm.ActiveControl = Me.UserNameBox
+            Me.ActiveControl = Me.UserNameBox
             Exit Sub
         End If
 
         If PasswordBox.Text.Length = 0 Then
             MsgBox("You must enter your Password")
-            mfrm.ActiveControl = Me.PasswordBox
+            Me.ActiveControl = Me.PasswordBox
             Exit Sub
         End If
         myUserDataRow = SharedState.ContactDataSet.Tables("Users").Rows.Find(UserNameBox.Text)
@@ -42,7 +41,7 @@ Public Class LoginDialog
                 End If
                 MsgBox("Please check the spelling of your Password and try again")
                 PasswordBox.Text = ""
-                mfrm.ActiveControl = Me.PasswordBox
+                Me.ActiveControl = Me.PasswordBox
                 Exit Sub
             Else  '--- OK user has logged on with the correct password
                 SharedState.ConversationTable.Rows(0).BeginEdit()
@@ -51,14 +50,14 @@ Public Class LoginDialog
                 SharedState.ConversationAdapter.Update(SharedState.ConversationDataSet, "SystemParameters")
                 SharedState.BytesCopied = CLng(myUserDataRow("User_ID"))
                 SharedState.BytesTotal = CLng(myUserDataRow("UserGroup_ID"))
-                SharedState.CurrentUserFullName = CType("" & myUserDataRow("UserFullName"), String)
+                SharedState.CurrentUserFullName = "" & myUserDataRow("UserFullName")
                 AppSettings.IsLoggedIn = True
                 Me.Close()
                 Exit Sub
             End If
         Else
             MsgBox("Please check the spelling of your User Name and try again")
-            mfrm.ActiveControl = Me.UserNameBox
+            Me.ActiveControl = Me.UserNameBox
             Exit Sub
         End If
     End Sub

@@ -22,7 +22,7 @@ Friend Module UpdateChecker
         Exit Sub
       ElseIf Not SharedWindowRegistry.GetUpdateWindow() Is Nothing Then
         If SharedWindowRegistry.GetUpdateWindow().Visible Then
-          CType(SharedWindowRegistry.GetUpdateWindow(), Form).WindowState = FormWindowState.Normal
+          SharedWindowRegistry.GetUpdateWindow().WindowState = FormWindowState.Normal
           SharedWindowRegistry.GetUpdateWindow().BringToFront()
         End If
       End If
