@@ -11,9 +11,7 @@ Module MainInit
             End
         End If
 
-        Dim MyF As New frmUpdate
-
-        Application.Run(MyF)
+        Application.Run(New frmUpdate)
 
     End Sub
 End Module

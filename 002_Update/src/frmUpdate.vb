@@ -19,7 +19,7 @@ Public Class frmUpdate
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         Me.Text = GlbAppName & " Product Update"
-        Label1.Text = "Un-installing previous version..."
+        lblStatus.Text = "Un-installing previous version..."
         Application.DoEvents()
     End Sub
 
@@ -49,7 +49,7 @@ Public Class frmUpdate
 
         pInfo.FileName = "321Setup.msi"
         pInfo.Arguments = Trim("/Q INSTALLDIR=" & Chr(34) & MainInit.GlbCommandLineArg & Chr(34))
-        Label1.Text = "Installing updated Version ..."
+        lblStatus.Text = "Installing updated Version ..."
         ' The relative package name resolves in this folder, so C:\App gives C:\App\Updates.
         pInfo.WorkingDirectory = MainInit.GlbCommandLineArg & "\Updates"
         pInfo.UseShellExecute = True
@@ -63,7 +63,7 @@ Public Class frmUpdate
             Application.DoEvents()
         End While
 
-        Label1.Text = "Re-starting application..."
+        lblStatus.Text = "Re-starting application..."
         Application.DoEvents()
         pInfo.FileName = "321-Contact.Net.exe"
         pInfo.Arguments = ""
