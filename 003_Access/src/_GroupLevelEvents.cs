@@ -1,22 +1,8 @@
-using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
-[assembly: InternalsVisibleTo("Example")]
-[assembly: InternalsVisibleTo("Access.Tests")]
-
 namespace Access
 {
-   // Types the other files name and nobody declared, with only what their users need.
-   // The files give no interface id for these, so they stay plain interfaces.
-   public interface Reference { }
-   public interface _Section { }
-   public interface GroupLevel { }
-   public interface IDoCmd { }
-   public interface DoCmd { }
-   public interface _ToggleButtonInOption { }
-   public interface _ToggleButtonInOptionEvents_Event { }
-
    /// <summary>
    /// Source interface of a group level; the id is the one the event provider asks the
    /// connection point container for. Signatures and slot order follow _SectionInReportEvents.
@@ -83,47 +69,4 @@ namespace Access
          if (m_RetreatDelegate != null) m_RetreatDelegate();
       }
    }
-
-   internal sealed partial class _GroupLevelEvents_EventProvider
-   {
-      ~_GroupLevelEvents_EventProvider()
-      {
-         try { Release(); } catch (Exception) { }
-      }
-
-      /// <summary>
-      /// Unadvises every sink still joined and lets go of the connection point.
-      /// </summary>
-      private void Release()
-      {
-         if (m_ConnectionPoint == null) return;
-         foreach (_GroupLevelEvents_SinkHelper sink in m_aEventSinkHelpers)
-            m_ConnectionPoint.Unadvise(sink.m_dwCookie);
-         Marshal.ReleaseComObject(m_ConnectionPoint);
-         m_ConnectionPoint = null;
-         m_aEventSinkHelpers = null;
-      }
-   }
-
-   public enum AcCommand { }
-   public enum AcOutputObjectType { }
-   public enum AcObjectType { acDefault = -1, acTable = 0 }
-   public enum AcCloseSave { acSavePrompt = 0 }
-   public enum AcDataObjectType { acActiveDataObject = -1 }
-   public enum AcDataTransferType { acImport = 0 }
-   public enum AcTextTransferType { acImportDelim = 0 }
-   public enum AcSpreadSheetType { acSpreadsheetTypeExcel3 = 0 }
-   public enum AcFindField { acCurrent = -1 }
-   public enum AcFindMatch { acEntire = 1 }
-   public enum AcSearchDirection { acSearchAll = 2 }
-   public enum AcFormView { acNormal = 0 }
-   public enum AcFormOpenDataMode { acFormPropertySettings = -1 }
-   public enum AcOpenDataMode { acEdit = 1 }
-   public enum AcView { acViewNormal = 0 }
-   public enum AcWindowMode { acWindowNormal = 0 }
-   public enum AcPrintQuality { acHigh = 0 }
-   public enum AcPrintRange { acPrintAll = 0 }
-   public enum AcQuitOption { acQuitSaveAll = 1 }
-   public enum AcRecord { acNext = 2 }
-   public enum AcSendObjectType { acSendNoObject = -1 }
 }
