@@ -39,7 +39,7 @@ Partial Public Class ContactForm
 #Region " GUI Events "
 
     Private Sub StartEditing(ByVal sender As Object, ByVal e As System.EventArgs) _
-    Handles PortInput.TextChanged, UserInput.TextChanged, TimeoutBox.TextChanged, MainComboBox.TextChanged, SecondaryComboBox.TextChanged, TertiaryComboBox.TextChanged, MainTextBox.TextChanged, QuaternaryComboBox.TextChanged, FooterTextBox.TextChanged, NoteTextBox.TextChanged, CaptionTextBox.TextChanged, PromptTextBox.TextChanged, MailingAddressCheckBox.CheckedChanged, FooterTextBox2.TextChanged, ComboFirst.TextChanged
+    Handles AddressNotesTextBox.TextChanged, UserInput.TextChanged, TimeoutBox.TextChanged, MainComboBox.TextChanged, SecondaryComboBox.TextChanged, TertiaryComboBox.TextChanged, MainTextBox.TextChanged, QuaternaryComboBox.TextChanged, FooterTextBox.TextChanged, NoteTextBox.TextChanged, CaptionTextBox.TextChanged, PromptTextBox.TextChanged, MailingAddressCheckBox.CheckedChanged, FooterTextBox2.TextChanged, ComboFirst.TextChanged
         ' Clearing or loading fields while they are disabled raises TextChanged too; this exit
         ' keeps those changes from starting edit mode. That is why every caller disables the
         ' inputs before clearing them.
@@ -56,9 +56,9 @@ Partial Public Class ContactForm
             AddressSaveButton.Text = "Apply"
             AddressSaveButton.Visible = True
             AddressCancelButton.Visible = True
-            LaunchButton.Visible = False
-            ExportButton3.Visible = False
-            RefreshButton2.Visible = False
+            AddressAddButton.Visible = False
+            AddressSetDefaultButton.Visible = False
+            AddressRemoveButton.Visible = False
             StatusLine.Text = "Editing Address"
         ElseIf SharedState.AddressEditMode = 1 Then
             QuaternaryComboBox.Tag = True
@@ -137,18 +137,18 @@ Partial Public Class ContactForm
     End Sub
 
     Private Sub ApplyAddressHighlightStyle(ByVal sender As Object, ByVal e As System.EventArgs) _
-    Handles PortInput.Enter, UserInput.Enter, TimeoutBox.Enter, MainComboBox.Enter, SecondaryComboBox.Enter, TertiaryComboBox.Enter, MainTextBox.Enter, QuaternaryComboBox.Enter, FooterTextBox.Enter, NoteTextBox.Enter, CaptionTextBox.Enter, PromptTextBox.Enter, FooterTextBox2.Enter, ComboFirst.Enter
+    Handles AddressNotesTextBox.Enter, UserInput.Enter, TimeoutBox.Enter, MainComboBox.Enter, SecondaryComboBox.Enter, TertiaryComboBox.Enter, MainTextBox.Enter, QuaternaryComboBox.Enter, FooterTextBox.Enter, NoteTextBox.Enter, CaptionTextBox.Enter, PromptTextBox.Enter, FooterTextBox2.Enter, ComboFirst.Enter
         sender.ForeColor = Color.DarkBlue
         sender.BackColor = Color.White
     End Sub
 
     Private Sub ApplyAddressDefaultStyle(ByVal sender As Object, ByVal e As System.EventArgs) _
-    Handles PortInput.Leave, UserInput.Leave, TimeoutBox.Leave, MainComboBox.Leave, SecondaryComboBox.Leave, TertiaryComboBox.Leave, MainTextBox.Leave, QuaternaryComboBox.Leave, FooterTextBox.Leave, NoteTextBox.Leave, CaptionTextBox.Leave, PromptTextBox.Leave, FooterTextBox2.Leave, ComboFirst.Leave
+    Handles AddressNotesTextBox.Leave, UserInput.Leave, TimeoutBox.Leave, MainComboBox.Leave, SecondaryComboBox.Leave, TertiaryComboBox.Leave, MainTextBox.Leave, QuaternaryComboBox.Leave, FooterTextBox.Leave, NoteTextBox.Leave, CaptionTextBox.Leave, PromptTextBox.Leave, FooterTextBox2.Leave, ComboFirst.Leave
         sender.ForeColor = AppSettings.DefaultTextColor
         sender.BackColor = AppSettings.DefaultBackgroundColor
     End Sub
 
-    Private Sub AddNewAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LaunchButton.Click
+    Private Sub AddNewAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddressAddButton.Click
         If SharedState.AddressEditMode = 0 Then
             SharedState.LastBackupTicks = SharedState.ElapsedHours
             SharedState.AddressEditMode = 1
@@ -169,9 +169,9 @@ Partial Public Class ContactForm
             ComboFirst.Text = _contactRecord.Code
             AddressSaveButton.Visible = True
             AddressCancelButton.Visible = True
-            LaunchButton.Visible = False
-            ExportButton3.Visible = False
-            RefreshButton2.Visible = False
+            AddressAddButton.Visible = False
+            AddressSetDefaultButton.Visible = False
+            AddressRemoveButton.Visible = False
             EnableAddressInputs()
             StatusLine.Text = "Add new Address"
             Me.ActiveControl = PromptTextBox
@@ -203,13 +203,13 @@ Partial Public Class ContactForm
         SharedState.AddressEditMode = 0
         AddressSaveButton.Visible = False
         AddressCancelButton.Visible = False
-        LaunchButton.Visible = True
+        AddressAddButton.Visible = True
         ' StopTicks is the contact's ID. The returned count drives the buttons: removing needs at
         ' least one address, changing the default at least two.
         SharedState.AddressCount = CInt(LoadContactAddresses(SharedState.StopTicks))
         If SharedState.AddressCount > 0 Then
-            RefreshButton2.Visible = True
-            If SharedState.AddressCount > 1 Then ExportButton3.Visible = True
+            AddressRemoveButton.Visible = True
+            If SharedState.AddressCount > 1 Then AddressSetDefaultButton.Visible = True
         End If
         Me.Cursor = Cursors.Arrow
         PhoneNumberGrid.Focus()
@@ -239,15 +239,15 @@ Partial Public Class ContactForm
         AddressSaveButton.Text = "Save"
         AddressSaveButton.Visible = False
         AddressCancelButton.Visible = False
-        LaunchButton.Visible = True
+        AddressAddButton.Visible = True
         If SharedState.AddressCount > 0 Then
-            RefreshButton2.Visible = True
-            If SharedState.AddressCount > 1 Then ExportButton3.Visible = True
+            AddressRemoveButton.Visible = True
+            If SharedState.AddressCount > 1 Then AddressSetDefaultButton.Visible = True
         End If
         Me.ActiveControl = StatusLine
     End Sub
 
-    Private Sub RemoveAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshButton2.Click
+    Private Sub RemoveAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddressRemoveButton.Click
         Dim contactRow As DataRow ' Contacts
         Dim answer As DialogResult ' return value of message box
         Dim strDesc As String
@@ -266,14 +266,14 @@ Partial Public Class ContactForm
         SharedState.AddressCount = CInt(LoadContactAddresses(SharedState.StopTicks))
 
         If SharedState.AddressCount < 2 Then
-            ExportButton3.Visible = False
+            AddressSetDefaultButton.Visible = False
             If SharedState.AddressCount = 0 Then
-                ExportButton3.Visible = False
-                RefreshButton2.Visible = False
+                AddressSetDefaultButton.Visible = False
+                AddressRemoveButton.Visible = False
             End If
         End If
 
-        LaunchButton.Visible = True
+        AddressAddButton.Visible = True
         ' if only 1 address left, notify user it will be used as the new default.
         ' update contact
 
@@ -332,7 +332,7 @@ Partial Public Class ContactForm
 
     End Sub
 
-    Private Sub SetDefaultAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportButton3.Click
+    Private Sub SetDefaultAddress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddressSetDefaultButton.Click
         Dim contactRow As DataRow ' Contacts 
         contactRow = SharedState.ReportDataSet.Tables("Contacts").Rows.Find(SharedState.StopTicks)
         If Not contactRow Is Nothing Then
@@ -382,7 +382,7 @@ Partial Public Class ContactForm
         MainComboBox.Enabled = False
         TimeoutBox.Enabled = False
         UserInput.Enabled = False
-        PortInput.Enabled = False
+        AddressNotesTextBox.Enabled = False
         ComboFirst.Enabled = False
         MailingAddressCheckBox.Enabled = False
         FooterTextBox2.Enabled = False
@@ -401,7 +401,7 @@ Partial Public Class ContactForm
         MainComboBox.Enabled = True
         TimeoutBox.Enabled = True
         UserInput.Enabled = True
-        PortInput.Enabled = True
+        AddressNotesTextBox.Enabled = True
         ComboFirst.Enabled = True
         MailingAddressCheckBox.Enabled = True
         FooterTextBox2.Enabled = True
@@ -422,7 +422,7 @@ Partial Public Class ContactForm
         MainComboBox.Text = ""
         TimeoutBox.Text = ""
         UserInput.Text = ""
-        PortInput.Text = ""
+        AddressNotesTextBox.Text = ""
         ComboFirst.Text = ""
         FooterTextBox2.Text = ""
         ' clear all combo boxes

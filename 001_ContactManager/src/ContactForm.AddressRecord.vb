@@ -26,7 +26,7 @@ Partial Public Class ContactForm
             FooterTextBox.Text = "" & SharedState.JobRow("BuzzCode")
             MainTextBox.Text = "" & SharedState.JobRow("POBoxStation")
             UserInput.Text = "" & SharedState.JobRow("PostalZip")
-            PortInput.Text = "" & SharedState.JobRow("DescNotes")
+            AddressNotesTextBox.Text = "" & SharedState.JobRow("DescNotes")
             FooterTextBox2.Text = "" & SharedState.JobRow("LocationName")
             MailingAddressCheckBox.Checked = SharedState.JobRow("IsMailingAddress")
             ' StreetName_ID
@@ -105,7 +105,7 @@ Partial Public Class ContactForm
             And TertiaryComboBox.Tag = False And QuaternaryComboBox.Tag = False And ComboFirst.Tag = False _
             And PromptTextBox.Tag = False And CaptionTextBox.Tag = False And NoteTextBox.Tag = False _
             And FooterTextBox.Tag = False And MainTextBox.Tag = False And UserInput.Tag = False _
-            And PortInput.Tag = False And MailingAddressCheckBox.Tag = False And FooterTextBox2.Tag = False Then
+            And AddressNotesTextBox.Tag = False And MailingAddressCheckBox.Tag = False And FooterTextBox2.Tag = False Then
             Exit Sub
         End If
         Dim se(0) As DataRow
@@ -316,8 +316,8 @@ Partial Public Class ContactForm
         If UserInput.Tag Then
             ab("PostalZip") = UserInput.Text
         End If
-        If PortInput.Tag Then
-            ab("DescNotes") = PortInput.Text
+        If AddressNotesTextBox.Tag Then
+            ab("DescNotes") = AddressNotesTextBox.Text
         End If
         If QuaternaryComboBox.Tag Then
             ab("StreetName_ID") = SharedState.MinBackupSize
@@ -414,7 +414,7 @@ Partial Public Class ContactForm
         FooterTextBox.Tag = False
         MainTextBox.Tag = False
         UserInput.Tag = False
-        PortInput.Tag = False
+        AddressNotesTextBox.Tag = False
         MailingAddressCheckBox.Tag = False
         FooterTextBox2.Tag = False
     End Sub

@@ -204,10 +204,10 @@ Partial Public Class ContactForm
       DeleteButton.Visible = False
       SaveButton2.Visible = False
       ButtonEighth.Visible = False
-      LaunchButton.Visible = False
-      RefreshButton2.Visible = False
-      ExportButton3.Visible = False
-      RefreshButton2.Visible = False
+      AddressAddButton.Visible = False
+      AddressRemoveButton.Visible = False
+      AddressSetDefaultButton.Visible = False
+      AddressRemoveButton.Visible = False
       Button4.Visible = False
       CommandButton58.Visible = False
       CommandButton59.Visible = False
@@ -269,8 +269,8 @@ Partial Public Class ContactForm
         ' One record shows one button. A second button appears only when there are at least two
         ' records.
         If SharedState.AddressCount > 0 Then
-          RefreshButton2.Visible = True
-          If SharedState.AddressCount > 1 Then ExportButton3.Visible = True
+          AddressRemoveButton.Visible = True
+          If SharedState.AddressCount > 1 Then AddressSetDefaultButton.Visible = True
         End If
       Else
         DisableAddressInputs()
@@ -361,7 +361,7 @@ Partial Public Class ContactForm
     AddButton2.Visible = True
     btnCallTimerStartStop.Visible = True
     ContactRemoveButton.Visible = True
-    LaunchButton.Visible = True
+    AddressAddButton.Visible = True
     FirstButton.Visible = True
     Button4.Visible = True
     CommandButton64.Visible = True
@@ -405,9 +405,9 @@ Partial Public Class ContactForm
           DisableAddressInputs()
           LoadAddress(SharedState.ElapsedHours)
           EnableAddressInputs()
-          LaunchButton.Visible = True
-          ExportButton3.Visible = True
-          RefreshButton2.Visible = True
+          AddressAddButton.Visible = True
+          AddressSetDefaultButton.Visible = True
+          AddressRemoveButton.Visible = True
         End If
         If SharedState.ElapsedSeconds > 0 Then
           LoadPhoneNumber(SharedState.ElapsedSeconds)

@@ -27,8 +27,8 @@ Partial Public Class ContactForm
 
         Me.Cursor = Cursors.WaitCursor
 
-        ExportButton3.Visible = False
-        RefreshButton2.Visible = False
+        AddressSetDefaultButton.Visible = False
+        AddressRemoveButton.Visible = False
         DeleteButton.Visible = False
         SaveButton2.Visible = False
         ButtonEighth.Visible = False
@@ -202,10 +202,10 @@ Partial Public Class ContactForm
             Else
                 ApplyFilterButton.Visible = False
             End If
-            LaunchButton.Visible = True
+            AddressAddButton.Visible = True
             FirstButton.Visible = True
 
-            If LoadAddress(SharedState.ElapsedHours) = True Then RefreshButton2.Visible = True
+            If LoadAddress(SharedState.ElapsedHours) = True Then AddressRemoveButton.Visible = True
 
             LoadPhoneNumber(SharedState.ElapsedSeconds)
 
@@ -222,13 +222,13 @@ Partial Public Class ContactForm
             End If
 
             ' ButtonEighth shows when there is at least one phone number or one address.
-            ' ExportButton3 needs two or more addresses.
+            ' AddressSetDefaultButton needs two or more addresses.
             SharedState.AddressCount = CInt(LoadContactAddresses(SharedState.StopTicks))
             If SharedState.AddressCount > 0 Then
                 ButtonEighth.Visible = True
             End If
             If SharedState.AddressCount > 1 Then
-                ExportButton3.Visible = True
+                AddressSetDefaultButton.Visible = True
             End If
             If LoadContactProfile(SharedState.ColumnCount) = True Then
             End If

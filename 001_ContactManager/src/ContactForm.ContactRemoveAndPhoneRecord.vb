@@ -50,9 +50,9 @@ Partial Public Class ContactForm
         cmd.ExecuteNonQuery()
         SharedState.AddressCount = LoadContactAddresses(SharedState.StopTicks)
 
-        LaunchButton.Visible = False
-        ExportButton3.Visible = False
-        RefreshButton2.Visible = False
+        AddressAddButton.Visible = False
+        AddressSetDefaultButton.Visible = False
+        AddressRemoveButton.Visible = False
 
         DisablePhoneNumberInputs()
         ClearPhoneNumberInputs()

@@ -473,7 +473,7 @@ Partial Public Class ContactForm
                 If Me.FooterTextBox.Text.Length > 0 Then strContactInformation = strContactInformation & "Buzz: " & Me.FooterTextBox.Text
                 strContactInformation = strContactInformation & vbNewLine
             End If
-            If Me.PortInput.Text.Length > 0 Then strContactInformation = strContactInformation & Me.PortInput.Text & vbNewLine
+            If Me.AddressNotesTextBox.Text.Length > 0 Then strContactInformation = strContactInformation & Me.AddressNotesTextBox.Text & vbNewLine
         End If
 
         ' Tables(name) returns Nothing when the data set has no such table, so the rows are only

@@ -156,12 +156,12 @@ Partial Public Class ContactForm
         Me.ComboFirst = New System.Windows.Forms.ComboBox()
         Me.FooterTextBox2 = New System.Windows.Forms.TextBox()
         Me.MailingAddressCheckBox = New System.Windows.Forms.CheckBox()
-        Me.PortInput = New System.Windows.Forms.TextBox()
-        Me.LaunchButton = New System.Windows.Forms.Button()
+        Me.AddressNotesTextBox = New System.Windows.Forms.TextBox()
+        Me.AddressAddButton = New System.Windows.Forms.Button()
         Me.AddressSaveButton = New System.Windows.Forms.Button()
         Me.AddressCancelButton = New System.Windows.Forms.Button()
-        Me.RefreshButton2 = New System.Windows.Forms.Button()
-        Me.ExportButton3 = New System.Windows.Forms.Button()
+        Me.AddressRemoveButton = New System.Windows.Forms.Button()
+        Me.AddressSetDefaultButton = New System.Windows.Forms.Button()
         Me.btnAddressPickAddress = New System.Windows.Forms.Button()
         Me.PhoneNumberGrid = New Global.Controls.SelectionGrid()
         Me.PrimaryGroupBox = New System.Windows.Forms.GroupBox()
@@ -905,19 +905,19 @@ Partial Public Class ContactForm
         Me.MailingAddressCheckBox.Size = New System.Drawing.Size(188, 20)
         Me.MailingAddressCheckBox.Enabled = False
         Me.DetailsGroupBox.Controls.Add(Me.MailingAddressCheckBox)
-        Me.PortInput.Name = "PortInput"
-        Me.PortInput.Location = New System.Drawing.Point(8, 160)
-        Me.PortInput.Size = New System.Drawing.Size(580, 100)
-        Me.PortInput.Enabled = False
-        Me.PortInput.Multiline = True
-        Me.DetailsGroupBox.Controls.Add(Me.PortInput)
-        Me.LaunchButton.Name = "LaunchButton"
-        Me.LaunchButton.Text = "Add"
-        Me.LaunchButton.Location = New System.Drawing.Point(8, 306)
-        Me.LaunchButton.Size = New System.Drawing.Size(80, 24)
-        Me.LaunchButton.BackColor = System.Drawing.Color.Silver
-        Me.LaunchButton.Visible = False
-        Me.DetailsGroupBox.Controls.Add(Me.LaunchButton)
+        Me.AddressNotesTextBox.Name = "AddressNotesTextBox"
+        Me.AddressNotesTextBox.Location = New System.Drawing.Point(8, 160)
+        Me.AddressNotesTextBox.Size = New System.Drawing.Size(580, 100)
+        Me.AddressNotesTextBox.Enabled = False
+        Me.AddressNotesTextBox.Multiline = True
+        Me.DetailsGroupBox.Controls.Add(Me.AddressNotesTextBox)
+        Me.AddressAddButton.Name = "AddressAddButton"
+        Me.AddressAddButton.Text = "Add"
+        Me.AddressAddButton.Location = New System.Drawing.Point(8, 306)
+        Me.AddressAddButton.Size = New System.Drawing.Size(80, 24)
+        Me.AddressAddButton.BackColor = System.Drawing.Color.Silver
+        Me.AddressAddButton.Visible = False
+        Me.DetailsGroupBox.Controls.Add(Me.AddressAddButton)
         Me.AddressSaveButton.Name = "AddressSaveButton"
         Me.AddressSaveButton.Text = "Save"
         Me.AddressSaveButton.Location = New System.Drawing.Point(96, 306)
@@ -932,20 +932,20 @@ Partial Public Class ContactForm
         Me.AddressCancelButton.BackColor = System.Drawing.Color.Silver
         Me.AddressCancelButton.Visible = False
         Me.DetailsGroupBox.Controls.Add(Me.AddressCancelButton)
-        Me.RefreshButton2.Name = "RefreshButton2"
-        Me.RefreshButton2.Text = "Remove"
-        Me.RefreshButton2.Location = New System.Drawing.Point(272, 306)
-        Me.RefreshButton2.Size = New System.Drawing.Size(80, 24)
-        Me.RefreshButton2.BackColor = System.Drawing.Color.Silver
-        Me.RefreshButton2.Visible = False
-        Me.DetailsGroupBox.Controls.Add(Me.RefreshButton2)
-        Me.ExportButton3.Name = "ExportButton3"
-        Me.ExportButton3.Text = "Set as Default"
-        Me.ExportButton3.Location = New System.Drawing.Point(360, 306)
-        Me.ExportButton3.Size = New System.Drawing.Size(100, 24)
-        Me.ExportButton3.BackColor = System.Drawing.Color.Silver
-        Me.ExportButton3.Visible = False
-        Me.DetailsGroupBox.Controls.Add(Me.ExportButton3)
+        Me.AddressRemoveButton.Name = "AddressRemoveButton"
+        Me.AddressRemoveButton.Text = "Remove"
+        Me.AddressRemoveButton.Location = New System.Drawing.Point(272, 306)
+        Me.AddressRemoveButton.Size = New System.Drawing.Size(80, 24)
+        Me.AddressRemoveButton.BackColor = System.Drawing.Color.Silver
+        Me.AddressRemoveButton.Visible = False
+        Me.DetailsGroupBox.Controls.Add(Me.AddressRemoveButton)
+        Me.AddressSetDefaultButton.Name = "AddressSetDefaultButton"
+        Me.AddressSetDefaultButton.Text = "Set as Default"
+        Me.AddressSetDefaultButton.Location = New System.Drawing.Point(360, 306)
+        Me.AddressSetDefaultButton.Size = New System.Drawing.Size(100, 24)
+        Me.AddressSetDefaultButton.BackColor = System.Drawing.Color.Silver
+        Me.AddressSetDefaultButton.Visible = False
+        Me.DetailsGroupBox.Controls.Add(Me.AddressSetDefaultButton)
         Me.btnAddressPickAddress.Name = "btnAddressPickAddress"
         Me.btnAddressPickAddress.Text = "Pick Address"
         Me.btnAddressPickAddress.Location = New System.Drawing.Point(468, 306)
@@ -2008,11 +2008,11 @@ Partial Public Class ContactForm
 	Friend WithEvents SiteGroup As System.Windows.Forms.GroupBox
 	Friend WithEvents OptionsGroup3 As System.Windows.Forms.GroupBox
 	Friend WithEvents ImportButton As System.Windows.Forms.Button
-	Friend WithEvents ExportButton3 As System.Windows.Forms.Button
-	Friend WithEvents RefreshButton2 As System.Windows.Forms.Button
-	Friend WithEvents LaunchButton As System.Windows.Forms.Button
+	Friend WithEvents AddressSetDefaultButton As System.Windows.Forms.Button
+	Friend WithEvents AddressRemoveButton As System.Windows.Forms.Button
+	Friend WithEvents AddressAddButton As System.Windows.Forms.Button
 	Friend WithEvents PortLabel2 As System.Windows.Forms.Label
-	Friend WithEvents PortInput As System.Windows.Forms.TextBox
+	Friend WithEvents AddressNotesTextBox As System.Windows.Forms.TextBox
 	Friend WithEvents UserLabel2 As System.Windows.Forms.Label
 	Friend WithEvents UserInput As System.Windows.Forms.TextBox
 	Friend WithEvents TimeoutBox As System.Windows.Forms.ComboBox

@@ -88,7 +88,7 @@ Module Helpers
 
         ReDim drw(0)
 
-        drw = SharedState.ContactDataSet.Tables("Users").Select("UserName = '" & SharedState.LastMessage & "'")
+        drw = SharedState.ContactDataSet.Tables("Users").Select("UserName = '" & SharedState.LoginUserName & "'")
 
         If UBound(drw) > -1 Then
             drUser = drw(0)
@@ -98,7 +98,7 @@ Module Helpers
 
         If Not (drUser Is Nothing) Then
             ' Any mismatch ends the application with End, and nothing after this line runs.
-            If Not (SharedState.StatusMessage = drUser("UserPassword")) Then
+            If Not (SharedState.LoginPassword = drUser("UserPassword")) Then
                 MsgBox("Please check the spelling of your Password in app.config and try again")
                 End
             Else

@@ -301,15 +301,15 @@ TRY_LOGIN_USR:
         Try
             ' AppSettingsReader.GetValue throws when a key is missing from the config file, so
             ' each optional setting is wrapped to get a default.
-            SharedState.LastMessage = app.GetValue("LoginUserName", GetType(String))
+            SharedState.LoginUserName = app.GetValue("LoginUserName", GetType(String))
         Catch
-            SharedState.LastMessage = ""
+            SharedState.LoginUserName = ""
         End Try
 TRY_LOGIN_PASS:
         Try
-            SharedState.StatusMessage = app.GetValue("LoginPassword", GetType(String))
+            SharedState.LoginPassword = app.GetValue("LoginPassword", GetType(String))
         Catch
-            SharedState.StatusMessage = ""
+            SharedState.LoginPassword = ""
         End Try
 
 TRY_READ_PROVIDER:

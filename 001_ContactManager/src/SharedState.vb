@@ -290,8 +290,8 @@ Module SharedState
     Public FeeRow As System.Data.DataRow
     Public IsSaveRequired As Boolean
     Public IsLoaded As Boolean
-    Public LastMessage As String
-    Public StatusMessage As String
+    Public LoginUserName As String
+    Public LoginPassword As String
     ''' <summary>
     ''' Chr(27) is the ASCII escape character. Chr is allowed in a Const only for codes 0 to 127.
     ''' </summary>

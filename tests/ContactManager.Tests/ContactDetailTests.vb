@@ -42,7 +42,7 @@ Public Class ContactDetailTests
             form.ContactSaveButton.PerformClick()
             form.NotesTabControl.SelectedTab = form.AddressTabPage
 
-            form.LaunchButton.PerformClick()
+            form.AddressAddButton.PerformClick()
             form.PromptTextBox.Text = "12"
             form.QuaternaryComboBox.Text = "Main St"
             form.TertiaryComboBox.Text = "Downtown"
@@ -53,14 +53,14 @@ Public Class ContactDetailTests
             form.AddressSaveButton.PerformClick()
             Assert.Equal("New Address was Added", form.StatusLine.Text)
 
-            form.LaunchButton.PerformClick()
+            form.AddressAddButton.PerformClick()
             form.PromptTextBox.Text = "7"
             form.QuaternaryComboBox.Text = "King St"
             form.SecondaryComboBox.Text = "Toronto"
             form.ComboFirst.Text = "Work"
             form.AddressSaveButton.PerformClick()
             Assert.Equal("12 Main St, Toronto|7 King St, Toronto", Column(form.PhoneNumberGrid, "StreetAddress"))
-            Assert.True(form.ExportButton3.Visible)
+            Assert.True(form.AddressSetDefaultButton.Visible)
             ' The first address became the contact's default; new place names went into their lookups.
             Assert.Equal("1", install.Scalar(Data, "SELECT Address_ID FROM Contacts"))
             Assert.Equal("Main St Downtown Toronto Ontario Canada", install.Scalar(Data,
@@ -99,23 +99,23 @@ Public Class ContactDetailTests
             Assert.Equal("1", install.Scalar(Data, "SELECT COUNT(*) FROM Addresses WHERE LocationName IS NULL"))
             ClickRow(form.PhoneNumberGrid, 1)
             Dialogs.Answer(DialogResult.Yes)
-            form.ExportButton3.PerformClick()
+            form.AddressSetDefaultButton.PerformClick()
             Assert.Equal("Changed Default Address to: #3-7 King St", form.StatusLine.Text)
             Assert.Equal("2", install.Scalar(Data, "SELECT Address_ID FROM Contacts"))
 
             ' Removing the default moves the default to the first address left.
             Dialogs.Answer(DialogResult.Yes, DialogResult.OK)
-            form.RefreshButton2.PerformClick()
+            form.AddressRemoveButton.PerformClick()
             Assert.Equal("Removed Address: #3-7 King St", form.StatusLine.Text)
             Assert.Contains("#3-7 King St is the Contact's default Address, " & vbCrLf & "The first address in the address grid will be used as the new default.", Dialogs.Shown)
             Assert.Equal("1|1", install.Scalar(Data, "SELECT group_concat(Address_ID, '|') FROM (SELECT Address_ID FROM Addresses UNION ALL SELECT Address_ID FROM Contacts)"))
             Assert.Equal("12", form.PromptTextBox.Text)
-            Assert.False(form.ExportButton3.Visible)
+            Assert.False(form.AddressSetDefaultButton.Visible)
             ' Without addresses the contact has no default.
             Dialogs.Answer(DialogResult.Yes, DialogResult.OK)
-            form.RefreshButton2.PerformClick()
+            form.AddressRemoveButton.PerformClick()
             Assert.Equal("0|0", install.Scalar(Data, "SELECT COUNT(*) || '|' || (SELECT Address_ID FROM Contacts) FROM Addresses"))
-            Assert.False(form.RefreshButton2.Visible)
+            Assert.False(form.AddressRemoveButton.Visible)
         End Using
     End Sub
 
@@ -458,9 +458,9 @@ Public Class ContactDetailTests
             Dim form As ContactForm = OpenAnn(install, Function(f) f.AddressTabPage)
 
             ' Add, then Save with nothing typed: the prefilled entries alone are not saved.
-            form.LaunchButton.PerformClick()
+            form.AddressAddButton.PerformClick()
             form.AddressSaveButton.PerformClick()
-            Assert.True(form.LaunchButton.Visible)
+            Assert.True(form.AddressAddButton.Visible)
             form.FirstButton.PerformClick()
             Assert.Equal("(416) ", form.TextSecond.Text)
             form.PhoneNumberSaveButton.PerformClick()
