@@ -358,7 +358,7 @@ Partial Public Class ContactForm
                 SharedState.ElapsedHours = ab("Address_ID")
                 RemoveHandler SharedState.JobAdapter.RowUpdated, AddressOf Helpers.HandleRowUpdatedIdentity
             Catch ex As System.Data.DBConcurrencyException
-                MsgBox("Update Failed:" & Chr(13) & Chr(10) & ex.Message)
+                MsgBox("Update Failed:" & vbCrLf & ex.Message)
             End Try
             ' This reload sits outside the Try, so it runs after both a successful and a failed
             ' insert.
@@ -371,7 +371,7 @@ Partial Public Class ContactForm
                 SharedState.JobAdapter.Update(SharedState.JobDataSet, "Addresses")
 
             Catch ex As System.Data.DBConcurrencyException
-                MsgBox("Update Failed:" & Chr(13) & Chr(10) & ex.Message)
+                MsgBox("Update Failed:" & vbCrLf & ex.Message)
             End Try
         End If
         If SharedState.AddressEditMode = 1 Then
@@ -390,7 +390,7 @@ Partial Public Class ContactForm
                     Try
                         SharedState.ReportAdapter.Update(SharedState.ReportDataSet, "Contacts")
                     Catch ex As System.Data.DBConcurrencyException
-                        MsgBox("Contact Update Failed:" & Chr(13) & Chr(10) & ex.Message)
+                        MsgBox("Contact Update Failed:" & vbCrLf & ex.Message)
                     End Try
                 End If
             End If

@@ -490,7 +490,7 @@ Partial Public Class ContactForm
             e.Handled = True
             If NotesGrid2.DataSource.DefaultView.Count = 0 Then Exit Sub
             NotesGrid2.Select(NotesGrid2.CurrentCell.RowNumber)
-        ElseIf e.KeyChar = Chr(27) Then
+        ElseIf e.KeyChar = SharedState.EscapeKey Then
             SearchTextBox4.Text = String.Empty
         End If
     End Sub
@@ -501,7 +501,7 @@ Partial Public Class ContactForm
             e.Handled = True
             If NotesGrid2.DataSource.DefaultView.Count = 0 Then Exit Sub
             NotesGrid2.Select(NotesGrid2.CurrentCell.RowNumber)
-        ElseIf e.KeyChar = Chr(27) Then
+        ElseIf e.KeyChar = SharedState.EscapeKey Then
             SearchTextBox4.Text = String.Empty
         End If
     End Sub
