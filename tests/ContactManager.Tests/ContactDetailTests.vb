@@ -104,6 +104,7 @@ Public Class ContactDetailTests
             Assert.Equal("2", install.Scalar(Data, "SELECT Address_ID FROM Contacts"))
 
             ' Removing the default moves the default to the first address left.
+            ClickRow(form.PhoneNumberGrid, 1)
             Dialogs.Answer(DialogResult.Yes, DialogResult.OK)
             form.AddressRemoveButton.PerformClick()
             Assert.Equal("Removed Address: #3-7 King St", form.StatusLine.Text)
@@ -111,6 +112,9 @@ Public Class ContactDetailTests
             Assert.Equal("1|1", install.Scalar(Data, "SELECT group_concat(Address_ID, '|') FROM (SELECT Address_ID FROM Addresses UNION ALL SELECT Address_ID FROM Contacts)"))
             Assert.Equal("12", form.PromptTextBox.Text)
             Assert.False(form.AddressSetDefaultButton.Visible)
+            ' A click on the address left, after the highlighted one was removed, shows it.
+            ClickRow(form.PhoneNumberGrid, 0)
+            Assert.Equal("12 Main St", form.PromptTextBox.Text & " " & form.QuaternaryComboBox.Text)
             ' Without addresses the contact has no default.
             Dialogs.Answer(DialogResult.Yes, DialogResult.OK)
             form.AddressRemoveButton.PerformClick()

@@ -134,6 +134,17 @@ Public NotInheritable Class SelectionGrid
         End Set
     End Property
 
+    ''' <summary>Mono's DataGrid keeps the highlight of its rows when it is bound to another list, and fails on the next click when it clears the highlight of a row that list does not hold; the .NET Framework's makes new rows, which have none.</summary>
+    Public Shadows Property DataSource() As Object
+        Get
+            Return MyBase.DataSource
+        End Get
+        Set(ByVal Value As Object)
+            Me.ResetSelection()
+            MyBase.DataSource = Value
+        End Set
+    End Property
+
     Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
         If Me.ListManager Is Nothing Then Exit Sub
         MyBase.OnLeave(e)
